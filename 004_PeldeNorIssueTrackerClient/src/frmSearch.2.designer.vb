@@ -1,0 +1,63 @@
+Partial Class frmSearch
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents tSearchLayout As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents lvResult As System.Windows.Forms.ListView
+    Friend WithEvents tb As System.Windows.Forms.ToolStrip
+    Friend WithEvents cmdDelete As System.Windows.Forms.ToolStripButton
+    Friend WithEvents sepForward As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents cmdOpenInBrowser As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdEdit As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdResolved As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdReopen As System.Windows.Forms.ToolStripButton
+    Friend WithEvents sepDelete As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ilSearch As System.Windows.Forms.ImageList
+    Friend WithEvents cmdReplyWithAKB As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdForward As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdPrint As System.Windows.Forms.ToolStripButton
+    Friend WithEvents sepBrowser As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents FrameKeyword As System.Windows.Forms.GroupBox
+    Friend WithEvents txtKeyword As System.Windows.Forms.TextBox
+    Friend WithEvents cmbSearchFields As System.Windows.Forms.ComboBox
+    Friend WithEvents lblCaseType As System.Windows.Forms.Label
+    Friend WithEvents cmdReset As System.Windows.Forms.Button
+    Friend WithEvents dtOn As System.Windows.Forms.DateTimePicker
+    Friend WithEvents FrameProblem As System.Windows.Forms.GroupBox
+    Friend WithEvents lblType As System.Windows.Forms.Label
+    Friend WithEvents lblCategory As System.Windows.Forms.Label
+    Friend WithEvents cmbType As System.Windows.Forms.ComboBox
+    Friend WithEvents cmbCategory As System.Windows.Forms.ComboBox
+    Friend WithEvents dtEnd As System.Windows.Forms.DateTimePicker
+    Friend WithEvents dtStart As System.Windows.Forms.DateTimePicker
+    Friend WithEvents cmdSearch As System.Windows.Forms.Button
+    Friend WithEvents frameTimeSpent As System.Windows.Forms.GroupBox
+    Friend WithEvents txtTimeSpentValue As System.Windows.Forms.TextBox
+    Friend WithEvents cboOperators As System.Windows.Forms.ComboBox
+    Friend WithEvents FrameStatus As System.Windows.Forms.GroupBox
+    Friend WithEvents lblStatus As System.Windows.Forms.Label
+    Friend WithEvents cmbStatus As System.Windows.Forms.ComboBox
+    Friend WithEvents frameTechnicians As System.Windows.Forms.GroupBox
+    Friend WithEvents lblName As System.Windows.Forms.Label
+    Friend WithEvents cmbTechnicians As System.Windows.Forms.ComboBox
+    Friend WithEvents lblSearchBy As System.Windows.Forms.Label
+    Friend WithEvents FrameCustomFields As System.Windows.Forms.GroupBox
+    Friend WithEvents lblValue As System.Windows.Forms.Label
+    Friend WithEvents lblField As System.Windows.Forms.Label
+    Friend WithEvents cboCustomFieldNames As System.Windows.Forms.ComboBox
+    Friend WithEvents cboCustomFieldValue As System.Windows.Forms.ComboBox
+    Friend WithEvents fps As FarPoint.Win.Spread.FpSpread
+    Friend WithEvents fps_Sheet1 As FarPoint.Win.Spread.SheetView
+    Friend WithEvents FBD As System.Windows.Forms.FolderBrowserDialog
+    Friend WithEvents SaveFileDialog1 As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents wwwReportEditor As AMTWebEditNET.HTMLEditor
+    Public WithEvents pb As AMTWebEditNET.ProgBarPlus
+    Friend WithEvents TimerSearch As System.Windows.Forms.Timer
+    Friend WithEvents cmdExport As System.Windows.Forms.ToolStripSplitButton
+    Friend WithEvents ExportAsWebPageHTMLToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ExportAsPlainTextTXTToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ExportAsXMLToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ExportAsExcelSheetXLSToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ExportAsXPSDocumentToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ExportAsSingleArchivedWebpageMHTToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+
+End Class

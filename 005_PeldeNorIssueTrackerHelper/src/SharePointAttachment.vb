@@ -1,0 +1,9 @@
+Public Class SharePointAttachment
+    ''' <summary>
+    ''' Integer holds sizes only up to 2,147,483,647 bytes.
+    ''' </summary>
+    Public FileSize As Integer
+    Public FileUrl As String
+    Public FileLocalPath As String
+    Public ServerRelativeUrl As String
+End Class

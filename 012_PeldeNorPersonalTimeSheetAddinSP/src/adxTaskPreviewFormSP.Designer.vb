@@ -1,0 +1,426 @@
+Imports FarPoint.Win.Spread
+
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class adxTaskPreviewFormSP
+    Inherits AddinExpress.OL.ADXOlForm
+
+    'Форма переопределяет dispose для очистки списка компонентов.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Является обязательной для конструктора форм Windows Forms
+    Private components As System.ComponentModel.IContainer
+
+    'Примечание: следующая процедура является обязательной для конструктора форм Windows Forms
+    'Для ее изменения используйте конструктор форм Windows Form.  
+    'Не изменяйте ее в редакторе исходного кода.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(adxTaskPreviewFormSP))
+        Me.lblWarning = New System.Windows.Forms.Label()
+        Me.Label3 = New System.Windows.Forms.Label()
+        Me.Label2 = New System.Windows.Forms.Label()
+        Me.cboMinutes = New System.Windows.Forms.ComboBox()
+        Me.txtHours = New System.Windows.Forms.TextBox()
+        Me.Label4 = New System.Windows.Forms.Label()
+        Me.fps = New FarPoint.Win.Spread.FpSpread()
+        Me.fps_Sheet1 = New FarPoint.Win.Spread.SheetView()
+        Me.cboActivity = New System.Windows.Forms.ComboBox()
+        Me.cboProject = New System.Windows.Forms.ComboBox()
+        Me.lblActivity = New System.Windows.Forms.Label()
+        Me.lblProject = New System.Windows.Forms.Label()
+        Me.tlpTimeSheet = New System.Windows.Forms.TableLayoutPanel()
+        Me.panelTop = New System.Windows.Forms.Panel()
+        Me.lblPublished = New System.Windows.Forms.Label()
+        Me.cmdCopy = New System.Windows.Forms.Button()
+        Me.ilTimeSheet = New System.Windows.Forms.ImageList(Me.components)
+        Me.panelBillableHours = New System.Windows.Forms.Panel()
+        Me.cbDelete = New System.Windows.Forms.Button()
+        Me.cbOpen = New System.Windows.Forms.Button()
+        Me.cbUnlink = New System.Windows.Forms.Button()
+        Me.cbWithdraw = New System.Windows.Forms.Button()
+        Me.cbPublish = New System.Windows.Forms.Button()
+        Me.cbSave = New System.Windows.Forms.Button()
+        Me.lblTimeSheetID = New System.Windows.Forms.Label()
+        Me.picELREVAN = New System.Windows.Forms.PictureBox()
+        Me.lblCustomFields = New System.Windows.Forms.Label()
+        Me.timerRefresh = New System.Windows.Forms.Timer(Me.components)
+        CType(Me.fps, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.fps_Sheet1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.tlpTimeSheet.SuspendLayout()
+        Me.panelTop.SuspendLayout()
+        Me.panelBillableHours.SuspendLayout()
+        CType(Me.picELREVAN, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'lblWarning
+        '
+        Me.lblWarning.ForeColor = System.Drawing.Color.Red
+        Me.lblWarning.Location = New System.Drawing.Point(152, 178)
+        Me.lblWarning.Name = "lblWarning"
+        Me.lblWarning.Size = New System.Drawing.Size(251, 19)
+        Me.lblWarning.TabIndex = 101
+        Me.lblWarning.TextAlign = System.Drawing.ContentAlignment.TopCenter
+        '
+        'Label3
+        '
+        Me.Label3.AutoSize = True
+        Me.Label3.BackColor = System.Drawing.Color.Transparent
+        Me.Label3.Location = New System.Drawing.Point(354, 3)
+        Me.Label3.Name = "Label3"
+        Me.Label3.Size = New System.Drawing.Size(43, 13)
+        Me.Label3.TabIndex = 99
+        Me.Label3.Text = "minutes"
+        '
+        'Label2
+        '
+        Me.Label2.AutoSize = True
+        Me.Label2.BackColor = System.Drawing.Color.Transparent
+        Me.Label2.Location = New System.Drawing.Point(228, 3)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(33, 13)
+        Me.Label2.TabIndex = 98
+        Me.Label2.Text = "hours"
+        '
+        'cboMinutes
+        '
+        Me.cboMinutes.FormattingEnabled = True
+        Me.cboMinutes.Location = New System.Drawing.Point(282, 1)
+        Me.cboMinutes.Name = "cboMinutes"
+        Me.cboMinutes.Size = New System.Drawing.Size(66, 21)
+        Me.cboMinutes.TabIndex = 97
+        '
+        'txtHours
+        '
+        Me.txtHours.Location = New System.Drawing.Point(149, 1)
+        Me.txtHours.Name = "txtHours"
+        Me.txtHours.Size = New System.Drawing.Size(73, 20)
+        Me.txtHours.TabIndex = 96
+        '
+        'Label4
+        '
+        Me.Label4.BackColor = System.Drawing.Color.Transparent
+        Me.Label4.Location = New System.Drawing.Point(0, 1)
+        Me.Label4.Name = "Label4"
+        Me.Label4.Size = New System.Drawing.Size(140, 20)
+        Me.Label4.TabIndex = 95
+        Me.Label4.Text = "Billable Hours"
+        Me.Label4.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'fps
+        '
+        Me.fps.AccessibleDescription = ""
+        Me.fps.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.fps.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.fps.HorizontalScrollBarPolicy = FarPoint.Win.Spread.ScrollBarPolicy.Never
+        Me.fps.Location = New System.Drawing.Point(3, 218)
+        Me.fps.Name = "fps"
+        Me.fps.Sheets.AddRange(New FarPoint.Win.Spread.SheetView() {Me.fps_Sheet1})
+        Me.fps.Size = New System.Drawing.Size(453, 492)
+        Me.fps.TabIndex = 92
+        Me.fps.VerticalScrollBarPolicy = FarPoint.Win.Spread.ScrollBarPolicy.Never
+        Me.fps.Visible = False
+        '
+        'fps_Sheet1
+        '
+        Me.fps_Sheet1.Reset()
+        Me.fps_Sheet1.SheetName = "Sheet1"
+        '
+        'cboActivity
+        '
+        Me.cboActivity.AutoCompleteMode = System.Windows.Forms.AutoCompleteMode.SuggestAppend
+        Me.cboActivity.AutoCompleteSource = System.Windows.Forms.AutoCompleteSource.ListItems
+        Me.cboActivity.FormattingEnabled = True
+        Me.cboActivity.Location = New System.Drawing.Point(152, 136)
+        Me.cboActivity.Name = "cboActivity"
+        Me.cboActivity.Size = New System.Drawing.Size(251, 21)
+        Me.cboActivity.Sorted = True
+        Me.cboActivity.TabIndex = 89
+        '
+        'cboProject
+        '
+        Me.cboProject.AutoCompleteMode = System.Windows.Forms.AutoCompleteMode.SuggestAppend
+        Me.cboProject.AutoCompleteSource = System.Windows.Forms.AutoCompleteSource.ListItems
+        Me.cboProject.FormattingEnabled = True
+        Me.cboProject.Location = New System.Drawing.Point(152, 112)
+        Me.cboProject.Name = "cboProject"
+        Me.cboProject.Size = New System.Drawing.Size(251, 21)
+        Me.cboProject.Sorted = True
+        Me.cboProject.TabIndex = 88
+        '
+        'lblActivity
+        '
+        Me.lblActivity.BackColor = System.Drawing.Color.Transparent
+        Me.lblActivity.Location = New System.Drawing.Point(4, 136)
+        Me.lblActivity.Name = "lblActivity"
+        Me.lblActivity.Size = New System.Drawing.Size(139, 21)
+        Me.lblActivity.TabIndex = 87
+        Me.lblActivity.Text = "Activity"
+        Me.lblActivity.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'lblProject
+        '
+        Me.lblProject.BackColor = System.Drawing.Color.Transparent
+        Me.lblProject.Location = New System.Drawing.Point(4, 112)
+        Me.lblProject.Name = "lblProject"
+        Me.lblProject.Size = New System.Drawing.Size(139, 21)
+        Me.lblProject.TabIndex = 86
+        Me.lblProject.Text = "Project"
+        Me.lblProject.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'tlpTimeSheet
+        '
+        Me.tlpTimeSheet.BackColor = System.Drawing.Color.Transparent
+        Me.tlpTimeSheet.ColumnCount = 1
+        Me.tlpTimeSheet.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
+        Me.tlpTimeSheet.Controls.Add(Me.panelTop, 0, 0)
+        Me.tlpTimeSheet.Controls.Add(Me.fps, 0, 1)
+        Me.tlpTimeSheet.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.tlpTimeSheet.Location = New System.Drawing.Point(0, 0)
+        Me.tlpTimeSheet.Name = "tlpTimeSheet"
+        Me.tlpTimeSheet.RowCount = 2
+        Me.tlpTimeSheet.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 215.0!))
+        Me.tlpTimeSheet.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
+        Me.tlpTimeSheet.Size = New System.Drawing.Size(459, 713)
+        Me.tlpTimeSheet.TabIndex = 102
+        '
+        'panelTop
+        '
+        Me.panelTop.BackColor = System.Drawing.Color.Transparent
+        Me.panelTop.Controls.Add(Me.lblPublished)
+        Me.panelTop.Controls.Add(Me.cmdCopy)
+        Me.panelTop.Controls.Add(Me.panelBillableHours)
+        Me.panelTop.Controls.Add(Me.cbDelete)
+        Me.panelTop.Controls.Add(Me.cbOpen)
+        Me.panelTop.Controls.Add(Me.cbUnlink)
+        Me.panelTop.Controls.Add(Me.cbWithdraw)
+        Me.panelTop.Controls.Add(Me.cbPublish)
+        Me.panelTop.Controls.Add(Me.cbSave)
+        Me.panelTop.Controls.Add(Me.lblTimeSheetID)
+        Me.panelTop.Controls.Add(Me.picELREVAN)
+        Me.panelTop.Controls.Add(Me.lblCustomFields)
+        Me.panelTop.Controls.Add(Me.lblWarning)
+        Me.panelTop.Controls.Add(Me.lblProject)
+        Me.panelTop.Controls.Add(Me.lblActivity)
+        Me.panelTop.Controls.Add(Me.cboProject)
+        Me.panelTop.Controls.Add(Me.cboActivity)
+        Me.panelTop.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.panelTop.Location = New System.Drawing.Point(3, 3)
+        Me.panelTop.Name = "panelTop"
+        Me.panelTop.Size = New System.Drawing.Size(453, 209)
+        Me.panelTop.TabIndex = 103
+        '
+        'lblPublished
+        '
+        Me.lblPublished.AutoEllipsis = True
+        Me.lblPublished.ForeColor = System.Drawing.Color.Green
+        Me.lblPublished.Location = New System.Drawing.Point(150, 89)
+        Me.lblPublished.Margin = New System.Windows.Forms.Padding(3, 0, 3, 3)
+        Me.lblPublished.Name = "lblPublished"
+        Me.lblPublished.Size = New System.Drawing.Size(300, 20)
+        Me.lblPublished.TabIndex = 125
+        Me.lblPublished.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
+        '
+        'cmdCopy
+        '
+        Me.cmdCopy.ImageAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.cmdCopy.ImageKey = "duplicate"
+        Me.cmdCopy.ImageList = Me.ilTimeSheet
+        Me.cmdCopy.Location = New System.Drawing.Point(6, 87)
+        Me.cmdCopy.Margin = New System.Windows.Forms.Padding(0, 0, 1, 1)
+        Me.cmdCopy.Name = "cmdCopy"
+        Me.cmdCopy.Size = New System.Drawing.Size(137, 24)
+        Me.cmdCopy.TabIndex = 124
+        Me.cmdCopy.Text = "Duplicate"
+        Me.cmdCopy.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.cmdCopy.UseVisualStyleBackColor = True
+        '
+        'ilTimeSheet
+        '
+        Me.ilTimeSheet.ImageStream = CType(resources.GetObject("ilTimeSheet.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.ilTimeSheet.TransparentColor = System.Drawing.Color.White
+        Me.ilTimeSheet.Images.SetKeyName(0, "printer.bmp")
+        Me.ilTimeSheet.Images.SetKeyName(1, "save.gif")
+        Me.ilTimeSheet.Images.SetKeyName(2, "time")
+        Me.ilTimeSheet.Images.SetKeyName(3, "browser")
+        Me.ilTimeSheet.Images.SetKeyName(4, "database-add.png")
+        Me.ilTimeSheet.Images.SetKeyName(5, "database-delete.png")
+        Me.ilTimeSheet.Images.SetKeyName(6, "database-edit.png")
+        Me.ilTimeSheet.Images.SetKeyName(7, "link-break.png")
+        Me.ilTimeSheet.Images.SetKeyName(8, "edit-delete-6.png")
+        Me.ilTimeSheet.Images.SetKeyName(9, "duplicate")
+        '
+        'panelBillableHours
+        '
+        Me.panelBillableHours.Controls.Add(Me.Label3)
+        Me.panelBillableHours.Controls.Add(Me.Label4)
+        Me.panelBillableHours.Controls.Add(Me.txtHours)
+        Me.panelBillableHours.Controls.Add(Me.cboMinutes)
+        Me.panelBillableHours.Controls.Add(Me.Label2)
+        Me.panelBillableHours.Location = New System.Drawing.Point(3, 160)
+        Me.panelBillableHours.Name = "panelBillableHours"
+        Me.panelBillableHours.Size = New System.Drawing.Size(400, 24)
+        Me.panelBillableHours.TabIndex = 121
+        '
+        'cbDelete
+        '
+        Me.cbDelete.ImageKey = "edit-delete-6.png"
+        Me.cbDelete.ImageList = Me.ilTimeSheet
+        Me.cbDelete.Location = New System.Drawing.Point(152, 61)
+        Me.cbDelete.Name = "cbDelete"
+        Me.cbDelete.Size = New System.Drawing.Size(33, 24)
+        Me.cbDelete.TabIndex = 120
+        Me.cbDelete.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.cbDelete.UseVisualStyleBackColor = True
+        '
+        'cbOpen
+        '
+        Me.cbOpen.ImageKey = "browser"
+        Me.cbOpen.ImageList = Me.ilTimeSheet
+        Me.cbOpen.Location = New System.Drawing.Point(310, 61)
+        Me.cbOpen.Name = "cbOpen"
+        Me.cbOpen.Size = New System.Drawing.Size(140, 24)
+        Me.cbOpen.TabIndex = 112
+        Me.cbOpen.Text = "Open"
+        Me.cbOpen.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.cbOpen.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.cbOpen.UseVisualStyleBackColor = True
+        '
+        'cbUnlink
+        '
+        Me.cbUnlink.ImageKey = "link-break.png"
+        Me.cbUnlink.ImageList = Me.ilTimeSheet
+        Me.cbUnlink.Location = New System.Drawing.Point(188, 61)
+        Me.cbUnlink.Name = "cbUnlink"
+        Me.cbUnlink.Size = New System.Drawing.Size(118, 24)
+        Me.cbUnlink.TabIndex = 110
+        Me.cbUnlink.Text = "Unlink"
+        Me.cbUnlink.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.cbUnlink.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.cbUnlink.UseVisualStyleBackColor = True
+        '
+        'cbWithdraw
+        '
+        Me.cbWithdraw.ImageKey = "database-delete.png"
+        Me.cbWithdraw.ImageList = Me.ilTimeSheet
+        Me.cbWithdraw.Location = New System.Drawing.Point(310, 36)
+        Me.cbWithdraw.Name = "cbWithdraw"
+        Me.cbWithdraw.Size = New System.Drawing.Size(140, 24)
+        Me.cbWithdraw.TabIndex = 109
+        Me.cbWithdraw.Text = "Withdraw"
+        Me.cbWithdraw.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.cbWithdraw.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.cbWithdraw.UseVisualStyleBackColor = True
+        '
+        'cbPublish
+        '
+        Me.cbPublish.ImageKey = "database-add.png"
+        Me.cbPublish.ImageList = Me.ilTimeSheet
+        Me.cbPublish.Location = New System.Drawing.Point(188, 36)
+        Me.cbPublish.Name = "cbPublish"
+        Me.cbPublish.Size = New System.Drawing.Size(118, 24)
+        Me.cbPublish.TabIndex = 108
+        Me.cbPublish.Text = "Publish"
+        Me.cbPublish.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.cbPublish.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.cbPublish.UseVisualStyleBackColor = True
+        '
+        'cbSave
+        '
+        Me.cbSave.ImageKey = "save.gif"
+        Me.cbSave.ImageList = Me.ilTimeSheet
+        Me.cbSave.Location = New System.Drawing.Point(152, 36)
+        Me.cbSave.Name = "cbSave"
+        Me.cbSave.Size = New System.Drawing.Size(33, 24)
+        Me.cbSave.TabIndex = 106
+        Me.cbSave.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.cbSave.UseVisualStyleBackColor = True
+        '
+        'lblTimeSheetID
+        '
+        Me.lblTimeSheetID.BackColor = System.Drawing.Color.Transparent
+        Me.lblTimeSheetID.Font = New System.Drawing.Font("Tahoma", 12.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(204, Byte))
+        Me.lblTimeSheetID.ForeColor = System.Drawing.SystemColors.ControlText
+        Me.lblTimeSheetID.Location = New System.Drawing.Point(152, 8)
+        Me.lblTimeSheetID.Name = "lblTimeSheetID"
+        Me.lblTimeSheetID.Size = New System.Drawing.Size(291, 23)
+        Me.lblTimeSheetID.TabIndex = 105
+        Me.lblTimeSheetID.Text = "TimeSheet #1234"
+        Me.lblTimeSheetID.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'picELREVAN
+        '
+        Me.picELREVAN.Image = CType(resources.GetObject("picELREVAN.Image"), System.Drawing.Image)
+        Me.picELREVAN.Location = New System.Drawing.Point(3, 3)
+        Me.picELREVAN.Name = "picELREVAN"
+        Me.picELREVAN.Size = New System.Drawing.Size(144, 82)
+        Me.picELREVAN.TabIndex = 104
+        Me.picELREVAN.TabStop = False
+        '
+        'lblCustomFields
+        '
+        Me.lblCustomFields.Location = New System.Drawing.Point(3, 187)
+        Me.lblCustomFields.Name = "lblCustomFields"
+        Me.lblCustomFields.Size = New System.Drawing.Size(143, 20)
+        Me.lblCustomFields.TabIndex = 102
+        Me.lblCustomFields.Text = "Additional Fields"
+        Me.lblCustomFields.TextAlign = System.Drawing.ContentAlignment.BottomLeft
+        '
+        'timerRefresh
+        '
+        Me.timerRefresh.Interval = 2000
+        '
+        'adxTaskPreviewFormSP
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(96.0!, 96.0!)
+        Me.ClientSize = New System.Drawing.Size(459, 713)
+        Me.Controls.Add(Me.tlpTimeSheet)
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.Location = New System.Drawing.Point(0, 0)
+        Me.Name = "adxTaskPreviewFormSP"
+        Me.Text = "TimeSheet Fields"
+        CType(Me.fps, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.fps_Sheet1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.tlpTimeSheet.ResumeLayout(False)
+        Me.panelTop.ResumeLayout(False)
+        Me.panelBillableHours.ResumeLayout(False)
+        Me.panelBillableHours.PerformLayout()
+        CType(Me.picELREVAN, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents lblWarning As System.Windows.Forms.Label
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents cboMinutes As System.Windows.Forms.ComboBox
+    Friend WithEvents txtHours As System.Windows.Forms.TextBox
+    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents fps As FpSpread
+    Friend WithEvents fps_Sheet1 As SheetView
+    Friend WithEvents cboActivity As System.Windows.Forms.ComboBox
+    Friend WithEvents cboProject As System.Windows.Forms.ComboBox
+    Friend WithEvents lblActivity As System.Windows.Forms.Label
+    Friend WithEvents lblProject As System.Windows.Forms.Label
+    Friend WithEvents tlpTimeSheet As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents panelTop As System.Windows.Forms.Panel
+    Friend WithEvents lblCustomFields As System.Windows.Forms.Label
+    Friend WithEvents lblTimeSheetID As System.Windows.Forms.Label
+    Friend WithEvents cbPublish As System.Windows.Forms.Button
+    Friend WithEvents cbSave As System.Windows.Forms.Button
+    Friend WithEvents ilTimeSheet As System.Windows.Forms.ImageList
+    Friend WithEvents picELREVAN As System.Windows.Forms.PictureBox
+    Friend WithEvents cbWithdraw As System.Windows.Forms.Button
+    Friend WithEvents cbOpen As System.Windows.Forms.Button
+    Friend WithEvents cbUnlink As System.Windows.Forms.Button
+    Friend WithEvents cbDelete As System.Windows.Forms.Button
+    Friend WithEvents timerRefresh As System.Windows.Forms.Timer
+    Friend WithEvents panelBillableHours As System.Windows.Forms.Panel
+    Friend WithEvents cmdCopy As System.Windows.Forms.Button
+    Friend WithEvents lblPublished As System.Windows.Forms.Label
+End Class

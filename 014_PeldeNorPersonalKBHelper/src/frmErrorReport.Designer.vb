@@ -1,0 +1,158 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmErrorReport
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmErrorReport))
+        Me.lblTitle = New System.Windows.Forms.Label
+        Me.Label2 = New System.Windows.Forms.Label
+        Me.cmdCancel = New System.Windows.Forms.Button
+        Me.Label3 = New System.Windows.Forms.Label
+        Me.LinkLabel1 = New System.Windows.Forms.LinkLabel
+        Me.GroupBox1 = New System.Windows.Forms.GroupBox
+        Me.txtReport = New System.Windows.Forms.TextBox
+        Me.lblBuild = New System.Windows.Forms.Label
+        Me.cmdOpenEmail = New System.Windows.Forms.Button
+        Me.GroupBox1.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'lblTitle
+        '
+        Me.lblTitle.AutoSize = True
+        Me.lblTitle.Font = New System.Drawing.Font("Microsoft Sans Serif", 16.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblTitle.Location = New System.Drawing.Point(7, 9)
+        Me.lblTitle.Name = "lblTitle"
+        Me.lblTitle.Size = New System.Drawing.Size(337, 26)
+        Me.lblTitle.TabIndex = 0
+        Me.lblTitle.Text = "Team TimeSheet OLAP Statistics"
+        '
+        'Label2
+        '
+        Me.Label2.Location = New System.Drawing.Point(11, 40)
+        Me.Label2.Name = "Label2"
+        Me.Label2.Size = New System.Drawing.Size(460, 38)
+        Me.Label2.TabIndex = 1
+        Me.Label2.Text = "An unknown exception has occured. A report on the exception has been generated. It is highly recommended that you send this report to us to help diagnose the exception" & _
+            "."
+        '
+        'cmdCancel
+        '
+        Me.cmdCancel.Location = New System.Drawing.Point(126, 76)
+        Me.cmdCancel.Name = "cmdCancel"
+        Me.cmdCancel.Size = New System.Drawing.Size(114, 26)
+        Me.cmdCancel.TabIndex = 4
+        Me.cmdCancel.Text = "Cancel"
+        Me.cmdCancel.UseVisualStyleBackColor = True
+        '
+        'Label3
+        '
+        Me.Label3.Location = New System.Drawing.Point(11, 117)
+        Me.Label3.Name = "Label3"
+        Me.Label3.Size = New System.Drawing.Size(460, 52)
+        Me.Label3.TabIndex = 5
+        Me.Label3.Text = resources.GetString("Label3.Text")
+        '
+        'LinkLabel1
+        '
+        Me.LinkLabel1.AutoSize = True
+        Me.LinkLabel1.Location = New System.Drawing.Point(11, 169)
+        Me.LinkLabel1.Name = "LinkLabel1"
+        Me.LinkLabel1.Size = New System.Drawing.Size(267, 13)
+        Me.LinkLabel1.TabIndex = 8
+        Me.LinkLabel1.TabStop = True
+        Me.LinkLabel1.Text = "Click here to learn more about our error reporting policy,"
+        '
+        'GroupBox1
+        '
+        Me.GroupBox1.Controls.Add(Me.txtReport)
+        Me.GroupBox1.Location = New System.Drawing.Point(12, 195)
+        Me.GroupBox1.Name = "GroupBox1"
+        Me.GroupBox1.Size = New System.Drawing.Size(479, 218)
+        Me.GroupBox1.TabIndex = 9
+        Me.GroupBox1.TabStop = False
+        Me.GroupBox1.Text = "Report Detail"
+        '
+        'txtReport
+        '
+        Me.txtReport.Location = New System.Drawing.Point(6, 13)
+        Me.txtReport.Multiline = True
+        Me.txtReport.Name = "txtReport"
+        Me.txtReport.ScrollBars = System.Windows.Forms.ScrollBars.Vertical
+        Me.txtReport.Size = New System.Drawing.Size(467, 199)
+        Me.txtReport.TabIndex = 0
+        '
+        'lblBuild
+        '
+        Me.lblBuild.Location = New System.Drawing.Point(347, 87)
+        Me.lblBuild.Name = "lblBuild"
+        Me.lblBuild.Size = New System.Drawing.Size(124, 15)
+        Me.lblBuild.TabIndex = 10
+        Me.lblBuild.TextAlign = System.Drawing.ContentAlignment.TopCenter
+        '
+        'cmdOpenEmail
+        '
+        Me.cmdOpenEmail.Image = Global.PeldeNor.PersonalKBHelper.My.Resources.Resources.mail
+        Me.cmdOpenEmail.ImageAlign = System.Drawing.ContentAlignment.TopLeft
+        Me.cmdOpenEmail.Location = New System.Drawing.Point(14, 76)
+        Me.cmdOpenEmail.Name = "cmdOpenEmail"
+        Me.cmdOpenEmail.Size = New System.Drawing.Size(106, 26)
+        Me.cmdOpenEmail.TabIndex = 3
+        Me.cmdOpenEmail.Text = "Send Now"
+        Me.cmdOpenEmail.UseVisualStyleBackColor = True
+        '
+        'frmErrorReport
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(498, 420)
+        Me.Controls.Add(Me.lblBuild)
+        Me.Controls.Add(Me.GroupBox1)
+        Me.Controls.Add(Me.LinkLabel1)
+        Me.Controls.Add(Me.Label3)
+        Me.Controls.Add(Me.cmdCancel)
+        Me.Controls.Add(Me.cmdOpenEmail)
+        Me.Controls.Add(Me.Label2)
+        Me.Controls.Add(Me.lblTitle)
+        Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedDialog
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.MaximizeBox = False
+        Me.MinimizeBox = False
+        Me.Name = "frmErrorReport"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Text = "Unknown Exception"
+        Me.TopMost = True
+        Me.GroupBox1.ResumeLayout(False)
+        Me.GroupBox1.PerformLayout()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Public WithEvents lblTitle As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents cmdCancel As System.Windows.Forms.Button
+    Friend WithEvents Label3 As System.Windows.Forms.Label
+    Friend WithEvents LinkLabel1 As System.Windows.Forms.LinkLabel
+    Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Public WithEvents txtReport As System.Windows.Forms.TextBox
+    Public WithEvents lblBuild As System.Windows.Forms.Label
+    Friend WithEvents cmdOpenEmail As System.Windows.Forms.Button
+End Class

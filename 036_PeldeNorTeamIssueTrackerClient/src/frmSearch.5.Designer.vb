@@ -1,0 +1,4 @@
+Partial Class frmSearch
+    Inherits System.Windows.Forms.Form
+
+End Class

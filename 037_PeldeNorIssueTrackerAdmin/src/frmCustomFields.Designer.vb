@@ -1,0 +1,154 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmCustomFields
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmCustomFields))
+        Me.tlp = New System.Windows.Forms.TableLayoutPanel()
+        Me.tb = New System.Windows.Forms.ToolStrip()
+        Me.cmdSave = New System.Windows.Forms.ToolStripButton()
+        Me.sep2 = New System.Windows.Forms.ToolStripSeparator()
+        Me.cmdExit = New System.Windows.Forms.ToolStripButton()
+        Me.cmdImportFromContact = New System.Windows.Forms.ToolStripButton()
+        Me.fps = New FarPoint.Win.Spread.FpSpread()
+        Me.fps_Sheet1 = New FarPoint.Win.Spread.SheetView()
+        Me.ToolStripSeparator1 = New System.Windows.Forms.ToolStripSeparator()
+        Me.tlp.SuspendLayout()
+        Me.tb.SuspendLayout()
+        CType(Me.fps, System.ComponentModel.ISupportInitialize).BeginInit()
+        CType(Me.fps_Sheet1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'tlp
+        '
+        Me.tlp.ColumnCount = 1
+        Me.tlp.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
+        Me.tlp.Controls.Add(Me.tb, 0, 0)
+        Me.tlp.Controls.Add(Me.fps, 0, 1)
+        Me.tlp.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.tlp.Location = New System.Drawing.Point(0, 0)
+        Me.tlp.Name = "tlp"
+        Me.tlp.RowCount = 2
+        Me.tlp.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 40.0!))
+        Me.tlp.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
+        Me.tlp.Size = New System.Drawing.Size(485, 595)
+        Me.tlp.TabIndex = 0
+        '
+        'tb
+        '
+        Me.tb.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.tb.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
+        Me.tb.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.cmdImportFromContact, Me.ToolStripSeparator1, Me.cmdSave, Me.sep2, Me.cmdExit})
+        Me.tb.Location = New System.Drawing.Point(0, 0)
+        Me.tb.Name = "tb"
+        Me.tb.Size = New System.Drawing.Size(485, 40)
+        Me.tb.TabIndex = 5
+        Me.tb.Text = "ToolStrip1"
+        '
+        'cmdSave
+        '
+        Me.cmdSave.Image = CType(resources.GetObject("cmdSave.Image"), System.Drawing.Image)
+        Me.cmdSave.ImageTransparentColor = System.Drawing.Color.White
+        Me.cmdSave.Name = "cmdSave"
+        Me.cmdSave.Size = New System.Drawing.Size(47, 37)
+        Me.cmdSave.Text = "  &Save  "
+        Me.cmdSave.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        '
+        'sep2
+        '
+        Me.sep2.Name = "sep2"
+        Me.sep2.Size = New System.Drawing.Size(6, 40)
+        '
+        'cmdExit
+        '
+        Me.cmdExit.Image = CType(resources.GetObject("cmdExit.Image"), System.Drawing.Image)
+        Me.cmdExit.ImageTransparentColor = System.Drawing.Color.White
+        Me.cmdExit.Name = "cmdExit"
+        Me.cmdExit.Size = New System.Drawing.Size(47, 37)
+        Me.cmdExit.Text = "   E&xit   "
+        Me.cmdExit.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        '
+        'cmdImportFromContact
+        '
+        Me.cmdImportFromContact.Image = CType(resources.GetObject("cmdImportFromContact.Image"), System.Drawing.Image)
+        Me.cmdImportFromContact.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.cmdImportFromContact.Name = "cmdImportFromContact"
+        Me.cmdImportFromContact.Size = New System.Drawing.Size(89, 37)
+        Me.cmdImportFromContact.Text = "Import Fields..."
+        Me.cmdImportFromContact.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        '
+        'fps
+        '
+        Me.fps.AccessibleDescription = ""
+        Me.fps.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
+        Me.fps.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.fps.HorizontalScrollBarPolicy = FarPoint.Win.Spread.ScrollBarPolicy.AsNeeded
+        Me.fps.Location = New System.Drawing.Point(3, 43)
+        Me.fps.Name = "fps"
+        Me.fps.Sheets.AddRange(New FarPoint.Win.Spread.SheetView() {Me.fps_Sheet1})
+        Me.fps.Size = New System.Drawing.Size(479, 549)
+        Me.fps.TabIndex = 6
+        Me.fps.VerticalScrollBarPolicy = FarPoint.Win.Spread.ScrollBarPolicy.AsNeeded
+        '
+        'fps_Sheet1
+        '
+        Me.fps_Sheet1.Reset()
+        Me.fps_Sheet1.SheetName = "Sheet1"
+        '
+        'ToolStripSeparator1
+        '
+        Me.ToolStripSeparator1.Name = "ToolStripSeparator1"
+        Me.ToolStripSeparator1.Size = New System.Drawing.Size(6, 40)
+        '
+        'frmCustomFields
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(485, 595)
+        Me.Controls.Add(Me.tlp)
+        Me.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.MinimizeBox = False
+        Me.Name = "frmCustomFields"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Text = "Custom Fields"
+        Me.tlp.ResumeLayout(False)
+        Me.tlp.PerformLayout()
+        Me.tb.ResumeLayout(False)
+        Me.tb.PerformLayout()
+        CType(Me.fps, System.ComponentModel.ISupportInitialize).EndInit()
+        CType(Me.fps_Sheet1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+
+    End Sub
+
+    Friend WithEvents tlp As TableLayoutPanel
+    Friend WithEvents tb As ToolStrip
+    Friend WithEvents cmdSave As ToolStripButton
+    Friend WithEvents sep2 As ToolStripSeparator
+    Friend WithEvents cmdExit As ToolStripButton
+    Friend WithEvents fps As FarPoint.Win.Spread.FpSpread
+    Friend WithEvents fps_Sheet1 As FarPoint.Win.Spread.SheetView
+    Friend WithEvents cmdImportFromContact As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+
+End Class

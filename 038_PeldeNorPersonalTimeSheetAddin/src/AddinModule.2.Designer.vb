@@ -1,0 +1,7 @@
+Imports AddinExpress.MSO
+
+Partial Public Class AddinModule
+    Inherits ADXAddinModule
+
+
+End Class

@@ -1,0 +1,59 @@
+Partial Class adxTicketForm
+    Inherits AddinExpress.OL.ADXOlForm
+
+    Friend WithEvents il As System.Windows.Forms.ImageList
+    Friend WithEvents tt As System.Windows.Forms.ToolTip
+    Friend WithEvents tabMain As System.Windows.Forms.TabControl
+    Friend WithEvents tabIssueInfo As System.Windows.Forms.TabPage
+    Friend WithEvents tlpIssue As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents lblCustomFields As System.Windows.Forms.Label
+    Friend WithEvents panelCustomFields As System.Windows.Forms.Panel
+    Friend WithEvents picNoCF As System.Windows.Forms.GroupBox
+    Friend WithEvents lblNoCustomFields As System.Windows.Forms.Label
+    Friend WithEvents fps As FarPoint.Win.Spread.FpSpread
+    Friend WithEvents fps_Sheet1 As FarPoint.Win.Spread.SheetView
+    Friend WithEvents txtCallerPhone As System.Windows.Forms.TextBox
+    Friend WithEvents tbPhoneNotMapped As System.Windows.Forms.TextBox
+    Friend WithEvents lblCaller As System.Windows.Forms.Label
+    Friend WithEvents cmbCompany As System.Windows.Forms.ComboBox
+    Friend WithEvents tbCompanyNotMapped As System.Windows.Forms.TextBox
+    Friend WithEvents tbCompletedBy As System.Windows.Forms.TextBox
+    Friend WithEvents lblCompletedBy As System.Windows.Forms.Label
+    Friend WithEvents tbCompletedOn As System.Windows.Forms.TextBox
+    Friend WithEvents tbCallerMobile As System.Windows.Forms.TextBox
+    Friend WithEvents tbCallerMobileNotMapped As System.Windows.Forms.TextBox
+    Friend WithEvents tbCallerAddress As System.Windows.Forms.TextBox
+    Friend WithEvents tbCallerAddressNotMapped As System.Windows.Forms.TextBox
+    Friend WithEvents cmdChooseCallerFromSharePoint As System.Windows.Forms.Button
+    Friend WithEvents cmdChooseCallerfromAD As System.Windows.Forms.Button
+    Friend WithEvents txtCallerName As System.Windows.Forms.TextBox
+    Friend WithEvents lblCompletedOn As System.Windows.Forms.Label
+    Friend WithEvents cbEmailCaller As System.Windows.Forms.Button
+    Friend WithEvents txtCallerEmail As System.Windows.Forms.TextBox
+    Friend WithEvents txtPrefix As System.Windows.Forms.TextBox
+    Friend WithEvents cboProblemType As System.Windows.Forms.ComboBox
+    Friend WithEvents cboProblemTypeOwn As System.Windows.Forms.ComboBox
+    Friend WithEvents cboProblemCategory As System.Windows.Forms.ComboBox
+    Friend WithEvents cboProblemCategoryOwn As System.Windows.Forms.ComboBox
+    Friend WithEvents lblPrefix As System.Windows.Forms.Label
+    Friend WithEvents lblDateCreated As System.Windows.Forms.Label
+    Friend WithEvents tbDateCreated As System.Windows.Forms.TextBox
+    Friend WithEvents lblCompany As System.Windows.Forms.Label
+    Friend WithEvents lblCallerAddress As System.Windows.Forms.Label
+    Friend WithEvents lblMobile As System.Windows.Forms.Label
+    Friend WithEvents lblName As System.Windows.Forms.Label
+    Friend WithEvents lblPhone As System.Windows.Forms.Label
+    Friend WithEvents lblEmail As System.Windows.Forms.Label
+    Friend WithEvents lblCategory As System.Windows.Forms.Label
+    Friend WithEvents lblType As System.Windows.Forms.Label
+    Friend WithEvents lblModified As System.Windows.Forms.Label
+    Friend WithEvents tbLastModified As System.Windows.Forms.TextBox
+    Friend WithEvents cbEmptyDueDate As System.Windows.Forms.Button
+    Friend WithEvents dtpDueDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents dtpDueTime As System.Windows.Forms.DateTimePicker
+    Friend WithEvents cmbImportance As System.Windows.Forms.ComboBox
+    Friend WithEvents tbImportanceNotMapped As System.Windows.Forms.TextBox
+    Friend WithEvents cbEmptyResponseDate As System.Windows.Forms.Button
+    Friend WithEvents dtResponseTime As System.Windows.Forms.DateTimePicker
+
+End Class

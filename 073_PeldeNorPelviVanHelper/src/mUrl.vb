@@ -1,0 +1,28 @@
+''' <summary>
+''' Every sub hands its fixed address to ExecuteShell.
+''' </summary>
+Public Module mUrl
+    Public Sub PurchaseUrl()
+        Call ExecuteShell("https://www.vendor.example/knowledge-base-addins/purchase/")
+    End Sub
+    Public Sub VideoUrl()
+        Call ExecuteShell("https://www.vendor.example/knowledge-base-addins/video-tutorials/")
+    End Sub
+    Public Sub ProductUrl()
+        Call ExecuteShell("https://www.vendor.example/knowledge-base-addins/")
+    End Sub
+    Public Sub CompanyUrl()
+        Call ExecuteShell("https://www.vendor.example/")
+    End Sub
+    Public Sub DownloadUrl()
+        Call ExecuteShell("https://www.vendor.example/knowledge-base-addins/download-setup/")
+    End Sub
+
+    ''' <summary>
+    ''' Returns the same address that DownloadUrl opens, so change both together.
+    ''' </summary>
+    Public Function GetDownloadUrl() As String
+        Return "https://www.vendor.example/knowledge-base-addins/download-setup/"
+    End Function
+
+End Module

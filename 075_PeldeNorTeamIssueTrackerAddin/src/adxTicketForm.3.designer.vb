@@ -1,0 +1,62 @@
+Partial Class adxTicketForm
+    Inherits AddinExpress.OL.ADXOlForm
+
+    Friend WithEvents lblCallerAddress As System.Windows.Forms.Label
+    Friend WithEvents lblMobile As System.Windows.Forms.Label
+    Friend WithEvents lblName As System.Windows.Forms.Label
+    Friend WithEvents lblPhone As System.Windows.Forms.Label
+    Friend WithEvents lblEmail As System.Windows.Forms.Label
+    Friend WithEvents lblCategory As System.Windows.Forms.Label
+    Friend WithEvents lblType As System.Windows.Forms.Label
+    Friend WithEvents lblApplyDefaultCompany As System.Windows.Forms.Label
+    Friend WithEvents lblModified As System.Windows.Forms.Label
+    Friend WithEvents tbLastModified As System.Windows.Forms.TextBox
+    Friend WithEvents tlpCallerTechInfo As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents tlpDueDate As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents cbEmptyDueDate As System.Windows.Forms.Button
+    Friend WithEvents dtpDueDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents dtpDueTime As System.Windows.Forms.DateTimePicker
+    Friend WithEvents panelImportance As System.Windows.Forms.Panel
+    Friend WithEvents cmbImportance As System.Windows.Forms.ComboBox
+    Friend WithEvents tbImportanceNotMapped As System.Windows.Forms.TextBox
+    Friend WithEvents panelRespondByDate As System.Windows.Forms.Panel
+    Friend WithEvents tlpRespondByDate As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents cbEmptyResponseDate As System.Windows.Forms.Button
+    Friend WithEvents dtResponseTime As System.Windows.Forms.DateTimePicker
+    Friend WithEvents dtResponseDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents tbRespondByDateNotMapped As System.Windows.Forms.TextBox
+    Friend WithEvents tlpTechnicians As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents lbTechnicians As System.Windows.Forms.ListBox
+    Friend WithEvents cbAddDueDateTechnician As System.Windows.Forms.Button
+    Friend WithEvents cmdChooseTechniciansFromList As System.Windows.Forms.Button
+    Friend WithEvents cmdFromSharePoint As System.Windows.Forms.Button
+    Friend WithEvents cmdSelf As System.Windows.Forms.Button
+    Friend WithEvents cmdClearAssignedTech As System.Windows.Forms.Button
+    Friend WithEvents cbEmailTechnicians As System.Windows.Forms.Button
+    Friend WithEvents panelSLA As System.Windows.Forms.Panel
+    Friend WithEvents cmbServiceLevel As System.Windows.Forms.ComboBox
+    Friend WithEvents tbSLANotMapped As System.Windows.Forms.TextBox
+    Friend WithEvents Panel9 As System.Windows.Forms.Panel
+    Friend WithEvents cboProblemStatus As System.Windows.Forms.ComboBox
+    Friend WithEvents cboProblemStatusOwn As System.Windows.Forms.ComboBox
+    Friend WithEvents lblResponseDate As System.Windows.Forms.Label
+    Friend WithEvents frameRateC As System.Windows.Forms.GroupBox
+    Friend WithEvents frameRate As System.Windows.Forms.Panel
+    Friend WithEvents txtRate As System.Windows.Forms.TextBox
+    Friend WithEvents lblRate As System.Windows.Forms.Label
+    Friend WithEvents lblRateMap As System.Windows.Forms.Label
+    Friend WithEvents frameTimeSpentC As System.Windows.Forms.GroupBox
+    Friend WithEvents frameTimeSpent As System.Windows.Forms.Panel
+    Friend WithEvents txtTotalTimeSpent As System.Windows.Forms.TextBox
+    Friend WithEvents lblAddNew As System.Windows.Forms.Label
+    Friend WithEvents lblNewTime As System.Windows.Forms.Label
+    Friend WithEvents txtTimeSpent As System.Windows.Forms.TextBox
+    Friend WithEvents lblTimeSpentDurationFormat As System.Windows.Forms.Label
+    Friend WithEvents lblTotalTimeSpent As System.Windows.Forms.Label
+    Friend WithEvents lblTimeSpentMap As System.Windows.Forms.Label
+    Friend WithEvents lblServiceLevel As System.Windows.Forms.Label
+    Friend WithEvents lblDueDate As System.Windows.Forms.Label
+    Friend WithEvents lblAssignment As System.Windows.Forms.Label
+    Friend WithEvents lblStatus As System.Windows.Forms.Label
+
+End Class

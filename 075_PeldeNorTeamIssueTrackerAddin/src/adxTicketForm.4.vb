@@ -1,0 +1,344 @@
+Imports System.Windows
+Imports Microsoft.Office.Interop
+Imports PeldeNor.TeamIssueTrackerHelper
+
+Partial Public Class adxTicketForm
+    Inherits AddinExpress.OL.ADXOlForm
+
+    ''' <summary>
+    ''' Sets the localized captions, shows either the fixed or the free-text combo for category,
+    ''' type and status, and refills the lists. Team defaults are applied only for a new empty case
+    ''' outside UpdateDocumentSet mode. Errors in the technician, status and date steps go to L0.
+    ''' Errors in the category, type and list steps are resumed, so a value a combo rejects leaves
+    ''' that combo unchanged and setup goes on.
+    ''' </summary>
+    Private Sub SetupCaptions()
+
+10:     On Error GoTo L0
+
+20:     lblSPSite.Text = LANG_SHAREPOINT_LIST
+30:     lblName.Text = LANG_NAME
+40:     lblEmail.Text = LANG_EMAIL
+50:     lblPhone.Text = LANG_PHONE
+60:     lblCompany.Text = LANG_COMPANY
+70:     lblCategory.Text = LANG_CATEGORY
+80:     lblType.Text = LANG_TYPE
+90:     lblStatus.Text = LANG_STATUS
+
+100:    lblRateMap.Text = LANG_MAP_RATE_TO_SHAREPOINT_FIELD_NOTE
+110:    lblTimeSpentMap.Text = LANG_MAP_TIME_SPENT_TO_SHAREPOINT_FIELD_NOTE
+
+120:    cmdChooseTechniciansFromList.Text = LANG_TECHNICIANS_LIST
+130:    cmdChooseTechniciansFromGAL.Text = "GAL"
+140:    cmdFromSharePoint.Text = "SharePoint"
+150:    cmdClearAssignedTech.Text = LANG_REMOVE
+
+160:    cbDeleteIssue.Text = LANG_DELETE
+
+
+170:    cmdSelf.Text = LANG_SELF
+
+180:    lblDueDate.Text = LANG_DUE_DATE
+
+190:    frameTimeSpentC.Text = LANG_TIME_SPENT
+200:    lblAddNew.Text = LANG_ADD_NEW
+
+210:    frameRateC.Text = LANG_SPECIFY_TICKET_RATE
+
+220:    If TicketMode = mSharePoint.eTicketMode.UpdateDocumentSet Then
+230:        cbRaiseUpdateIssue.Text = LANG_UPDATE_ISSUE
+240:    Else
+250:        cbRaiseUpdateIssue.Text = LANG_RAISE_ISSUE
+260:    End If
+
+270:    cbSaveDraft.Text = LANG_SAVE_DRAFT
+
+280:    cmdGenerateKB.Text = LANG_GENERATE_KB
+
+290:    cbExit.Text = LANG_EXIT
+
+300:    lblRejected.Text = LANG_REJECTED
+310:    lblAccepted.Text = LANG_ACCEPTED
+320:    lblOngoing.Text = LANG_ONGOING
+330:    lblCompleted.Text = LANG_COMPLETED
+
+340:    cmdReOpen.Text = LANG_REOPEN
+350:    cmdMarkComplete.Text = LANG_MARK_RESOLVED
+360:    cmdReject.Text = LANG_REJECT
+370:    cmdAccept.Text = LANG_ACCEPT
+380:    cmdReplyToCaller.Text = LANG_REPLY_TO_CALLER
+390:    chkDefaultTechnicianProblem.Text = LANG_TECHNICIANS
+400:    chkDefaultTechnicianCaller.Text = LANG_TECHNICIANS
+
+410:    lblApplyDefaultCompany.Text = LANG_APPLY_DEFAULT
+420:    lblApplyDefaultProblem.Text = LANG_APPLY_DEFAULT
+
+430:    lblMobile.Text = LANG_MOBILE
+440:    lblCallerAddress.Text = LANG_ADDRESS
+
+450:    lblCompletedBy.Text = LANG_COMPLETED_BY
+460:    lblCompletedOn.Text = LANG_COMPLETED_ON
+
+470:    lblModified.Text = LANG_MODIFIED
+
+480:    lbFirstResponse.Text = LANG_FIRST_RESPONSE
+490:    lbRequestReceived.Text = LANG_REQUEST_RECEIVED
+
+500:    lblDateCreated.Text = LANG_CREATED
+510:    lblServiceLevel.Text = LANG_SERVICE_LEVEL
+520:    lblResponseDate.Text = LANG_RESPONSE_DATE
+
+530:    lblImportance.Text = LANG_IMPORTANCE
+540:    lblPickFrom.Text = LANG_PICK_FROM & "..."
+        ' This statement has no line label, so an error raised here is reported through Erl with
+        ' the last numbered line, 540.
+        lblPrefix.Text = LANG_ID
+
+550:    lblNewTime.Text = GetTimeSpentDisplaySymbol(objTeamSettings.intTakeTimeSpentAs)
+560:    lblTimeSpentDurationFormat.Text = GetTimeSpentDisplaySymbol(objTeamSettings.intTakeTimeSpentAs)
+
+
+570:    lblTotalTimeSpent.Text = LANG_TOTAL
+580:    lblAddNew.Text = LANG_ADD_NEW
+
+590:    lblRate.Text = LANG_RATE
+
+600:    lblCustomFields.Text = LANG_CUSTOM_FIELDS
+
+610:    lblCaller.Text = LANG_CALLER
+620:    lblAssignment.Text = LANG_ASSIGNMENT
+
+630:    tabIssueInfo.Text = LANG_ISSUE_INFO
+640:    tabRelatedIssues.Text = LANG_RELATED_ISSUES
+650:    tabKB.Text = LANG_RELATED_KBS
+
+660:    lblRelatedCasesFilter.Text = LANG_SHOW_RELATED_ISSUES_BASED_ON
+
+670:    cbShowRelatedIssues.Text = LANG_SHOW
+
+680:    cbViewKB.Text = LANG_SHOW
+690:    cbReplyKBToCaller.Text = LANG_REPLY_THIS_KB_TO_CALLER
+
+700:    RelatedTicketID.Text = LANG_TICKET_ID
+710:    RelatedTicketCreated.Text = LANG_CREATED
+720:    RelatedTicketSubject.Text = LANG_SUBJECT
+730:    RelatedTicketDueDate.Text = LANG_DUE_DATE
+740:    RelatedTicketTechnicians.Text = LANG_TECHNICIANS
+
+750:    lblRateMap.Top = frameRate.Top
+760:    lblRateMap.Left = frameRate.Left
+
+770:    If objTeamSettings.intAllowOwnProblemCategoryTypeValue Then
+780:        cboProblemCategory.Visible = False
+790:        cboProblemCategoryOwn.Visible = True
+800:        cboProblemType.Visible = False
+810:        cboProblemTypeOwn.Visible = True
+820:    Else
+830:        cboProblemType.Visible = True
+840:        cboProblemTypeOwn.Visible = False
+850:        cboProblemCategory.Visible = True
+860:        cboProblemCategoryOwn.Visible = False
+870:    End If
+
+880:    If objTeamSettings.intAllowOwnProblemStatusValue Then
+890:        cboProblemStatus.Visible = False
+900:        cboProblemStatusOwn.Visible = True
+910:    Else
+920:        cboProblemStatus.Visible = True
+930:        cboProblemStatusOwn.Visible = False
+940:    End If
+
+950:    cmbImportance.Items.Clear()
+
+960:    With cmbImportance.Items
+970:        .Add("Low")
+980:        .Add("Normal")
+990:        .Add("High")
+1000:   End With
+
+1010:   subAddToComboOrList(cboProblemCategory, objTeamSettings.dicProblemCategories.dicList, True)
+1020:   subAddToComboOrList(cboProblemCategoryOwn, objTeamSettings.dicProblemCategories.dicList, True)
+
+1030:   subAddToComboOrList(cboProblemStatus, objTeamSettings.dicProblemStatuses.dicList, True)
+1040:   subAddToComboOrList(cboProblemStatusOwn, objTeamSettings.dicProblemStatuses.dicList, True)
+
+1050:   subAddToComboOrList(cmbServiceLevel, objTeamSettings.SLAs.dicList, True)
+1060:   objTeamSettings.dicCompanies.ToComboBox(cmbCompany, True)
+
+1070:   SetTicketIDLabel(lblTicketID, 0, False)
+1080:   Me.Text = lblTicketID.Text
+
+1090:   If TicketMode <> mSharePoint.eTicketMode.UpdateDocumentSet And blnNewEmptyCase Then
+
+1100:       With objTeamSettings
+
+1110:           If .intAllowOwnProblemStatusValue = 0 Then
+1120:               On Error Resume Next
+1130:               cboProblemCategory.Text = .strDefaultProblemCategory
+1140:           Else
+1150:               On Error Resume Next
+1160:               cboProblemCategoryOwn.Text = .strDefaultProblemCategory
+1170:           End If
+
+1180:           subSetUserDefinedFieldValue(objFields, "Ticket.ProblemCategory", .strDefaultProblemCategory, VariantType.String, False, False)
+
+1190:           Dim objProblemTypesTmp As cSingleList
+
+1200:           If objTeamSettings.dicProblemCategories.dicList.ContainsKey(.strDefaultProblemCategory) Then
+1210:               On Error Resume Next
+1220:               objProblemTypesTmp = objTeamSettings.problemCategoryTypes(.strDefaultProblemCategory)
+
+1230:               Err.Clear()
+
+1240:               If Not (objProblemTypesTmp Is Nothing) Then
+
+1250:                   subAddToComboOrList(cboProblemType, objProblemTypesTmp.dicList, True)
+1260:                   subAddToComboOrList(cboProblemTypeOwn, objProblemTypesTmp.dicList, True)
+
+1270:               End If
+1280:           End If
+
+1290:           objProblemTypesTmp = Nothing
+
+1300:           On Error Resume Next
+1310:           If .intAllowOwnProblemStatusValue = 0 Then
+1320:               cboProblemType.Text = .strDefaultProblemType
+1330:           Else
+1340:               cboProblemTypeOwn.Text = .strDefaultProblemType
+1350:           End If
+
+1360:           subSetUserDefinedFieldValue(objFields, "Ticket.ProblemType", .strDefaultProblemType, VariantType.String, False, False)
+
+1370:           Err.Clear()
+
+1380:           On Error GoTo L0
+
+1390:           If .strDefaultProblemCategory <> "" And .strDefaultProblemType <> "" Then
+
+1400:               If .intAutoAssignTechsProblem Then
+1410:                   Dim strDefaultTechs As String = ""
+1420:                   strDefaultTechs = GetDefaultTechnicianForProblemType(.strDefaultProblemCategory, .strDefaultProblemType)
+
+1430:                   Dim arrAssignedTecnicians As Object
+
+1440:                   arrAssignedTecnicians = Split(strDefaultTechs, "/")
+
+1450:                   Dim objTech As cTechnician
+
+1460:                   For Each strTechnician As String In arrAssignedTecnicians
+1470:                       If strTechnician <> "" Then
+
+1480:                           If Not AssignedTechnicians.dicList.ContainsKey(LCase(strTechnician)) Then
+
+1490:                               If .dicTechnicians.dicList.ContainsKey(LCase(strTechnician)) Then
+
+1500:                                   objTech = .dicTechnicians.dicList(LCase(strTechnician))
+
+1510:                                   lbTechnicians.Items.Add(strTechnician)
+
+1520:                                   AssignedTechnicians.dicList.Add(LCase(objTech.Name), objTech)
+
+1530:                                   subSetUserDefinedFieldValue(objFields, "Ticket.Technicians", AssignedTechnicians.Names(), VariantType.String, False, False)
+1540:                                   subSetUserDefinedFieldValue(objFields, "Ticket.Technicians2", AssignedTechnicians.ToNameEmailList(), VariantType.String, False, False)
+
+1550:                               End If
+
+1560:                           End If
+
+1570:                       End If
+
+1580:                   Next
+
+1590:                   objTech = Nothing
+
+1600:               End If
+1610:           End If
+
+1620:           If .intAllowOwnProblemStatusValue = 0 Then
+1630:               cboProblemStatus.Text = .strDefaultProblemStatus
+1640:           Else
+1650:               cboProblemStatusOwn.Text = .strDefaultProblemStatus
+1660:           End If
+
+1670:           subSetUserDefinedFieldValue(objFields, "Ticket.Status", .strDefaultProblemStatus, VariantType.String, False, False)
+
+1680:           Err.Clear()
+
+1690:           If .intAssignSelf Then
+1700:               cmdSelf_Click(Nothing, Nothing)
+1710:           End If
+
+1720:           If .intDueDateSchedule = 2 Then
+1730:               dtpDueDate.Format = DateTimePickerFormat.Custom
+1740:               dtpDueDate.CustomFormat = " "
+
+1750:               dtpDueTime.Format = DateTimePickerFormat.Custom
+1760:               dtpDueTime.CustomFormat = " "
+
+1770:           Else
+
+1780:               Dim dteDueDate As Date = GetDueDateAsPerPersonalChoice()
+
+1790:               dtpDueDate.Value = dteDueDate
+1800:               dtpDueTime.Value = dteDueDate
+
+1810:               SetDueDate(dteDueDate)
+
+1820:           End If
+
+1830:           If .intResponseDateSchedule = 2 Then
+1840:               dtResponseDate.Format = DateTimePickerFormat.Custom
+1850:               dtResponseDate.CustomFormat = " "
+
+1860:               dtResponseTime.Format = DateTimePickerFormat.Custom
+1870:               dtResponseTime.CustomFormat = " "
+
+1880:           Else
+
+1890:               Dim dteRespondBy As Date = GetResponseDateAsPerPersonalChoice()
+
+1900:               dtResponseDate.Value = dteRespondBy
+1910:               dtResponseTime.Value = dteRespondBy
+
+1920:               SetRespondByDate(dteRespondBy)
+
+1930:           End If
+
+1940:           If .strDefaultSPList <> "" Then
+1950:               On Error Resume Next
+
+1960:               cboLists.Text = .strDefaultSPList
+
+1970:               If Err.Number = 0 Then
+
+1980:                   GridLoaded = True
+
+1990:                   LoadSPListConfig(cboLists.Text)
+2000:               End If
+
+2010:               Err.Clear()
+2020:           End If
+
+2030:           If cboLists.Text = "" And cboLists.Items.Count > 1 Then
+2040:               On Error Resume Next
+2050:               cboLists.Text = cboLists.Items(0)
+2060:               Err.Clear()
+2070:           End If
+
+2080:       End With
+
+        End If
+
+2090:   ShowToolTips()
+
+2100:   Exit Sub
+
+' Reached only through On Error GoTo L0. Erl passes the number of the last labelled line executed,
+' so keep the numeric labels when editing. The Exit Sub above keeps the normal path out of this
+' handler.
+L0:
+2110:   subGlobalErrorHandler(Err, Erl, "adxTicketForm.SetupCaptions", "")
+
+    End Sub
+
+End Class

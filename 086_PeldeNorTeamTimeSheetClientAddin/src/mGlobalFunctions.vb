@@ -1,0 +1,4 @@
+Module mGlobalFunctions
+
+
+End Module

@@ -1,0 +1,55 @@
+Partial Class frmSearch
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents cmbGroupBy As System.Windows.Forms.ComboBox
+    Friend WithEvents lblGroupBy As System.Windows.Forms.Label
+    Friend WithEvents tsColorCompleted As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents FrameImportance As System.Windows.Forms.GroupBox
+    Friend WithEvents lblImportance As System.Windows.Forms.Label
+    Friend WithEvents cmbImportance As System.Windows.Forms.ComboBox
+    Friend WithEvents tabMain As System.Windows.Forms.TabControl
+    Friend WithEvents tbList As System.Windows.Forms.TabPage
+    Friend WithEvents tbHTML As System.Windows.Forms.TabPage
+    Friend WithEvents tlpSummaryReportToolbar As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents cmdChooseFieldsReport As System.Windows.Forms.Button
+    Friend WithEvents cmdPrintReport As System.Windows.Forms.Button
+    Friend WithEvents webBrowser As System.Windows.Forms.WebBrowser
+    Friend WithEvents tbHTMLEditable As System.Windows.Forms.TabPage
+    Friend WithEvents tbGrid As System.Windows.Forms.TabPage
+    Friend WithEvents cmdExportToFileReport As System.Windows.Forms.Button
+    Friend WithEvents cmdExitReport As System.Windows.Forms.Button
+    Friend WithEvents cmsEdit As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents cmdInfo2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmdEdit2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmdPrint2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents sepDelete2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents cmdDelete2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents cmdExport2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AsAdobePDFToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AsXPSDocumentToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AsWord972003DocumentdocToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AsWord20072016DocumentdocxToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AsRichTextrtfToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AsOpenOfficeDocumentodtToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AsWebpagehtmToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AsArchivedWebpagemhtToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmsExportReport As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents ExportToExcel20072013xlsxToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Excel932003xlsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents Word20072013docxToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Word932003docToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents AdobePDFpdfToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MicrosoftXPSxpsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents PlainTexttxtToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RichTextrtfToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents WebPagehtmToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents XMLxmlToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmdRefreshReport As System.Windows.Forms.Button
+    Friend WithEvents Panel1 As System.Windows.Forms.Panel
+    Friend WithEvents optTasks As System.Windows.Forms.RadioButton
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+End Class

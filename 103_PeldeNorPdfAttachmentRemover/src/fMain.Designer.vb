@@ -1,0 +1,593 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class fMain
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(fMain))
+        Me.lvFiles = New System.Windows.Forms.ListView()
+        Me.ilFiles = New System.Windows.Forms.ImageList(Me.components)
+        Me.sbBar = New System.Windows.Forms.StatusStrip()
+        Me.lblFilter = New System.Windows.Forms.ToolStripStatusLabel()
+        Me.lblPSTsOpened = New System.Windows.Forms.ToolStripStatusLabel()
+        Me.lblVersion = New System.Windows.Forms.ToolStripStatusLabel()
+        Me.lblLoadingFolder = New System.Windows.Forms.ToolStripStatusLabel()
+        Me.pbLoadingFolder = New System.Windows.Forms.ToolStripProgressBar()
+        Me.cbCancelLoading = New System.Windows.Forms.ToolStripSplitButton()
+        Me.tb = New System.Windows.Forms.ToolStrip()
+        Me.cmdAddFiles = New System.Windows.Forms.ToolStripButton()
+        Me.ToolStripSeparator1 = New System.Windows.Forms.ToolStripSeparator()
+        Me.cmdAddFolders = New System.Windows.Forms.ToolStripButton()
+        Me.ToolStripSeparator2 = New System.Windows.Forms.ToolStripSeparator()
+        Me.cmdClearList = New System.Windows.Forms.ToolStripButton()
+        Me.ToolStripSeparator8 = New System.Windows.Forms.ToolStripSeparator()
+        Me.cmdDelete = New System.Windows.Forms.ToolStripButton()
+        Me.ToolStripSeparator3 = New System.Windows.Forms.ToolStripSeparator()
+        Me.cmdViewAttachments = New System.Windows.Forms.ToolStripButton()
+        Me.ToolStripSeparator4 = New System.Windows.Forms.ToolStripSeparator()
+        Me.cmdCombineToOnePdf = New System.Windows.Forms.ToolStripButton()
+        Me.ToolStripSeparator7 = New System.Windows.Forms.ToolStripSeparator()
+        Me.cmdHelp = New System.Windows.Forms.ToolStripDropDownButton()
+        Me.HelpManualToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ProductWebsiteToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.FAQsToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ToolStripMenuItem8 = New System.Windows.Forms.ToolStripSeparator()
+        Me.LicenseInformationToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.CheckSupportValidityToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ToolStripMenuItem7 = New System.Windows.Forms.ToolStripSeparator()
+        Me.AboutToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.tlpFolder = New System.Windows.Forms.TableLayoutPanel()
+        Me.tlpFolderTop = New System.Windows.Forms.TableLayoutPanel()
+        Me.lblFolderName = New System.Windows.Forms.CheckBox()
+        Me.SaveFileDialog1 = New System.Windows.Forms.SaveFileDialog()
+        Me.OpenFileDialog1 = New System.Windows.Forms.OpenFileDialog()
+        Me.FBD = New System.Windows.Forms.FolderBrowserDialog()
+        Me.cmsPdf = New System.Windows.Forms.ContextMenuStrip(Me.components)
+        Me.cmdShowAttachments = New System.Windows.Forms.ToolStripMenuItem()
+        Me.tlpMain = New System.Windows.Forms.TableLayoutPanel()
+        Me.panelProcessing = New System.Windows.Forms.Panel()
+        Me.PictureBox1 = New System.Windows.Forms.PictureBox()
+        Me.lblPST = New System.Windows.Forms.Label()
+        Me.lblStatusInner = New System.Windows.Forms.Label()
+        Me.pb = New System.Windows.Forms.ProgressBar()
+        Me.cmdCancel = New System.Windows.Forms.Button()
+        Me.lblStatusParent = New System.Windows.Forms.Label()
+        Me.pb2 = New System.Windows.Forms.ProgressBar()
+        Me.BackgroundWorker1 = New System.ComponentModel.BackgroundWorker()
+        Me.tlpProgress = New System.Windows.Forms.TableLayoutPanel()
+        Me.sbBar.SuspendLayout()
+        Me.tb.SuspendLayout()
+        Me.tlpFolder.SuspendLayout()
+        Me.tlpFolderTop.SuspendLayout()
+        Me.cmsPdf.SuspendLayout()
+        Me.tlpMain.SuspendLayout()
+        Me.panelProcessing.SuspendLayout()
+        CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.tlpProgress.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'lvFiles
+        '
+        Me.lvFiles.AllowColumnReorder = True
+        Me.lvFiles.AllowDrop = True
+        Me.lvFiles.CheckBoxes = True
+        Me.lvFiles.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.lvFiles.Font = New System.Drawing.Font("Microsoft Sans Serif", 9.5!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lvFiles.FullRowSelect = True
+        Me.lvFiles.Location = New System.Drawing.Point(0, 30)
+        Me.lvFiles.Margin = New System.Windows.Forms.Padding(0, 2, 3, 0)
+        Me.lvFiles.Name = "lvFiles"
+        Me.lvFiles.Size = New System.Drawing.Size(986, 467)
+        Me.lvFiles.SmallImageList = Me.ilFiles
+        Me.lvFiles.TabIndex = 1
+        Me.lvFiles.UseCompatibleStateImageBehavior = False
+        Me.lvFiles.View = System.Windows.Forms.View.Details
+        '
+        'ilFiles
+        '
+        Me.ilFiles.ImageStream = CType(resources.GetObject("ilFiles.ImageStream"), System.Windows.Forms.ImageListStreamer)
+        Me.ilFiles.TransparentColor = System.Drawing.Color.Transparent
+        Me.ilFiles.Images.SetKeyName(0, "pdf")
+        Me.ilFiles.Images.SetKeyName(1, "pdfa")
+        Me.ilFiles.Images.SetKeyName(2, "pdfpassword")
+        '
+        'sbBar
+        '
+        Me.sbBar.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.lblFilter, Me.lblPSTsOpened, Me.lblVersion, Me.lblLoadingFolder, Me.pbLoadingFolder, Me.cbCancelLoading})
+        Me.sbBar.Location = New System.Drawing.Point(0, 557)
+        Me.sbBar.Name = "sbBar"
+        Me.sbBar.Size = New System.Drawing.Size(995, 22)
+        Me.sbBar.TabIndex = 2
+        Me.sbBar.Text = "StatusStrip1"
+        '
+        'lblFilter
+        '
+        Me.lblFilter.BorderStyle = System.Windows.Forms.Border3DStyle.Bump
+        Me.lblFilter.Name = "lblFilter"
+        Me.lblFilter.Size = New System.Drawing.Size(0, 17)
+        Me.lblFilter.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'lblPSTsOpened
+        '
+        Me.lblPSTsOpened.AutoSize = False
+        Me.lblPSTsOpened.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
+        Me.lblPSTsOpened.Name = "lblPSTsOpened"
+        Me.lblPSTsOpened.Size = New System.Drawing.Size(200, 17)
+        Me.lblPSTsOpened.Text = "Files in Queue List : None"
+        Me.lblPSTsOpened.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'lblVersion
+        '
+        Me.lblVersion.AutoSize = False
+        Me.lblVersion.Name = "lblVersion"
+        Me.lblVersion.Size = New System.Drawing.Size(150, 17)
+        Me.lblVersion.Text = "FREE VERSION"
+        Me.lblVersion.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        '
+        'lblLoadingFolder
+        '
+        Me.lblLoadingFolder.Name = "lblLoadingFolder"
+        Me.lblLoadingFolder.Size = New System.Drawing.Size(117, 17)
+        Me.lblLoadingFolder.Text = "Please wait... loading"
+        Me.lblLoadingFolder.Visible = False
+        '
+        'pbLoadingFolder
+        '
+        Me.pbLoadingFolder.AutoSize = False
+        Me.pbLoadingFolder.Name = "pbLoadingFolder"
+        Me.pbLoadingFolder.Size = New System.Drawing.Size(250, 16)
+        Me.pbLoadingFolder.Visible = False
+        '
+        'cbCancelLoading
+        '
+        Me.cbCancelLoading.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
+        Me.cbCancelLoading.Image = CType(resources.GetObject("cbCancelLoading.Image"), System.Drawing.Image)
+        Me.cbCancelLoading.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.cbCancelLoading.Name = "cbCancelLoading"
+        Me.cbCancelLoading.Size = New System.Drawing.Size(59, 20)
+        Me.cbCancelLoading.Text = "Cancel"
+        Me.cbCancelLoading.Visible = False
+        '
+        'tb
+        '
+        Me.tb.GripStyle = System.Windows.Forms.ToolStripGripStyle.Hidden
+        Me.tb.ImageScalingSize = New System.Drawing.Size(32, 32)
+        Me.tb.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.cmdAddFiles, Me.ToolStripSeparator1, Me.cmdAddFolders, Me.ToolStripSeparator2, Me.cmdClearList, Me.ToolStripSeparator8, Me.cmdDelete, Me.ToolStripSeparator3, Me.cmdViewAttachments, Me.ToolStripSeparator4, Me.cmdCombineToOnePdf, Me.ToolStripSeparator7, Me.cmdHelp})
+        Me.tb.Location = New System.Drawing.Point(0, 0)
+        Me.tb.Name = "tb"
+        Me.tb.Size = New System.Drawing.Size(995, 54)
+        Me.tb.TabIndex = 0
+        Me.tb.Text = "ToolStrip1"
+        '
+        'cmdAddFiles
+        '
+        Me.cmdAddFiles.Image = CType(resources.GetObject("cmdAddFiles.Image"), System.Drawing.Image)
+        Me.cmdAddFiles.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
+        Me.cmdAddFiles.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.cmdAddFiles.Name = "cmdAddFiles"
+        Me.cmdAddFiles.Size = New System.Drawing.Size(57, 51)
+        Me.cmdAddFiles.Text = "Add files"
+        Me.cmdAddFiles.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.cmdAddFiles.ToolTipText = " Add files or documents to the queue list from your local or network drives"
+        '
+        'ToolStripSeparator1
+        '
+        Me.ToolStripSeparator1.Name = "ToolStripSeparator1"
+        Me.ToolStripSeparator1.Size = New System.Drawing.Size(6, 54)
+        '
+        'cmdAddFolders
+        '
+        Me.cmdAddFolders.Image = CType(resources.GetObject("cmdAddFolders.Image"), System.Drawing.Image)
+        Me.cmdAddFolders.ImageScaling = System.Windows.Forms.ToolStripItemImageScaling.None
+        Me.cmdAddFolders.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.cmdAddFolders.Name = "cmdAddFolders"
+        Me.cmdAddFolders.Size = New System.Drawing.Size(69, 51)
+        Me.cmdAddFolders.Text = "Add Folder"
+        Me.cmdAddFolders.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.cmdAddFolders.ToolTipText = "Add a folder containing files and documents to the queue list below from your loc" & _
+    "al or network drives"
+        '
+        'ToolStripSeparator2
+        '
+        Me.ToolStripSeparator2.Name = "ToolStripSeparator2"
+        Me.ToolStripSeparator2.Size = New System.Drawing.Size(6, 54)
+        '
+        'cmdClearList
+        '
+        Me.cmdClearList.Image = CType(resources.GetObject("cmdClearList.Image"), System.Drawing.Image)
+        Me.cmdClearList.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.cmdClearList.Name = "cmdClearList"
+        Me.cmdClearList.Size = New System.Drawing.Size(59, 51)
+        Me.cmdClearList.Text = "Clear List"
+        Me.cmdClearList.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.cmdClearList.ToolTipText = "Clear all the files from the queue list to start with a new list"
+        '
+        'ToolStripSeparator8
+        '
+        Me.ToolStripSeparator8.Name = "ToolStripSeparator8"
+        Me.ToolStripSeparator8.Size = New System.Drawing.Size(6, 54)
+        '
+        'cmdDelete
+        '
+        Me.cmdDelete.Image = CType(resources.GetObject("cmdDelete.Image"), System.Drawing.Image)
+        Me.cmdDelete.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.cmdDelete.Name = "cmdDelete"
+        Me.cmdDelete.Size = New System.Drawing.Size(54, 51)
+        Me.cmdDelete.Text = "Remove"
+        Me.cmdDelete.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.cmdDelete.ToolTipText = "Remove the selected files from the queue list"
+        '
+        'ToolStripSeparator3
+        '
+        Me.ToolStripSeparator3.Name = "ToolStripSeparator3"
+        Me.ToolStripSeparator3.Size = New System.Drawing.Size(6, 54)
+        '
+        'cmdViewAttachments
+        '
+        Me.cmdViewAttachments.Image = CType(resources.GetObject("cmdViewAttachments.Image"), System.Drawing.Image)
+        Me.cmdViewAttachments.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.cmdViewAttachments.Name = "cmdViewAttachments"
+        Me.cmdViewAttachments.Size = New System.Drawing.Size(116, 51)
+        Me.cmdViewAttachments.Text = "View Attachments..."
+        Me.cmdViewAttachments.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        '
+        'ToolStripSeparator4
+        '
+        Me.ToolStripSeparator4.Name = "ToolStripSeparator4"
+        Me.ToolStripSeparator4.Size = New System.Drawing.Size(6, 54)
+        '
+        'cmdCombineToOnePdf
+        '
+        Me.cmdCombineToOnePdf.Image = CType(resources.GetObject("cmdCombineToOnePdf.Image"), System.Drawing.Image)
+        Me.cmdCombineToOnePdf.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.cmdCombineToOnePdf.Name = "cmdCombineToOnePdf"
+        Me.cmdCombineToOnePdf.Size = New System.Drawing.Size(134, 51)
+        Me.cmdCombineToOnePdf.Text = "Remove Attachments..."
+        Me.cmdCombineToOnePdf.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        Me.cmdCombineToOnePdf.ToolTipText = "Combine the checked Files to One PDF file"
+        '
+        'ToolStripSeparator7
+        '
+        Me.ToolStripSeparator7.Name = "ToolStripSeparator7"
+        Me.ToolStripSeparator7.Size = New System.Drawing.Size(6, 54)
+        '
+        'cmdHelp
+        '
+        Me.cmdHelp.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.HelpManualToolStripMenuItem, Me.ProductWebsiteToolStripMenuItem, Me.FAQsToolStripMenuItem, Me.ToolStripMenuItem8, Me.LicenseInformationToolStripMenuItem, Me.CheckSupportValidityToolStripMenuItem, Me.ToolStripMenuItem7, Me.AboutToolStripMenuItem})
+        Me.cmdHelp.Image = CType(resources.GetObject("cmdHelp.Image"), System.Drawing.Image)
+        Me.cmdHelp.ImageTransparentColor = System.Drawing.Color.Magenta
+        Me.cmdHelp.Name = "cmdHelp"
+        Me.cmdHelp.Size = New System.Drawing.Size(45, 51)
+        Me.cmdHelp.Text = "Help"
+        Me.cmdHelp.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageAboveText
+        '
+        'HelpManualToolStripMenuItem
+        '
+        Me.HelpManualToolStripMenuItem.Name = "HelpManualToolStripMenuItem"
+        Me.HelpManualToolStripMenuItem.Size = New System.Drawing.Size(193, 22)
+        Me.HelpManualToolStripMenuItem.Text = "Help Manual"
+        '
+        'ProductWebsiteToolStripMenuItem
+        '
+        Me.ProductWebsiteToolStripMenuItem.Name = "ProductWebsiteToolStripMenuItem"
+        Me.ProductWebsiteToolStripMenuItem.Size = New System.Drawing.Size(193, 22)
+        Me.ProductWebsiteToolStripMenuItem.Text = "Product Website"
+        '
+        'FAQsToolStripMenuItem
+        '
+        Me.FAQsToolStripMenuItem.Name = "FAQsToolStripMenuItem"
+        Me.FAQsToolStripMenuItem.Size = New System.Drawing.Size(193, 22)
+        Me.FAQsToolStripMenuItem.Text = "FAQs"
+        '
+        'ToolStripMenuItem8
+        '
+        Me.ToolStripMenuItem8.Name = "ToolStripMenuItem8"
+        Me.ToolStripMenuItem8.Size = New System.Drawing.Size(190, 6)
+        '
+        'LicenseInformationToolStripMenuItem
+        '
+        Me.LicenseInformationToolStripMenuItem.Name = "LicenseInformationToolStripMenuItem"
+        Me.LicenseInformationToolStripMenuItem.Size = New System.Drawing.Size(193, 22)
+        Me.LicenseInformationToolStripMenuItem.Text = "License Information"
+        '
+        'CheckSupportValidityToolStripMenuItem
+        '
+        Me.CheckSupportValidityToolStripMenuItem.Name = "CheckSupportValidityToolStripMenuItem"
+        Me.CheckSupportValidityToolStripMenuItem.Size = New System.Drawing.Size(193, 22)
+        Me.CheckSupportValidityToolStripMenuItem.Text = "Check Support validity"
+        '
+        'ToolStripMenuItem7
+        '
+        Me.ToolStripMenuItem7.Name = "ToolStripMenuItem7"
+        Me.ToolStripMenuItem7.Size = New System.Drawing.Size(190, 6)
+        '
+        'AboutToolStripMenuItem
+        '
+        Me.AboutToolStripMenuItem.Name = "AboutToolStripMenuItem"
+        Me.AboutToolStripMenuItem.Size = New System.Drawing.Size(193, 22)
+        Me.AboutToolStripMenuItem.Text = "About"
+        '
+        'tlpFolder
+        '
+        Me.tlpFolder.ColumnCount = 1
+        Me.tlpFolder.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
+        Me.tlpFolder.Controls.Add(Me.lvFiles, 0, 1)
+        Me.tlpFolder.Controls.Add(Me.tlpFolderTop, 0, 0)
+        Me.tlpFolder.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.tlpFolder.Location = New System.Drawing.Point(3, 57)
+        Me.tlpFolder.Name = "tlpFolder"
+        Me.tlpFolder.RowCount = 2
+        Me.tlpFolder.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Absolute, 28.0!))
+        Me.tlpFolder.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
+        Me.tlpFolder.Size = New System.Drawing.Size(989, 497)
+        Me.tlpFolder.TabIndex = 1
+        '
+        'tlpFolderTop
+        '
+        Me.tlpFolderTop.ColumnCount = 2
+        Me.tlpFolderTop.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
+        Me.tlpFolderTop.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 150.0!))
+        Me.tlpFolderTop.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 20.0!))
+        Me.tlpFolderTop.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Absolute, 20.0!))
+        Me.tlpFolderTop.Controls.Add(Me.lblFolderName, 0, 0)
+        Me.tlpFolderTop.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.tlpFolderTop.Location = New System.Drawing.Point(0, 1)
+        Me.tlpFolderTop.Margin = New System.Windows.Forms.Padding(0, 1, 0, 0)
+        Me.tlpFolderTop.Name = "tlpFolderTop"
+        Me.tlpFolderTop.RowCount = 1
+        Me.tlpFolderTop.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
+        Me.tlpFolderTop.Size = New System.Drawing.Size(989, 27)
+        Me.tlpFolderTop.TabIndex = 0
+        '
+        'lblFolderName
+        '
+        Me.lblFolderName.AutoSize = True
+        Me.lblFolderName.Checked = True
+        Me.lblFolderName.CheckState = System.Windows.Forms.CheckState.Checked
+        Me.lblFolderName.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.lblFolderName.Font = New System.Drawing.Font("Microsoft Sans Serif", 10.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblFolderName.Location = New System.Drawing.Point(3, 3)
+        Me.lblFolderName.Name = "lblFolderName"
+        Me.lblFolderName.Size = New System.Drawing.Size(833, 21)
+        Me.lblFolderName.TabIndex = 0
+        Me.lblFolderName.Text = "List of PDF files"
+        Me.lblFolderName.UseVisualStyleBackColor = True
+        '
+        'OpenFileDialog1
+        '
+        Me.OpenFileDialog1.FileName = "OpenFileDialog1"
+        Me.OpenFileDialog1.Multiselect = True
+        '
+        'cmsPdf
+        '
+        Me.cmsPdf.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.cmdShowAttachments})
+        Me.cmsPdf.Name = "cmsPDf"
+        Me.cmsPdf.Size = New System.Drawing.Size(175, 26)
+        '
+        'cmdShowAttachments
+        '
+        Me.cmdShowAttachments.Name = "cmdShowAttachments"
+        Me.cmdShowAttachments.Size = New System.Drawing.Size(174, 22)
+        Me.cmdShowAttachments.Text = "Show Attachments"
+        '
+        'tlpMain
+        '
+        Me.tlpMain.ColumnCount = 1
+        Me.tlpMain.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
+        Me.tlpMain.Controls.Add(Me.tb, 0, 0)
+        Me.tlpMain.Controls.Add(Me.tlpFolder, 0, 1)
+        Me.tlpMain.Controls.Add(Me.sbBar, 0, 2)
+        Me.tlpMain.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.tlpMain.Location = New System.Drawing.Point(0, 0)
+        Me.tlpMain.Name = "tlpMain"
+        Me.tlpMain.RowCount = 3
+        Me.tlpMain.RowStyles.Add(New System.Windows.Forms.RowStyle())
+        Me.tlpMain.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 100.0!))
+        Me.tlpMain.RowStyles.Add(New System.Windows.Forms.RowStyle())
+        Me.tlpMain.Size = New System.Drawing.Size(995, 579)
+        Me.tlpMain.TabIndex = 0
+        '
+        'panelProcessing
+        '
+        Me.panelProcessing.BackgroundImage = CType(resources.GetObject("panelProcessing.BackgroundImage"), System.Drawing.Image)
+        Me.panelProcessing.BackgroundImageLayout = System.Windows.Forms.ImageLayout.None
+        Me.panelProcessing.Controls.Add(Me.PictureBox1)
+        Me.panelProcessing.Controls.Add(Me.lblPST)
+        Me.panelProcessing.Controls.Add(Me.lblStatusInner)
+        Me.panelProcessing.Controls.Add(Me.pb)
+        Me.panelProcessing.Controls.Add(Me.cmdCancel)
+        Me.panelProcessing.Controls.Add(Me.lblStatusParent)
+        Me.panelProcessing.Controls.Add(Me.pb2)
+        Me.panelProcessing.Location = New System.Drawing.Point(122, 92)
+        Me.panelProcessing.Name = "panelProcessing"
+        Me.panelProcessing.Size = New System.Drawing.Size(604, 295)
+        Me.panelProcessing.TabIndex = 0
+        '
+        'PictureBox1
+        '
+        Me.PictureBox1.BackColor = System.Drawing.Color.DarkGray
+        Me.PictureBox1.Location = New System.Drawing.Point(1, 224)
+        Me.PictureBox1.Name = "PictureBox1"
+        Me.PictureBox1.Size = New System.Drawing.Size(588, 1)
+        Me.PictureBox1.TabIndex = 72
+        Me.PictureBox1.TabStop = False
+        '
+        'lblPST
+        '
+        Me.lblPST.BackColor = System.Drawing.Color.Transparent
+        Me.lblPST.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.lblPST.ForeColor = System.Drawing.Color.Black
+        Me.lblPST.Location = New System.Drawing.Point(64, 0)
+        Me.lblPST.Name = "lblPST"
+        Me.lblPST.Size = New System.Drawing.Size(515, 59)
+        Me.lblPST.TabIndex = 0
+        Me.lblPST.Text = "Processing chosen PDF files..."
+        Me.lblPST.TextAlign = System.Drawing.ContentAlignment.MiddleLeft
+        '
+        'lblStatusInner
+        '
+        Me.lblStatusInner.ForeColor = System.Drawing.Color.Black
+        Me.lblStatusInner.Location = New System.Drawing.Point(11, 174)
+        Me.lblStatusInner.Name = "lblStatusInner"
+        Me.lblStatusInner.Size = New System.Drawing.Size(571, 31)
+        Me.lblStatusInner.TabIndex = 4
+        '
+        'pb
+        '
+        Me.pb.Location = New System.Drawing.Point(11, 146)
+        Me.pb.Margin = New System.Windows.Forms.Padding(3, 0, 3, 0)
+        Me.pb.Name = "pb"
+        Me.pb.Size = New System.Drawing.Size(571, 8)
+        Me.pb.TabIndex = 2
+        Me.pb.Value = 50
+        '
+        'cmdCancel
+        '
+        Me.cmdCancel.Image = CType(resources.GetObject("cmdCancel.Image"), System.Drawing.Image)
+        Me.cmdCancel.Location = New System.Drawing.Point(455, 238)
+        Me.cmdCancel.Name = "cmdCancel"
+        Me.cmdCancel.Size = New System.Drawing.Size(124, 34)
+        Me.cmdCancel.TabIndex = 5
+        Me.cmdCancel.Text = "Cancel"
+        Me.cmdCancel.TextAlign = System.Drawing.ContentAlignment.MiddleRight
+        Me.cmdCancel.TextImageRelation = System.Windows.Forms.TextImageRelation.ImageBeforeText
+        Me.cmdCancel.UseVisualStyleBackColor = True
+        '
+        'lblStatusParent
+        '
+        Me.lblStatusParent.BackColor = System.Drawing.Color.Transparent
+        Me.lblStatusParent.ForeColor = System.Drawing.Color.Black
+        Me.lblStatusParent.Location = New System.Drawing.Point(11, 105)
+        Me.lblStatusParent.Name = "lblStatusParent"
+        Me.lblStatusParent.Size = New System.Drawing.Size(571, 37)
+        Me.lblStatusParent.TabIndex = 1
+        Me.lblStatusParent.TextAlign = System.Drawing.ContentAlignment.BottomLeft
+        '
+        'pb2
+        '
+        Me.pb2.Location = New System.Drawing.Point(11, 160)
+        Me.pb2.Margin = New System.Windows.Forms.Padding(3, 0, 3, 0)
+        Me.pb2.Name = "pb2"
+        Me.pb2.Size = New System.Drawing.Size(571, 4)
+        Me.pb2.TabIndex = 3
+        '
+        'BackgroundWorker1
+        '
+        Me.BackgroundWorker1.WorkerReportsProgress = True
+        Me.BackgroundWorker1.WorkerSupportsCancellation = True
+        '
+        'tlpProgress
+        '
+        Me.tlpProgress.ColumnCount = 3
+        Me.tlpProgress.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 50.0!))
+        Me.tlpProgress.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle())
+        Me.tlpProgress.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 50.0!))
+        Me.tlpProgress.Controls.Add(Me.panelProcessing, 1, 1)
+        Me.tlpProgress.Location = New System.Drawing.Point(552, 62)
+        Me.tlpProgress.Name = "tlpProgress"
+        Me.tlpProgress.RowCount = 3
+        Me.tlpProgress.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 50.0!))
+        Me.tlpProgress.RowStyles.Add(New System.Windows.Forms.RowStyle())
+        Me.tlpProgress.RowStyles.Add(New System.Windows.Forms.RowStyle(System.Windows.Forms.SizeType.Percent, 50.0!))
+        Me.tlpProgress.Size = New System.Drawing.Size(848, 479)
+        Me.tlpProgress.TabIndex = 1
+        Me.tlpProgress.Visible = False
+        '
+        'fMain
+        '
+        Me.AllowDrop = True
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(995, 579)
+        Me.Controls.Add(Me.tlpMain)
+        Me.Controls.Add(Me.tlpProgress)
+        Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
+        Me.Name = "fMain"
+        Me.Text = "PeldeNor PDF Attachment Remover"
+        Me.sbBar.ResumeLayout(False)
+        Me.sbBar.PerformLayout()
+        Me.tb.ResumeLayout(False)
+        Me.tb.PerformLayout()
+        Me.tlpFolder.ResumeLayout(False)
+        Me.tlpFolderTop.ResumeLayout(False)
+        Me.tlpFolderTop.PerformLayout()
+        Me.cmsPdf.ResumeLayout(False)
+        Me.tlpMain.ResumeLayout(False)
+        Me.tlpMain.PerformLayout()
+        Me.panelProcessing.ResumeLayout(False)
+        CType(Me.PictureBox1, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.tlpProgress.ResumeLayout(False)
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents lvFiles As System.Windows.Forms.ListView
+    Friend WithEvents sbBar As System.Windows.Forms.StatusStrip
+    Friend WithEvents tb As System.Windows.Forms.ToolStrip
+    Friend WithEvents cmdAddFiles As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents SaveFileDialog1 As System.Windows.Forms.SaveFileDialog
+    Friend WithEvents OpenFileDialog1 As System.Windows.Forms.OpenFileDialog
+    Friend WithEvents tlpFolder As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents tlpFolderTop As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents lblFolderName As System.Windows.Forms.CheckBox
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents cmdHelp As System.Windows.Forms.ToolStripDropDownButton
+    Friend WithEvents HelpManualToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ProductWebsiteToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FAQsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents LicenseInformationToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CheckSupportValidityToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem7 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents AboutToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents cmdAddFolders As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents lblPSTsOpened As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblLoadingFolder As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents pbLoadingFolder As System.Windows.Forms.ToolStripProgressBar
+    Friend WithEvents cbCancelLoading As System.Windows.Forms.ToolStripSplitButton
+    Friend WithEvents lblVersion As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents lblFilter As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents FBD As System.Windows.Forms.FolderBrowserDialog
+    Friend WithEvents ilFiles As System.Windows.Forms.ImageList
+    Friend WithEvents cmdDelete As System.Windows.Forms.ToolStripButton
+    Friend WithEvents cmdCombineToOnePdf As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator7 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents cmdClearList As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents cmsPdf As System.Windows.Forms.ContextMenuStrip
+    Friend WithEvents cmdShowAttachments As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tlpMain As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents panelProcessing As System.Windows.Forms.Panel
+    Friend WithEvents BackgroundWorker1 As System.ComponentModel.BackgroundWorker
+    Friend WithEvents PictureBox1 As System.Windows.Forms.PictureBox
+    Friend WithEvents lblPST As System.Windows.Forms.Label
+    Friend WithEvents lblStatusInner As System.Windows.Forms.Label
+    Friend WithEvents pb As System.Windows.Forms.ProgressBar
+    Friend WithEvents cmdCancel As System.Windows.Forms.Button
+    Friend WithEvents lblStatusParent As System.Windows.Forms.Label
+    Friend WithEvents pb2 As System.Windows.Forms.ProgressBar
+    Friend WithEvents tlpProgress As System.Windows.Forms.TableLayoutPanel
+    Friend WithEvents cmdViewAttachments As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+
+End Class
