@@ -9,8 +9,8 @@ if [ "$part" = host ]; then
   addin=$1; shift
   proj=$(ls "$addin"_*/src/*.vbproj | head -1)
   dotnet build "$proj" -nologo -v q -clp:ErrorsOnly >&2
-  dll=$(ls "$(dirname "$proj")"/bin/Debug/*.dll | grep -v -E 'Microsoft|System' | head -1)
-  set -- "$dll" "$@"; part=host; proj=stubs/OutlookHost/OutlookHost.csproj
+  asm=$(sed -n 's:.*<AssemblyName>\(.*\)</AssemblyName>.*:\1:p' "$proj")
+  set -- "$(dirname "$proj")/bin/Debug/$asm.dll" "$@"; proj=stubs/OutlookHost/OutlookHost.vbproj
 else
   proj=$(ls "$part"_*/src/*.*proj | head -1)
 fi

@@ -3,7 +3,7 @@ Imports Microsoft.SharePoint.Client.Utilities
 Imports PeldeNor.SharePoint
 Imports System.ComponentModel
 
-Public Class cSharePointConnection
+Partial Public Class cSharePointConnection
 
     ''' <summary>
     ''' Every public method signs in with this path first, so it must be set before any call

@@ -209,6 +209,9 @@ L0:
 110:    objSettingsDataSharePoint = New cSharePointConnection
 120:  End If
 130: End If
+133: objSettingsDataSharePoint.ServerPath = objMySettings.SharePointSettingsSiteURL
+135: objSettingsDataSharePoint.ListName = SETTINGS_LIST_NAME
+137: objSettingsDataSharePoint.ListGUID = objMySettings.SettingsListGUID
 
 
 140: objSharePointListItem = objSettingsDataSharePoint.GetSettingsFromSP(blnCreateIfMissing, dtSettingsListCreatedDate)

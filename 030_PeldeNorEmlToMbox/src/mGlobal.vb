@@ -5,6 +5,7 @@ Public Module mGlobal
     ''' Forms part of the registry path for settings, so changing it loses settings that were saved
     ''' earlier.
     ''' </summary>
+    Public Const COMPANY_NAME As String = "PeldeNor"
     Public Const APP_CODE As String = "ETMBOXC"
     Public Const TOOLBARNAME As String = "EML to MBOX Converter"
 

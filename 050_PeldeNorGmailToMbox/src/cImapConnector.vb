@@ -14,10 +14,14 @@ Imports System.IO
 ''' sign-in attempt. ImapFolder is the folder that every reconnect re-selects.
 ''' </summary>
 Public Class cImapConnector
-    Private Const ImapServer As String = "imap.gmail.com"
+    ''' <summary>
+    ''' Server and port come from the account settings (registry section "Account": ImapServer,
+    ''' ImapPort); Gmail's are the defaults.
+    ''' </summary>
+    Private ImapServer As String = ReadSettingFromRegistry("Account", "ImapServer", "imap.gmail.com")
     Public UserName As String
     Public ImapFolder As String
-    Private Const PortNumber As Integer = 993
+    Private PortNumber As Integer = CInt(ReadSettingFromRegistry("Account", "ImapPort", "993"))
     Private AccessToken As String = ""
     Private imap As ImapClient
     Public TotalEmails As Integer
@@ -32,7 +36,7 @@ Public Class cImapConnector
 10:     On Error GoTo Err_Handler
 
 30:     UserName = pUserName
-70:     imap = New ImapClient(ImapServer, 993)
+70:     imap = New ImapClient(ImapServer, PortNumber)
 80:     Connected = ConnectToGMailUsingOAuth()
 
 
@@ -50,7 +54,7 @@ Err_Handler:
 
 30:     UserName = pUserName
 40:     Password = pPassword
-70:     imap = New ImapClient(ImapServer, 993)
+70:     imap = New ImapClient(ImapServer, PortNumber)
 80:     Connected = ConnectToGMailUsingAppPassword()
 
 90:     Exit Sub

@@ -466,7 +466,7 @@ HandleError:
     ''' Bit 8 of KeyState is the Ctrl key. Ctrl turns a dragged item selection into Copy, otherwise
     ''' it is a Move. Dropped files are always a Copy.
     ''' </summary>
-    Private Sub ListView1_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs)
+    Private Sub ListView1_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles lvEmails.DragEnter
 10:     On Error GoTo HandleError
 
 20:     If e.Data.GetDataPresent(DataFormats.FileDrop) Then

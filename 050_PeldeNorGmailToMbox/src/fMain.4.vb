@@ -233,14 +233,5 @@ Err_Handler:
 
 #End Region
 
-    ''' <summary>
-    ''' Page navigation steps. The values are fixed from 0 to 3.
-    ''' </summary>
-    Private Enum eNavigate
-        FirstPage = 0
-        PreviousPage = 1
-        NextPage = 2
-        LastPage = 3
-    End Enum
 
 End Class

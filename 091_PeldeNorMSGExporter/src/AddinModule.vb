@@ -515,7 +515,7 @@ L0:
 20:     fSilent.TopMost = True
 30:     fSilent.Show()
 
-40:     If (IsEnterpriseSetup()) Then
+40:     If (IsEnterpriseSetup) Then
 50:         fSilent.timerStartup.Interval = 200
 60:         fSilent.Hide()
 70:     End If
@@ -601,7 +601,7 @@ L0:
 200:    cmdPurchaseNowRibbon.Visible = blnEval And Not blnRegistered
 
 
-540:    If IsEnterpriseLicense() And IsEnterpriseSetup() Then
+540:    If IsEnterpriseLicense And IsEnterpriseSetup Then
 550:        cmdRegisterRibbon.Visible = False
 590:    Else
 600:        If blnEval = False Then

@@ -127,7 +127,7 @@ L0:
 20:     On Error GoTo L0
 
 30:     Dim dtValue As Date = dtOld.Value
-40:     OldDaysDate = Year(dtValue) & "-" & GetLeadingZeroFormat(Month(dtValue)) & "-" & GetLeadingZeroFormat(Day(dtValue)) & " 00:00"
+40:     OldDaysDate = Year(dtValue) & "-" & GetLeadingZeroFormat(Month(dtValue)) & "-" & GetLeadingZeroFormat(DateAndTime.Day(dtValue)) & " 00:00"
 
 50:     Exit Function
 L0:

@@ -107,4 +107,16 @@ ErrHandler:
 100:    End If
 110:    Err.Clear()
     End Sub
+
+    Private Sub LinkLabelWwwpeldenorcom_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabelWwwpeldenorcom.LinkClicked
+        ShowHomePage()
+    End Sub
+
+    ''' <summary>
+    ''' Enabled at start-up when the automatic check for a new version is on: checks once, silently.
+    ''' </summary>
+    Private Sub timerUpdateCheck_Tick(sender As Object, e As EventArgs) Handles timerUpdateCheck.Tick
+        Me.timerUpdateCheck.Enabled = False
+        subCheckUpgrade(True)
+    End Sub
 End Class

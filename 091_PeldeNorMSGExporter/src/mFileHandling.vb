@@ -500,7 +500,7 @@ Err_:
 10:     On Error GoTo Err_
         Dim AddinPath As String
 20:     AddinPath = System.Reflection.Assembly.GetExecutingAssembly.CodeBase
-30:     AddinPath = Replace(AddinPath, "file:///", "")
+30:     AddinPath = New System.Uri(AddinPath).LocalPath
 40:     AddinPath = Replace(AddinPath, "/", "\")
 50:     AddinPath = fncGetFolderPath(AddinPath)
 
