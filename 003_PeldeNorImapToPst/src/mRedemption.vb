@@ -518,7 +518,7 @@ L1:
 550:    strMonth = Month(dtDate)
 560:    If Len(strMonth) = 1 Then strMonth = "0" & strMonth
 
-570:    strDay = Day(dtDate)
+570:    strDay = DateAndTime.Day(dtDate)
 580:    If Len(strDay) = 1 Then strDay = "0" & strDay
 
 590:    GetRedemptionFriendlyDate = Year(dtDate) & "-" & strMonth & "-" & strDay & " " & strTime

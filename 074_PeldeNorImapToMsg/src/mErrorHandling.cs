@@ -4,7 +4,7 @@ using Microsoft.VisualBasic.CompilerServices;
 namespace PeldeNor.ImapToMsg
 {
     [StandardModule]
-    public sealed class mErrorHandling
+    public sealed partial class mErrorHandling
     {
         
         

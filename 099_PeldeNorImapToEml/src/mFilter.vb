@@ -1,7 +1,6 @@
 Public Module mFilter
     Public strSQL As String = ""
     Public blnFilteredApplied As Boolean = False
-    Public messageUids As Collections.Generic.IList(Of String) = Nothing
 
     ''' <summary>
     ''' February follows the current year, not any given one: 29 days when Year(Now) divides by 4,

@@ -13,15 +13,9 @@ Public Module mGlobal
         eBatchPstToPDF = 3
     End Enum
     Public WorkMode As eBatchMode
-    ''' <summary>
-    ''' Stays 0 until assigned, which puts "0.0" into the Office registry paths built in mFunctions.
-    ''' </summary>
-    Public intOutlookVersion As Integer
-    Public objGlobalSettings As cSettings
 
     Public Const EXPORT_WORD_PDF = "Internet Mail Format (*.eml)"
     Public Const HELPCHM As String = "ImapToEmlManual.pdf"
-    Public Const APP_CODE As String = "ITEC"
     Public Const TOOLBARNAME As String = "IMAP to EML Converter"
     Public Const APP_TITLE As String = "PeldeNor IMAP to EML Converter"
     Public Const LANG_FREE_EDITION As String = "TRIAL EDITION"
@@ -32,7 +26,6 @@ Public Module mGlobal
     Public Const PACKET_BATCH_SIZE As Integer = 100
     Public objUISettings As cUISettings = New cUISettings
 
-    Public strJustAddedImapAccount As String = ""
 
     Public strOutputEmailPdfFile As String = ""
     Public blnDebugMode As Boolean = False
@@ -40,8 +33,6 @@ Public Module mGlobal
 
     Public CONST_FILTER_APPLIED As String = "FILTER APPLIED"
     Public CONST_NO_FILTER As String = "NO FILTER"
-    Public intTotalPages As Integer = 0
-    Public intCurrentPage As Integer = 1
     Public Const intTrialLimit As Integer = 50
 
     ''' <summary>

@@ -32,10 +32,6 @@ Public Module mMain
         Dim UidOrFilePath As String
     End Structure
     Public colMailboxes As New Dictionary(Of String, String)
-    ''' <summary>
-    ''' Keyed by mailbox name, the same keys used as the outer keys of colFoldersCollection.
-    ''' </summary>
-    Public objImapConnectors As New Dictionary(Of String, cImapConnector)
     Public frmOutlookAlert As fProgress = Nothing
     Public frmMain As fMain = Nothing
     Public frmbatch As frmBatchConvert = Nothing
@@ -50,19 +46,6 @@ Public Module mMain
     Public selectedOverwritePageSetup As Integer = 0
     Public selectedPaperSize As Integer = 0
     Public selectedPaperOrientation As Integer = 0
-    Public Structure structFilterData
-        Public fKeyword As String
-        Public fFrom As String
-        Public fTo As String
-        Public fIn As Integer
-        Public fTimeValue As String
-        Public dteStartDate As Date
-        Public dteEndDate As Date
-    End Structure
-    ''' <summary>
-    ''' Written by GetTimePeriod. The date fields remain Date.MinValue until a period is chosen.
-    ''' </summary>
-    Public enFilterData As New structFilterData
     Public Structure sIMAPLogin
         Public Server As String
         Public UserName As String
