@@ -300,7 +300,7 @@ L0:
         On Error GoTo L0
 
         Select Case UCase(strRescID)
-            Case "TEAMKBSETTINGS.MDB"
+            Case "TEAMKBSETTINGS.MDB", "PELVIVANSETTINGS.MDB"
                 System.IO.File.WriteAllBytes(strPath, My.Resources.TKBFiles.PelviVanSettings)
             Case Else
         End Select

@@ -99,6 +99,19 @@ Public Module mVariables
         SupportSubscription
         ReplyWithKB
         EnsureIDs
+        ' the client's command codes (041) and the add-in's names for them (013)
+        aCreateKBByDrop = NewKBFromEmail
+        aSettingsKnowledgeBase = SyncSettings
+        aSettingsConfiguration = DatabaseSettings
+        aShowTemplates = ReplyTemplates
+        aSettingsLicense = RegisterLicense
+        aSettingsSupport = SupportSubscription
+        aEnsureIDs = EnsureIDs
+        TeamSettings = SyncSettings
+        DataSource = DatabaseSettings
+        Settings = DatabaseSettings
+        TEMPLATES_MANAGER = ReplyTemplates
+        ViewOpen
     End Enum
     Public Enum enDefaultFolderMode
         MailFolder '  = 0
@@ -148,6 +161,23 @@ Public Module mVariables
         CheckUpdate
         ConfiguredFolders
         CounterSettings
+        ' the admin program's section numbers (044) and the add-in's names for them (013)
+        eAS_Lists = ProblemsList
+        eAS_Fields = CustomFields
+        eAS_CommandLine = DatabaseSettings
+        eAS_Templates = EmailTemplates
+        eAS_Settings = GeneralSettings
+        eAS_CommonLists = ConfiguredFolders
+        eAS_PredefinedFields = 13
+        ConfigureDB = DatabaseSettings
+        Settings = DatabaseSettings
+        KB_Settings_Data_Source = DatabaseSettings
+        KB_Folders_Configuration = ConfiguredFolders
+        Problems_List = ProblemsList
+        nCustomFieldSetup = CustomFields
+        TemplatesManager = EmailTemplates
+        DIYSettings_Configuration = GeneralSettings
+        eSections = GeneralSettings
     End Enum
     ''' <summary>
     ''' LoadBehavior is read from HKLM, then HKCU, then the Wow6432Node path in HKLM and HKCU, and

@@ -122,6 +122,7 @@ L0:
 620:            End If
 630:        Else ' If admin mode
 640:            objLocalTeamSettings = New cTeamSettings
+            objLocalTeamSettings.ReadSettingsFromRegistry() ' start from the cached settings, which the read below writes back
 650:            objLocalTeamSettings.ReadSettingsFromDB(True)
 660:            lblInfo.Text = "PelviVan requires a database to store KB settings, drop down lists, templates and other data. The same database is used by other PelviVan Client add-ins. So make sure that database is accessible to all members"
 670:            lblNote.Text = "For instance, if you choose an Access database, make sure you specify a shared network folder (UNC path) where the MDB file is to be placed. It is also important that all members have write permission over this shared folder."
