@@ -1270,7 +1270,7 @@ L0:
         'Delete Msg temp File
         If My.Computer.FileSystem.FileExists(TmpMsgFile) = True Then
             On Error Resume Next
-            My.Computer.FileSystem.DeleteFile(TmpMsgFile, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
+            DeleteFileIOWithoutConfirmation(TmpMsgFile)
             Err.Clear()
         End If
 
@@ -1302,7 +1302,7 @@ L0:
 
             'Delete Temp Msg File
             If My.Computer.FileSystem.FileExists(TmpMsgFile) = True Then
-                My.Computer.FileSystem.DeleteFile(TmpMsgFile, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
+                DeleteFileIOWithoutConfirmation(TmpMsgFile)
             End If
         End If
 

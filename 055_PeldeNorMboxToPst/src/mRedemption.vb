@@ -379,6 +379,8 @@ L0:
 220:            If intPercentage > intTotalMsgCount Then
 
                     ' Stops at the trial cap set above; without the cap, this never fires.
+                    ' The count returned is the number imported, the cap itself.
+                    intPercentage = intTotalMsgCount
                     Exit For
 
                 End If
@@ -1007,7 +1009,7 @@ L0:
 560:    If Len(strMonth) = 1 Then
             strMonth = "0" & strMonth
         End If
-570:    strDay = Day(dtDate)
+570:    strDay = DateAndTime.Day(dtDate)
 580:    If Len(strDay) = 1 Then
             strDay = "0" & strDay
         End If

@@ -33,12 +33,15 @@ Namespace GemBox.Pdf
             _doc = doc
             Me.Dict = dict
         End Sub
-        Public ReadOnly Property Name As String
+        Public Property Name As String
             Get
                 Dim n As String = Dict.Elements.GetString("/UF")
                 If String.IsNullOrEmpty(n) Then n = Dict.Elements.GetString("/F")
                 Return n
             End Get
+            Set(value As String)
+                Dict.Elements.SetString("/UF", If(value, "")) : Dict.Elements.SetString("/F", If(value, "")) : _doc.Touch()
+            End Set
         End Property
         Public Property Description As String
             Get

@@ -89,7 +89,7 @@ Namespace GemBox.Pdf
         UseAttachments = 5
     End Enum
 
-    Public Class PdfDocument
+    Partial Public Class PdfDocument
         Implements IDisposable
 
         Friend Doc As PS.PdfDocument
@@ -162,7 +162,7 @@ Namespace GemBox.Pdf
 
         Public Shared Function Load(ByVal path As String, ByVal options As PdfLoadOptions) As PdfDocument
             Using fs As New FileStream(path, FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
-                Return Load(fs, options)
+                Dim doc As PdfDocument = Load(fs, options) : doc.LoadedPath = path : Return doc
             End Using
         End Function
 

@@ -1,0 +1,14 @@
+''' <summary>
+''' All pages share one site root. Each Sub opens its address through ExecuteShell.
+''' </summary>
+Public Module mUrl
+
+    Public Sub PurchaseUrl()
+        ExecuteShell("https://www.software-vendor.example/mbox-to-pst-converter/purchase/")
+    End Sub
+
+    Public Sub ProductUrl()
+        ExecuteShell("https://www.software-vendor.example/mbox-to-pst-converter/")
+    End Sub
+
+End Module
