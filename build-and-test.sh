@@ -6,7 +6,7 @@ cd "$(dirname "$0")"
 export MONO_IOMAP=all
 dotnet build PeldeNor.sln -nologo -v q -clp:ErrorsOnly || { echo "0 passed, 1 failed"; exit 1; }
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe 2>/dev/null | head -1)
-passed=0; failed=0
+passed=0; failed=0; skipped=0
 for proj in $(grep -o '"tests\\[^"]*\.vbproj"' PeldeNor.sln | tr -d '"' | tr '\\' /); do
   name=$(basename "$proj" .vbproj)
   dll=$(dirname "$proj")/bin/Debug/$name.dll
@@ -14,9 +14,9 @@ for proj in $(grep -o '"tests\\[^"]*\.vbproj"' PeldeNor.sln | tr -d '"' | tr '\\
   echo "$out" | grep -E '\[FAIL\]|^\s+(Assert|Expected|Actual|at )|Total:' | head -60
   line=$(echo "$out" | grep -E '=== TEST EXECUTION SUMMARY ===' -A 5 | grep -E 'Total: ' | tail -1)
   [ -n "$line" ] || line=$(echo "$out" | grep -E 'Total: [0-9]+' | tail -1)
-  t=$(echo "$line" | sed -E 's/.*Total: ([0-9]+).*/\1/'); f=$(echo "$line" | sed -E 's/.*Failed: ([0-9]+).*/\1/')
+  t=$(echo "$line" | sed -E 's/.*Total: ([0-9]+).*/\1/'); f=$(echo "$line" | sed -E 's/.*Failed: ([0-9]+).*/\1/'); k=$(echo "$line" | sed -E 's/.*Skipped: ([0-9]+).*/\1/')
   if [ -z "$line" ]; then echo "$out" | tail -20; failed=$((failed + 1)); continue; fi
-  failed=$((failed + f)); passed=$((passed + t - f))
+  failed=$((failed + f)); skipped=$((skipped + k)); passed=$((passed + t - f - k))
 done
-echo "$passed passed, $failed failed"
+echo "$passed passed, $failed failed, $skipped skipped"
 [ "$failed" -eq 0 ] && [ "$passed" -gt 0 ]

@@ -25,7 +25,7 @@ Public Class frmNewCalculatedMember
     ''' number fields with empty Settings are offered. Only the first field starts enabled; the
     ''' others are enabled step by step as earlier choices are made.
     ''' </summary>
-    Public Function LoadNumericFields(ByVal objListFields As cOutlookFields, ByVal fps2) As Object
+    Public Function LoadNumericFields(ByVal objListFields As cOutlookFields, ByVal fps2 As Object) As Object
 10:     On Error GoTo ErrorHandler
 
 30:     fps = fps2

@@ -783,7 +783,7 @@ Err_Handler_Renamed:
         ' Every cleanup step is attempted even if one fails. The grid and chart are cleared and
         ' disposed before the cube they are bound to.
         On Error Resume Next
-        If Not frmErrorReport Is Nothing Then frmErrorReport = Nothing
+        If Not fErrorReport Is Nothing Then fErrorReport = Nothing
         If Not frmReportName Is Nothing Then frmReportName = Nothing
         ResetGrid()
         ResetChart()

@@ -46,4 +46,164 @@ Partial Class frmMain
     Friend WithEvents KnowledgebaseSiteToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripMenuItem4 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents AboutToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    'Required by the Windows Form Designer: builds the viewer window (menu, tool bar, grid and
+    'chart tabs over one cube, status bar).
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.components = New System.ComponentModel.Container()
+        Me.ilReports = New System.Windows.Forms.ImageList(Me.components)
+        Me.TolapCube1 = New RadarSoft.WinForms.Desktop.TOLAPCube()
+        Me.tcOLAP = New System.Windows.Forms.TabControl()
+        Me.tabGrid = New System.Windows.Forms.TabPage()
+        Me.TolapGrid1 = New RadarSoft.WinForms.Grid.TOLAPGrid()
+        Me.tabChart = New System.Windows.Forms.TabPage()
+        Me.TolapChart1 = New RadarSoft.WinForms.GridChart.TOLAPChart()
+        Me.MenuStrip1 = New System.Windows.Forms.MenuStrip()
+        Me.OptionsToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.LoadOfflineCubeToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ToolStripSeparator1 = New System.Windows.Forms.ToolStripSeparator()
+        Me.LoadReportViewFromFileToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ToolStripMenuItem1 = New System.Windows.Forms.ToolStripSeparator()
+        Me.SaveOLAPViewToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.SaveOLAPViewAsToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ToolStripMenuItem3 = New System.Windows.Forms.ToolStripSeparator()
+        Me.SaveCubeUncompressedToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.GenerateOfflineCubeToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ToolStripMenuItem2 = New System.Windows.Forms.ToolStripSeparator()
+        Me.CloseCubeToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ExitToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ViewsToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.EmptyChartGridToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.SynchronizeChartGridToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.HelpToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.HelpTopicsToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.VisitProductPageToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.KnowledgebaseSiteToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ToolStripMenuItem4 = New System.Windows.Forms.ToolStripSeparator()
+        Me.AboutToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.tsOLAP = New System.Windows.Forms.ToolStrip()
+        Me.tsOpenSchema = New System.Windows.Forms.ToolStripButton()
+        Me.ToolStripSeparator2 = New System.Windows.Forms.ToolStripSeparator()
+        Me.tsOpenView = New System.Windows.Forms.ToolStripButton()
+        Me.sep1 = New System.Windows.Forms.ToolStripSeparator()
+        Me.tsSaveView = New System.Windows.Forms.ToolStripButton()
+        Me.sep2 = New System.Windows.Forms.ToolStripSeparator()
+        Me.tsResetChartGrid = New System.Windows.Forms.ToolStripButton()
+        Me.sep3 = New System.Windows.Forms.ToolStripSeparator()
+        Me.tsSyncChartGrid = New System.Windows.Forms.ToolStripButton()
+        Me.OpenFileDialog1 = New System.Windows.Forms.OpenFileDialog()
+        Me.SaveFileDialog1 = New System.Windows.Forms.SaveFileDialog()
+        Me.sb = New System.Windows.Forms.StatusStrip()
+        Me.sbBar1 = New System.Windows.Forms.ToolStripStatusLabel()
+        Me.sbBar2 = New System.Windows.Forms.ToolStripStatusLabel()
+        Me.tcOLAP.SuspendLayout()
+        Me.tabGrid.SuspendLayout()
+        Me.tabChart.SuspendLayout()
+        Me.MenuStrip1.SuspendLayout()
+        Me.tsOLAP.SuspendLayout()
+        Me.sb.SuspendLayout()
+        Me.SuspendLayout()
+        '
+        'ilReports
+        '
+        Me.ilReports.ColorDepth = System.Windows.Forms.ColorDepth.Depth32Bit
+        Me.ilReports.ImageSize = New System.Drawing.Size(16, 16)
+        '
+        'MenuStrip1
+        '
+        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.OptionsToolStripMenuItem, Me.ViewsToolStripMenuItem, Me.HelpToolStripMenuItem})
+        Me.MenuStrip1.Name = "MenuStrip1"
+        Me.OptionsToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.LoadOfflineCubeToolStripMenuItem, Me.ToolStripSeparator1, Me.LoadReportViewFromFileToolStripMenuItem, Me.ToolStripMenuItem1, Me.SaveOLAPViewToolStripMenuItem, Me.SaveOLAPViewAsToolStripMenuItem, Me.ToolStripMenuItem3, Me.SaveCubeUncompressedToolStripMenuItem, Me.GenerateOfflineCubeToolStripMenuItem, Me.ToolStripMenuItem2, Me.CloseCubeToolStripMenuItem, Me.ExitToolStripMenuItem})
+        Me.OptionsToolStripMenuItem.Text = "&File"
+        Me.LoadOfflineCubeToolStripMenuItem.Text = "Load Offline Cube..."
+        Me.LoadReportViewFromFileToolStripMenuItem.Text = "Load Report View..."
+        Me.SaveOLAPViewToolStripMenuItem.Text = "Save OLAP View"
+        Me.SaveOLAPViewAsToolStripMenuItem.Text = "Save OLAP View As..."
+        Me.SaveCubeUncompressedToolStripMenuItem.Text = "Save Cube Uncompressed..."
+        Me.GenerateOfflineCubeToolStripMenuItem.Text = "Generate Offline Cube..."
+        Me.CloseCubeToolStripMenuItem.Text = "Close Cube"
+        Me.ExitToolStripMenuItem.Text = "Exit"
+        Me.ViewsToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.EmptyChartGridToolStripMenuItem, Me.SynchronizeChartGridToolStripMenuItem})
+        Me.ViewsToolStripMenuItem.Text = "&Views"
+        Me.EmptyChartGridToolStripMenuItem.Text = "Empty Chart and Grid"
+        Me.SynchronizeChartGridToolStripMenuItem.Text = "Synchronize Chart and Grid"
+        Me.HelpToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.HelpTopicsToolStripMenuItem, Me.VisitProductPageToolStripMenuItem, Me.KnowledgebaseSiteToolStripMenuItem, Me.ToolStripMenuItem4, Me.AboutToolStripMenuItem})
+        Me.HelpToolStripMenuItem.Text = "&Help"
+        Me.HelpTopicsToolStripMenuItem.Text = "Help Topics"
+        Me.VisitProductPageToolStripMenuItem.Text = "Visit Product Page"
+        Me.KnowledgebaseSiteToolStripMenuItem.Text = "Knowledgebase Site"
+        Me.AboutToolStripMenuItem.Text = "About..."
+        '
+        'tsOLAP
+        '
+        Me.tsOLAP.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.tsOpenSchema, Me.ToolStripSeparator2, Me.tsOpenView, Me.sep1, Me.tsSaveView, Me.sep2, Me.tsResetChartGrid, Me.sep3, Me.tsSyncChartGrid})
+        Me.tsOLAP.Name = "tsOLAP"
+        Me.tsOpenSchema.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
+        Me.tsOpenSchema.Text = "Open Cube"
+        Me.tsOpenView.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
+        Me.tsOpenView.Text = "Open View"
+        Me.tsSaveView.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
+        Me.tsSaveView.Text = "Save View"
+        Me.tsResetChartGrid.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
+        Me.tsResetChartGrid.Text = "Reset"
+        Me.tsSyncChartGrid.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
+        Me.tsSyncChartGrid.Text = "Synchronize"
+        '
+        'tcOLAP
+        '
+        Me.tcOLAP.Controls.Add(Me.tabGrid)
+        Me.tcOLAP.Controls.Add(Me.tabChart)
+        Me.tcOLAP.Location = New System.Drawing.Point(0, 52)
+        Me.tcOLAP.Name = "tcOLAP"
+        Me.tcOLAP.SelectedIndex = 0
+        Me.tcOLAP.Size = New System.Drawing.Size(854, 460)
+        Me.tabGrid.Controls.Add(Me.TolapGrid1)
+        Me.tabGrid.Name = "tabGrid"
+        Me.tabGrid.Text = "Grid"
+        Me.tabChart.Controls.Add(Me.TolapChart1)
+        Me.tabChart.Name = "tabChart"
+        Me.tabChart.Text = "Chart"
+        Me.TolapGrid1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.TolapGrid1.Name = "TolapGrid1"
+        Me.TolapChart1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.TolapChart1.Name = "TolapChart1"
+        '
+        'OpenFileDialog1 / SaveFileDialog1
+        '
+        Me.OpenFileDialog1.FileName = ""
+        Me.SaveFileDialog1.FileName = ""
+        '
+        'sb
+        '
+        Me.sb.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.sbBar1, Me.sbBar2})
+        Me.sb.Name = "sb"
+        Me.sbBar1.Name = "sbBar1"
+        Me.sbBar2.Name = "sbBar2"
+        '
+        'frmMain
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(860, 560)
+        Me.Controls.Add(Me.tcOLAP)
+        Me.Controls.Add(Me.tsOLAP)
+        Me.Controls.Add(Me.MenuStrip1)
+        Me.Controls.Add(Me.sb)
+        Me.MainMenuStrip = Me.MenuStrip1
+        Me.Name = "frmMain"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Text = "OLAP Statistics for Outlook"
+        Me.tcOLAP.ResumeLayout(False)
+        Me.tabGrid.ResumeLayout(False)
+        Me.tabChart.ResumeLayout(False)
+        Me.MenuStrip1.ResumeLayout(False)
+        Me.MenuStrip1.PerformLayout()
+        Me.tsOLAP.ResumeLayout(False)
+        Me.tsOLAP.PerformLayout()
+        Me.sb.ResumeLayout(False)
+        Me.sb.PerformLayout()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+    End Sub
+
 End Class

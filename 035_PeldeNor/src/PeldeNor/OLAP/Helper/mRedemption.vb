@@ -651,7 +651,7 @@ L0:
 
         strMonth = Month(dtDate)
         If Len(strMonth) = 1 Then strMonth = "0" & strMonth
-        strDay = Day(dtDate)
+        strDay = DateAndTime.Day(dtDate)
         If Len(strDay) = 1 Then strDay = "0" & strDay
 
         ' The result is "yyyy-MM-dd HH:mm:ss" returned as an Object. The year isn't padded, so
@@ -679,7 +679,7 @@ L0:
 
         strMonth = Month(dtDate)
         If Len(strMonth) = 1 Then strMonth = "0" & strMonth
-        strDay = Day(dtDate)
+        strDay = DateAndTime.Day(dtDate)
         If Len(strDay) = 1 Then strDay = "0" & strDay
 
         Return Year(dtDate) & "-" & strMonth & "-" & strDay & " " & strNow
