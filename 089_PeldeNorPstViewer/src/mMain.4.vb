@@ -1,6 +1,5 @@
 Imports System.Runtime.InteropServices
 Imports PeldeNor.Office.Outlook
-Imports System.Windows.Forms
 
 
 Partial Public Module mMain
