@@ -19,7 +19,7 @@ Public Class ClientJobs
 
     Private Sub RunClient(ByVal strArgs As String)
         Microsoft.Win32.Registry.CurrentUser.OpenSubKey(mCommonCodes.REG_ROOT, True).Flush()
-        Dim psi As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "PeldeNor.PelviVanClient.exe") & """ """ & strArgs & """")
+        Dim psi As New ProcessStartInfo("mono", """" & Path.Combine(Path.GetDirectoryName(GetType(ClientJobs).Assembly.Location), "PeldeNor.PelviVanClient.exe") & """ """ & strArgs & """")
         psi.UseShellExecute = False
         psi.EnvironmentVariables("MONO_IOMAP") = "all"
         Using p As Process = Process.Start(psi)
