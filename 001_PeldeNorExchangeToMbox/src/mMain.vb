@@ -10,11 +10,6 @@ Public Module mMain
     Public colItems As New Dictionary(Of String, String)
     Public colMailboxes As New Dictionary(Of String, String)
 
-    ''' <summary>
-    ''' Keyed by mailbox address, matching the keys of colFoldersCollection; mailboxes with no
-    ''' connector here are skipped during export.
-    ''' </summary>
-    Public objMailAccountConnectors As New Dictionary(Of String, cExchangeConnector)
     Public objSelectedMailAccountConnector As cExchangeConnector = Nothing
 
     Private m_Mutex As Mutex
@@ -23,7 +18,6 @@ Public Module mMain
     ''' two copies run at once.
     ''' </summary>
     Private Const UniqueMutexName = "PeldeNorExchangeToMbox-e18ff2b5-2c1d-4321-9933-31c71266461d"
-    Public enFilterData As structFilterData
     Public frmOutlookAlert As fProgress = Nothing
     Public frmMain As fMain = Nothing
     Public frmbatch As frmBatchConvert = Nothing
@@ -595,18 +589,4 @@ ErrorHandler:
         subGlobalErrorHandler(Err.Description, Err.Number, Erl, "fMain.FindRootNode")
     End Function
 
-    ''' <summary>
-    ''' Holds the current mail filter. GetTimePeriod fills the two date fields.
-    ''' </summary>
-    Public Structure structFilterData
-        Dim fKeyword As String
-        Dim fIn As Integer
-        Dim fFrom As String
-        Dim fTo As String
-        Dim fTimeValue As String
-        Dim dteStartDate As Date
-        Dim dteEndDate As Date
-        Dim OnlyAttachments As Boolean
-        Dim OnlyUnreadEmails As Boolean
-    End Structure
 End Module

@@ -20,24 +20,10 @@ Public Module mMain
     Public colItems As New Dictionary(Of String, String) 'short folder list
     Public colMailboxes As New Dictionary(Of String, String) 'colection of Msgboxes to Work.
 
-    Public enFilterData As New structFilterData
 
     Public objSelectedMailAccountConnector As c365Connector = Nothing
     Public objSelectedEmail As Object = Nothing
-    Public objMailAccountConnectors As New Dictionary(Of String, c365Connector)
 
-    ''' <summary>
-    ''' Filter settings shared through enFilterData; GetTimePeriod fills in the two dates.
-    ''' </summary>
-    Public Structure structFilterData
-        Public fKeyword As String
-        Public fFrom As String
-        Public fTimeValue As String
-        Public dteStartDate As Date
-        Public dteEndDate As Date
-        Public OnlyAttachments As Boolean
-        Public OnlyUnreadEmails As Boolean
-    End Structure
 
     Public Sub subEnd()
         On Error GoTo L0
@@ -429,7 +415,7 @@ L0:
 
                             'Called as a trial or Full version?
                             If blnEval And Not blnRegistered Then 'When evaluation version and not yet registered
-                                If intIndex > 50 Then
+                                If intIndex >= 50 And intIndex < TotalCount Then
                                     blnEmailRestriction = True
                                     Exit For
                                 End If

@@ -1,7 +1,6 @@
 using Microsoft.VisualBasic;
 using System.Windows.Forms;
 
-using static PeldeNor.ExchangeToEml.mMapi;
 
 namespace PeldeNor.ExchangeToEml
 {
