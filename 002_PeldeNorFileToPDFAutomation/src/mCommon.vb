@@ -209,7 +209,7 @@ ErrorHandler:
     End Function
 
     Public Function fNZ(ByVal varValue As Object, _
-        Optional ByVal intDataType As VariantType = vbChar) As Object
+        Optional ByVal intDataType As VariantType = VariantType.Char) As Object
         ' This function accepts a value and tests it for DBNull.
         ' If the value is DBNull the function returns "", 0, False,
         ' or an empty date depending on the value of intDataType.
@@ -220,7 +220,7 @@ ErrorHandler:
         ' no problems occur when comparing the varValue.
         ' The compare methods fail if the types are different.
 20:     Select Case intDataType
-            Case vbString, vbChar
+            Case vbString, VariantType.Char
 30:             If IsDBNull(varValue) Then
 40:                 fNZ = ""
 50:             Else

@@ -179,8 +179,8 @@ ErrHandler:
         lineErr = 40
 
         Dim exeDirectory As String = IO.Path.GetDirectoryName(Reflection.Assembly.GetAssembly(My.Application.GetType).Location)
-        ' Keeps a single separator in the join: "C:\" becomes "C:\PeldeNor.FileToPDFProcess.exe".
-        startPath = fncClearEndSlash(exeDirectory) & "\" & FileToPDFProcess
+        ' Joined with the platform's separator, so the started program finds its libraries beside it.
+        startPath = IO.Path.Combine(exeDirectory, FileToPDFProcess)
         lineErr = 120
         Dim startInfo As New ProcessStartInfo(startPath)
         lineErr = 130

@@ -3,7 +3,7 @@ Module mVariables
     Public fPopupMessage As frmPopupMessage
     Public frmSilent As New frmSilentClient
 
-    Public objGlobalSettings As New cSettings
+    ' The settings are the converter's shared ones: mGlobal.objGlobalSettings (081).
     Public Const TOOLBARNAME As String = "PDF Converter Automation Service"
     Public Const APP_CODE As String = "FPW"
     ''' <summary>

@@ -1,5 +1,5 @@
 Imports System.ComponentModel
-Imports PeldeNor.PdfPageInserterHelper
+Imports PeldeNor.FileToPDFHelper
 
 ''' <summary>
 ''' Main form. It builds the list of files, keeps their order and checked state, and inserts them as
@@ -661,7 +661,7 @@ PROC_ERR:
         Dim strTempOutputFile As String = ""
         Dim strNewEmlFile As String = ""
 
-        PDFParameters.PDFExportMode = enPDFExportMode.OriginalAttachmentsOnly
+        PDFParameters.PDFExportMode = enPDFExportMode.eAttachmentsOnly
 
         strTempSubFolder = GetTempSubFolder()
 
@@ -759,14 +759,14 @@ PROC_ERR:
 
             strOutputFolderPath = fncGetFolderPath(strAppendExistingPdfFile)
 
-            If PDFParameters.PDFExportMode <> enPDFExportMode.AttachmentsOnly Then
+            If PDFParameters.PDFExportMode <> enPDFExportMode.DoNotExtract Then
 
 
                 Dim intRetryNr As Integer = 0
 
                 If IsZipFile(strSingleSourceFile) Then
                     strTempSubFolder = fncClearEndSlash(GetTempSubFolder)
-                    ExtractZipFile(strSingleSourceFile, strTempSubFolder, enPDFExportMode.OriginalAttachmentsOnly, False, enPDFExportMode.None, False, "")
+                    ExtractZipFile(strSingleSourceFile, strTempSubFolder, enPDFExportMode.eAttachmentsOnly, False, enPDFExportMode.None, False, "")
 
                     cFileInfo.AttachmentsFolder = strTempSubFolder
 
@@ -780,7 +780,7 @@ PROC_ERR:
                     ' path, so the queue still holds one entry.
                     PDFParameters.dicFiles.Remove(strSingleSourceFile)
                     strTempSubFolder = fncClearEndSlash(GetTempSubFolder())
-                    strSingleSourceFile = ExtractMSGFile(strSingleSourceFile, strTempSubFolder, enPDFExportMode.OriginalAttachmentsOnly, False, intRetryNr, enPDFExportMode.None)
+                    strSingleSourceFile = ExtractMSGFile(strSingleSourceFile, strTempSubFolder, enPDFExportMode.eAttachmentsOnly, False, intRetryNr, enPDFExportMode.None)
 
                     cFileInfo.SourceFile = strSingleSourceFile
                     cFileInfo.IsMsgEml = True
@@ -793,7 +793,7 @@ PROC_ERR:
 
                     PDFParameters.dicFiles.Remove(strSingleSourceFile)
                     strTempSubFolder = fncClearEndSlash(GetTempSubFolder())
-                    strSingleSourceFile = ExtractEmlFile(strSingleSourceFile, strTempSubFolder, enPDFExportMode.OriginalAttachmentsOnly, False, intRetryNr, enPDFExportMode.None)
+                    strSingleSourceFile = ExtractEmlFile(strSingleSourceFile, strTempSubFolder, enPDFExportMode.eAttachmentsOnly, False, intRetryNr, enPDFExportMode.None)
 
                     cFileInfo.SourceFile = strSingleSourceFile
                     cFileInfo.IsMsgEml = True
@@ -899,7 +899,7 @@ PROC_ERR:
             strSourceFile = lvFileItem.Tag
         End If
 
-        PDFParameters.PDFExportMode = enPDFExportMode.OriginalAttachmentsOnly
+        PDFParameters.PDFExportMode = enPDFExportMode.eAttachmentsOnly
 
         OpenFileDialog1.FileName = ""
         OpenFileDialog1.Filter = "PDF files (*.pdf)|*.pdf"

@@ -3,8 +3,8 @@ Imports iTextSharp.text.pdf
 Imports System.Windows.Forms.ListView
 Imports System.IO
 Imports System.Reflection
-Imports PeldeNor.PdfPageInserterHelper
-Imports PeldeNor.PdfPageInserterHelper.mFileFormats
+Imports PeldeNor.FileToPDFHelper
+Imports PeldeNor.FileToPDFHelper.mFileExtension
 
 ''' <summary>
 ''' App-wide state and entry point. The main form, the settings objects and PDFParameters live here
@@ -64,9 +64,9 @@ ErrorHandler:
 90:         End If
 100:    Else
 110:        iTextSharp.text.pdf.PdfReader.unethicalreading = True
-120:        PDFParameters.dicFiles = New Dictionary(Of String, mGlobal.cFileInfo)
-130:        PDFParameters.PDFWatermark = New mSecurityWatermark.sPDFWatermark
-140:        PDFParameters.PDFSecurity = New mSecurityWatermark.sPDFSecurity
+120:        PDFParameters.dicFiles = New Dictionary(Of String, cFileInfo)
+130:        PDFParameters.PDFWatermark = New sPDFWatermark
+140:        PDFParameters.PDFSecurity = New sPDFSecurity
 
 150:        objGlobalSettings = New cSettings
 160:        objGlobalSettings.ReadSettings()
@@ -252,7 +252,7 @@ ErrorHandler:
 10:     On Error GoTo ErrorHandler
 20:     Dim strMainFilePath As String
 30:     Dim isZipOrMsgOrEml As Boolean
-40:     Dim FileInfoClass As mGlobal.cFileInfo
+40:     Dim FileInfoClass As cFileInfo
 50:     Dim strOutputPDFFile As String
 60:     Dim outputPDFfilePassword As String
 70:     Dim strPDFDestinationFolder As String = ""
@@ -350,7 +350,7 @@ ErrorHandler:
 930:            If FileInfoClass.AttachmentsFolder <> "" Then
 940:                EmbedUnsupportedAttachmentsToPdf(FileInfoClass.AttachmentsFolder, strOutputPDFFile)
 950:            End If
-960:            AddPageNumberAndFooterCaption(strOutputPDFFile)
+960:            AddPageNumberAndFooterCaption(strOutputPDFFile, PDFParameters)
 
 970:            strOutputPDFFile = ProcessWatermarkPasswordAction(strOutputPDFFile, False)
 980:        End If
@@ -484,7 +484,7 @@ ErrorHandler:
 2090:                   End If
 2100:                   EmbedAttachmentToExistingPdfFile(strOutputPDFFile, arrUnSupportedFileFormats, "", 1, "")
 2110:               End If
-2120:               AddPageNumberAndFooterCaption(strOutputPDFFile)
+2120:               AddPageNumberAndFooterCaption(strOutputPDFFile, PDFParameters)
 
 2130:               strOutputPDFFile = ProcessWatermarkPasswordAction(strOutputPDFFile, False)
 2140:               For Each FileInfoClass In PDFParameters.dicFiles.Values
@@ -666,7 +666,7 @@ ErrorHandler:
     ''' "" for anything that is not ZIP, MSG or EML. The zip check runs first. The caller owns the
     ''' folder and must delete it.
     ''' </summary>
-    Public Function ExtractFilesFrom_ZIP_MSG_EML2(ByVal strSourceFile As String, Optional ByRef strEmailHTMLFile As String = "", Optional intPDFType As mGlobal.enPDFExportMode = mGlobal.enPDFExportMode.Unchecked, Optional intLocalPDFExportMode As mGlobal.enPDFExportMode = mGlobal.enPDFExportMode.Unchecked) As String
+    Public Function ExtractFilesFrom_ZIP_MSG_EML2(ByVal strSourceFile As String, Optional ByRef strEmailHTMLFile As String = "", Optional intPDFType As mGlobal.enPDFExportMode = mGlobal.enPDFExportMode.None, Optional intLocalPDFExportMode As mGlobal.enPDFExportMode = mGlobal.enPDFExportMode.None) As String
 10:     On Error GoTo ErrorHandler
 20:     Dim strOutputSubFolder As String = ""
 30:     Dim intAttachmentFileCount As Integer = 0
@@ -744,13 +744,13 @@ ErrorHandler:
     ''' </summary>
     Public Function IsWatermarkApplied() As Boolean
 10:     On Error GoTo ErrorHandler
-30:     If PDFWatermark.WatermarkType = mSecurityWatermark.enWatermarkType.WatermarkImage Then
+30:     If PDFWatermark.WatermarkType = mSettings.enWatermarkType.Image Then
 40:         If PDFWatermark.WatermarkImagePath <> "" Then
 50:             IsWatermarkApplied = True
 60:             Exit Function
 70:         End If
 80:     End If
-90:     If PDFWatermark.WatermarkType = mSecurityWatermark.enWatermarkType.WatermarkText Then
+90:     If PDFWatermark.WatermarkType = mSettings.enWatermarkType.Text Then
 100:        If PDFWatermark.watermarkText IsNot Nothing Then
 120:            Dim strWatermarkText As String = Trim(String.Join(vbNewLine, PDFWatermark.watermarkText))
 130:            If strWatermarkText <> "" Then

@@ -1,5 +1,7 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Class frmSettings
     Inherits System.Windows.Forms.Form
+    Private components As System.ComponentModel.IContainer
 
     'NOTE: The following procedure is required by the Windows Form Designer
     'It can be modified using the Windows Form Designer.  
@@ -453,6 +455,8 @@ Partial Class frmSettings
         'TabControl1
         '
         Me.TabControl1.Alignment = System.Windows.Forms.TabAlignment.Left
+        ' The pages' ImageKey values name il16's images; Mono's TabPage needs the list to look them up.
+        Me.TabControl1.ImageList = Me.il16
         Me.TabControl1.Controls.Add(Me.tabPdfOutput)
         Me.TabControl1.Controls.Add(Me.tabZip)
         Me.TabControl1.Controls.Add(Me.tabShell)

@@ -4,6 +4,8 @@ Partial Public Class frmSettings
     Inherits System.Windows.Forms.Form
 
     Friend WithEvents Label7 As Label
+    ' The automation switch as loaded, before the user changes it.
+    Private intLocalEnableAutomation As Integer
     ''' <summary>
     ''' Filled from the .bprofile files in the templates folder. Extensions are compared in lower
     ''' case, so case does not matter.
@@ -30,7 +32,7 @@ Partial Public Class frmSettings
     ''' lines must stay after the checkbox assignments. Each combo's items must be added before its
     ''' SelectedIndex or SelectedItem is set.
     ''' </summary>
-    Private Sub frmSettings_Load(sender As System.Object, e As System.EventArgs)
+    Private Sub frmSettings_Load(sender As System.Object, e As System.EventArgs) Handles MyBase.Load
 
 10:     On Error GoTo EH
         ' Option Strict is off, so the integer converts to Boolean: 0 is unchecked and any other

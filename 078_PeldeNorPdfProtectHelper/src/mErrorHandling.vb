@@ -1,4 +1,4 @@
-Module mErrorHandling
+Public Module mErrorHandling
     ''' <summary>
     ''' One form instance is reused for every report. A form closed after ShowDialog is hidden, not
     ''' disposed, so it can be shown again.

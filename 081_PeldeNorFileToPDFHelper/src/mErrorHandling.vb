@@ -36,6 +36,11 @@ Global_Error:
 200:    Resume Exit_Here
     End Sub
 
+    ''' <summary>The form the shared mEncrypt module (linked from 035) reports with.</summary>
+    Public Sub subGlobalErrorHandler(ByVal objErr As ErrObject, ByVal intErrorLine As Integer, ByVal strSubRoutine As String, ByVal strExtra As String)
+        subGlobalErrorHandler(objErr.Description, objErr.Number, intErrorLine, strSubRoutine)
+    End Sub
+
     ''' <summary>
     ''' Shows a prepared report. Each [APP_VERSION] token becomes the current version, and text
     ''' without the token is shown unchanged.

@@ -407,7 +407,7 @@ End Function
 20:     intLen = Len(strFilePath)
 30:     For i = intLen To 0 Step -1
 40:         strTemp = Mid(strFilePath, i, 1)
-50:         If strTemp = "\" Then
+50:         If strTemp = "\" Or strTemp = "/" Then
 60:             intPosition = i
 70:             Exit For
 80:         End If

@@ -11,9 +11,18 @@ Public Module mSettings
         QuickPDF = 3
         CombinePDF = 4
         SettingsPDF = 5
-        AutoPDF = 6
+        ' 069's InitDirectoryFile gives AutoPDF the quick converter's output (a PDF beside each source).
+        AutoPDF = 3
         LicenseMode = 7
         AboutMode = 8
+        ' The names 069 uses for the same command-line actions, and the modes its InitDirectoryFile
+        ' tells apart: AutoSharepoint (the watched-folder rule's output folder) is action 6,
+        ' ProcessFiles (a temporary folder, merged afterwards) the combiner, Sharepoint (a
+        ' temporary folder) the appender, Email the e-mail action.
+        ShellConverter = 0 : ShellAppender = 1 : ShellEmail = 2 : ShellQuickConverter = 3 : ShellMerger = 4
+        ShellSettings = 5 : ShellAutoConverter = 6 : ShellLicense = 7 : ShellAboutBox = 8
+        Email = 2 : Merger = 4 : ProcessFiles = 4 : Sharepoint = 1 : AutoSharepoint = 6
+        CombineFiles = 9 : MergeFiles = 10 : BookMark = 11
     End Enum
 
     Public ActionType As enActionType
@@ -79,12 +88,18 @@ errHandler:
         BottomLeft
         BottomCenter
         BottomRight
+        ' The names 069's Bates dialog uses for the centre places.
+        TopMiddle = TopCenter
+        BottomMiddle = BottomCenter
     End Enum
 
     Public Enum enWatermarkType
         None
         Image
         Text
+        ' The names 069 uses.
+        ImageWatermark = Image
+        TextWatermark = Text
     End Enum
 
     ''' <summary>

@@ -2,7 +2,7 @@ Option Strict On
 Option Explicit On
 Option Infer Off
 
-Public Class fMain
+Partial Public Class fMain
 	''' <summary>
 	''' The sort column's header text carries a "&gt; " or "&lt; " prefix that records the
 	''' direction, and that prefix is what gets saved.

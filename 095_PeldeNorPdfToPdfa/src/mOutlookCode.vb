@@ -4,7 +4,7 @@ Imports PeldeNor.PdfToPdfa.mErrorHandling
 ''' Holds one shared Outlook session for the program. The objects are late-bound As Object so the
 ''' same calls work with whichever Outlook version is installed.
 ''' </summary>
-Module mOutlookCode
+Public Module mOutlookCode
 
     'Globals
     Public oua As Object = Nothing

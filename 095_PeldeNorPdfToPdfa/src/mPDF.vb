@@ -265,8 +265,8 @@ PROC_ERR:
     End Function
 
     ''' <summary>
-    ''' Maps the stored level index 0–8 to GemBox.Document levels in the order None, 1a, 1b, 2a, 2b,
-    ''' 2u, 3a, 3b, 3u. Saved settings depend on this order, and any other index gives None.
+    ''' Maps the stored level index 0–7 (frmPdfA's order: 1a, 2a, 3a, 1b, 2b, 3b, 2u, 3u) to
+    ''' GemBox.Document levels. Saved settings depend on this order, and any other index gives None.
     ''' </summary>
     Public Function GemBoxPdfConformanceLevel() As GemBox.Document.PdfConformanceLevel
 
@@ -276,31 +276,31 @@ PROC_ERR:
 
 30:     Select Case objGlobalSettings.intPdfConformanceLevel
 
-            Case 0
+            Case -1
 40:             ePdfConformanceLevel = GemBox.Document.PdfConformanceLevel.None
 50:
-            Case 1
+            Case 0
 60:             ePdfConformanceLevel = GemBox.Document.PdfConformanceLevel.PdfA1a
 70:
-            Case 2
+            Case 3
 80:             ePdfConformanceLevel = GemBox.Document.PdfConformanceLevel.PdfA1b
 90:
-            Case 3
+            Case 1
 100:            ePdfConformanceLevel = GemBox.Document.PdfConformanceLevel.PdfA2a
 110:
             Case 4
 120:            ePdfConformanceLevel = GemBox.Document.PdfConformanceLevel.PdfA2b
 130:
-            Case 5
+            Case 6
 140:            ePdfConformanceLevel = GemBox.Document.PdfConformanceLevel.PdfA2u
 150:
-            Case 6
+            Case 2
 160:            ePdfConformanceLevel = GemBox.Document.PdfConformanceLevel.PdfA3a
 170:
-            Case 7
+            Case 5
 180:            ePdfConformanceLevel = GemBox.Document.PdfConformanceLevel.PdfA3b
 190:
-            Case 8
+            Case 7
 200:            ePdfConformanceLevel = GemBox.Document.PdfConformanceLevel.PdfA3u
 210:
             Case Else

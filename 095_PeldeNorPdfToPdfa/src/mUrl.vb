@@ -14,7 +14,7 @@ Module mUrl
 30:     strPdfManual = mFileHandling.fncClearEndSlash(mFileHandling.GetAppFolderPath()) & "\PdfToPdfaManual.pdf"
 
 40:     If My.Computer.FileSystem.FileExists(strPdfManual) = False Then
-50:         strPdfManual = mFileHandling.fncClearEndSlash(mFileHandling.GetParentFolderFromChildFolderPath(mFileHandling.fncClearEndSlash(mFileHandling.GetAppFolderPath()))) & "\PdfToPdfaManual.pdf"
+50:         strPdfManual = mFileHandling.fncClearEndSlash(PeldeNor.FileToPDFHelper.mWordAutomation.GetParentFolderFromChildFolderPath(mFileHandling.fncClearEndSlash(mFileHandling.GetAppFolderPath()))) & "\PdfToPdfaManual.pdf"
 60:     End If
 
 70:     If My.Computer.FileSystem.FileExists(strPdfManual) = True Then

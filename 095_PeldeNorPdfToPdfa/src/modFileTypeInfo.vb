@@ -5,6 +5,8 @@ Public Module mFileTypeInfo
 30:     Dim info As New NativeMethods.SHFILEINFO()
 40:     Dim fileAttributes As UInt32 = NativeMethods.FILE_ATTRIBUTE.FILE_ATTRIBUTE_NORMAL
 50:     Dim flags As UInt32 = NativeMethods.SHGFI.SHGFI_TYPENAME Or NativeMethods.SHGFI.SHGFI_USEFILEATTRIBUTES
+        ' No shell32 (Mono on Linux): the type name Windows gives a file type it has no name for.
+55:     If Environment.OSVersion.Platform = PlatformID.Unix Then Return UCase(Mid(System.IO.Path.GetExtension(fileName), 2)) & " File"
 60:     Call NativeMethods.SHGetFileInfo(fileName, fileAttributes, info, CType(System.Runtime.InteropServices.Marshal.SizeOf(info), UInt32), flags)
 70:     strFileType = info.szTypeName
 80:     info = Nothing

@@ -33,7 +33,6 @@ Partial Public Class frmMain
     End Sub
 
     Private Const CONST_ATTACHMENTS As String = "Attachments"
-    Private Const WM_VSCROLL As Integer = &H115
 
     ''' <summary>
     ''' Returns the form to its no-file state. Each document is closed before its reference is

@@ -36,7 +36,7 @@ Partial Public Class frmMain
 300:                ilFiles.Images.Add(strExtension, icoExtensionIcon)
 310:                Err.Clear()
 320:            End If
-330:            lvi = lvAttachments.Items.Add(lngCounter, fileSpecification.Name, strExtension)
+330:            lvi = lvAttachments.Items.Add(CStr(lngCounter), fileSpecification.Name, strExtension)
 340:            lvi.SubItems.Add(GetFileSizeFromBytes(embeddedFile.Size))
 350:            lvi.SubItems.Add(fileSpecification.Description)
 360:            lngCounter += 1
@@ -49,10 +49,6 @@ Partial Public Class frmMain
 err_Handler:
 420:    subGlobalErrorHandler(Err.Description, Err.Number, Erl, "frmWebView.ShowExistingFilesfromPdf")
 430:End Sub
-    Friend WithEvents OFD As OpenFileDialog
-    Friend WithEvents SFD As SaveFileDialog
-    Friend WithEvents pb As ProgressBar
-    Friend WithEvents cmdShowAttachments As ToolStripButton
 #Region "Open Files from disk"
     ' Returns "" when the dialog is cancelled. The folder is remembered and saved only if the
     ' chosen file exists.
@@ -86,11 +82,6 @@ err_Handler:
 #End Region
 
 #Region "CONTROLCODES"
-    Public WithEvents splitMain As SplitContainer
-    Friend WithEvents tlpAttachments As TableLayoutPanel
-    Friend WithEvents lvAttachments As ListView
-    Friend WithEvents ilFiles As ImageList
-    Friend WithEvents FBD As FolderBrowserDialog
 
 #End Region
     Private Sub cmdSettings_Click(sender As Object, e As EventArgs) Handles cmdSettings.Click
@@ -351,8 +342,6 @@ err_Handler:
 err_Handler:
 250:    subGlobalErrorHandler(Err.Description, Err.Number, Erl, "frmMergePDFs.lvPagesDoner_KeyDown")
 260:End Sub
-    Public WithEvents lvPagesDoner As System.Windows.Forms.ListView
-    Friend WithEvents tlpRight As TableLayoutPanel
     Private Sub lvPages_SelectedIndexChanged(sender As Object, e As EventArgs) Handles lvPages.SelectedIndexChanged
 
     End Sub
@@ -485,7 +474,6 @@ err_Handler:
 err_Handler:
 370:    subGlobalErrorHandler(Err.Description, Err.Number, Erl, "frmAddOfficeDocs.BackgroundWorker1_DoWork")
 380:End Sub
-    Friend WithEvents cmdChooseDoner As System.Windows.Forms.Button
     ' Returns the placeholder page image matching the thumbnail size setting. Any other value
     ' shows a message box and returns Nothing, so callers must allow for Nothing.
     Private Function GetDefaultThumbnailPageKey() As Image

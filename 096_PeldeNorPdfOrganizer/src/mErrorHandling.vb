@@ -1,4 +1,4 @@
-Module mErrorHandling
+Public Module mErrorHandling
     ''' <summary>
     ''' One report form serves both handler overloads; each call overwrites its labels and text
     ''' before showing it again.

@@ -422,7 +422,7 @@ HandleError:
         Dim xKey As String
 
 40:     xKey = "Software\Microsoft\Office\" & xOffice & "\Common\FixedFormat"
-50:     intRetVal = fNZ(ReadFromRegistry(HKEY_CURRENT_USER, xKey, "LastISO19005-1", ""), VariantType.Integer)
+50:     intRetVal = fNZ(ReadFromRegistry(RegistryHive.CurrentUser, xKey, "LastISO19005-1", ""), VariantType.Integer)
 
 60:     Return intRetVal
 

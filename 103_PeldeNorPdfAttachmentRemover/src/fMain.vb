@@ -1,4 +1,4 @@
-Imports PeldeNor.PdfAttachmentRemoverHelper
+Imports PeldeNor.FileToPDFHelper.mMain
 
 ''' <summary>
 ''' Main window. Keeps the file queue in lvFiles, each row keyed by the file's full path, and runs
@@ -1253,7 +1253,7 @@ L0:
 
 240:        strFolderPathAndText = intTotalCount & " of " & PDFParameters.dicFiles.Count & " (" & mFileHandling.GetFileName30characters(mFileHandling.DecodeWindowFileName(strFileName)) & ")"
 
-250:        BackgroundWorker1.ReportProgress(intTotalCount, New mFileHandling.ControlWithText(strFolderPathAndText, PDFParameters.dicFiles.Count, False, strFileName))
+250:        BackgroundWorker1.ReportProgress(intTotalCount, New mFileHandling.ControlWithText(strFolderPathAndText, PDFParameters.dicFiles.Count, False))
 
 260:        strStatus = mPdfMerger.RemoveAttachmentsFromPdfFile(strSourceFile, strPassword)
 
@@ -1291,7 +1291,7 @@ L0:
 10:     On Error GoTo L0
 20:     If TypeOf (e.UserState) Is mFileHandling.ControlWithText Then
 30:         Dim ctrlStatus As mFileHandling.ControlWithText = CType(e.UserState, mFileHandling.ControlWithText)
-40:         If Not ctrlStatus.blnInnerProgress Then
+40:         If Not ctrlStatus.InnerProgressBar Then
 50:             pb.Maximum = ctrlStatus.Maximum
 60:             pb.Value = e.ProgressPercentage
 70:             lblStatusParent.Text = ctrlStatus.Text

@@ -218,4 +218,105 @@ ErrorHandler:
 100:    subGlobalErrorHandler(Err.Description, Err.Number, Erl, "IsProfessionalLicense")
     End Function
 
+    ''' <summary>Days of the trial left, as the last subGetLicense found them.</summary>
+    Public intRemainingdays As Integer
+
+    ''' <summary>
+    ''' Stores the licence text with the key, e-mail and activation date (encrypted by
+    ''' cSettings.WriteRegLicense).
+    ''' </summary>
+    Public Function WriteLicenseXML(ByVal strTrialReg As String) As Boolean
+10:     On Error GoTo L0
+20:     IsExtendedTrial = (strLicensedKey <> "" AndAlso Right(strLicensedKey, 2) = "DX")
+
+30:     Dim xmlDoc As New XmlDocument
+40:     Dim rootElement As XmlElement = xmlDoc.CreateElement("tblReg")
+50:     Dim detailsNode As XmlNode = rootElement.AppendChild(xmlDoc.CreateElement("Data"))
+        Dim childNode As XmlNode
+60:     childNode = detailsNode.AppendChild(xmlDoc.CreateElement("license"))
+70:     childNode.InnerText = strTrialReg
+80:     childNode = detailsNode.AppendChild(xmlDoc.CreateElement("key"))
+90:     childNode.InnerText = strLicensedKey
+100:    childNode = detailsNode.AppendChild(xmlDoc.CreateElement("user"))
+110:    childNode.InnerText = strRegisteredEmail
+120:    childNode = detailsNode.AppendChild(xmlDoc.CreateElement("dateactivated"))
+130:    childNode.InnerText = strDateActivated
+140:    xmlDoc.AppendChild(rootElement)
+
+150:    If objGlobalSettings Is Nothing Then Return False
+160:    objGlobalSettings.WriteRegLicense(xmlDoc.InnerXml)
+170:    Return True
+L0:
+180:    subGlobalErrorHandler(Err.Description, Err.Number, Erl, "License.WriteLicenseXML")
+    End Function
+
+    ''' <summary>
+    ''' Starts the trial: the licence text carries the day the program was installed (the creation
+    ''' date of its folder), or today for an extended trial key.
+    ''' </summary>
+    Public Function subMarkItem(Optional blnExtendedTrialKey As Boolean = False) As Boolean
+10:     On Error GoTo L0
+20:     Dim strTrialReg As String
+30:     If blnExtendedTrialKey = False Then
+40:         strTrialReg = fncBuildRegText(fncGetUniqueString, GetCuluturedDate(fncISODate(GetInstallationFolderCreationDate)))
+50:     Else
+60:         strTrialReg = fncBuildRegText(fncGetUniqueString, GetCuluturedDate(fncISODate(Now)))
+70:     End If
+80:     Return WriteLicenseXML(strTrialReg)
+L0:
+90:     subGlobalErrorHandler(Err.Description, Err.Number, Erl, "License.TagItem")
+    End Function
+
+    ''' <summary>
+    ''' Reads the licence state: registered (-1 days), in trial (days left) or ended (0). With the
+    ''' trial ended and blnPromptToRegister, the licence dialog is shown. Sets blnRegistered and
+    ''' blnEval; returns whether the program may run.
+    ''' </summary>
+    Public Function subGetLicense(Optional ByVal blnPromptToRegister As Boolean = True) As Boolean
+10:     On Error GoTo L0
+        Dim blnTrialOver As Boolean = False
+        Dim blnValid As Boolean = False
+
+20:     blnRegistered = False
+30:     blnEval = False
+40:     intRemainingdays = fncGetTrialDaysRemaining()
+
+50:     Select Case intRemainingdays
+            Case -1
+60:             blnRegistered = True
+70:             blnValid = True
+80:             blnEval = True
+90:         Case 0
+100:            blnTrialOver = True
+110:            blnEval = False
+120:        Case Is > 0
+130:            blnEval = True
+140:            blnValid = True
+150:    End Select
+
+160:    If blnRegistered = False AndAlso blnEval = False Then
+170:        If blnPromptToRegister Then
+180:            blnEval = fncRegisterNow()
+190:        End If
+200:        If blnEval = False And blnTrialOver Then
+210:            blnValid = False
+220:        End If
+230:    End If
+
+240:    IsEnterpriseLicense = blnRegistered AndAlso Not IsPersonalLicense() AndAlso Not IsProfessionalLicense()
+250:    Return blnValid
+L0:
+260:    subGlobalErrorHandler(Err.Description, Err.Number, Erl, "License.LoadLicense")
+    End Function
+
+    ''' <summary>Shows the licence dialog; True when the program may run afterwards.</summary>
+    Public Function fncRegisterNow() As Boolean
+10:     On Error GoTo L0
+20:     Dim dlg As New fLicense
+30:     dlg.ShowDialog()
+40:     Return (blnEval Or blnRegistered)
+L0:
+50:     Err.Clear()
+    End Function
+
 End Module
