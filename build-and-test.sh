@@ -3,6 +3,8 @@
 # under Mono, and ends with one line "N passed, N failed".
 set -u
 cd "$(dirname "$0")"
+# one X server (Xvfb) for every test run, where no display is set
+if [ -z "${DISPLAY:-}" ]; then exec xvfb-run -a -s "-screen 0 1280x1024x24" bash "$0" "$@"; fi
 export MONO_IOMAP=all
 dotnet build PeldeNor.sln -nologo -v q -clp:ErrorsOnly || { echo "0 passed, 1 failed"; exit 1; }
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe 2>/dev/null | head -1)
@@ -10,7 +12,7 @@ passed=0; failed=0; skipped=0
 for proj in $(grep -o '"tests\\[^"]*\.vbproj"' PeldeNor.sln | tr -d '"' | tr '\\' /); do
   name=$(basename "$proj" .vbproj)
   dll=$(dirname "$proj")/bin/Debug/$name.dll
-  out=$(cd "$(dirname "$dll")" && timeout 900 xvfb-run -a mono "$runner" "$name.dll" -noappdomain -parallel none 2>&1)
+  out=$(cd "$(dirname "$dll")" && timeout 900 mono "$runner" "$name.dll" -noappdomain -parallel none 2>&1)
   echo "$out" | grep -E '\[FAIL\]|^\s+(Assert|Expected|Actual|at )|Total:' | head -60
   line=$(echo "$out" | grep -E '=== TEST EXECUTION SUMMARY ===' -A 5 | grep -E 'Total: ' | tail -1)
   [ -n "$line" ] || line=$(echo "$out" | grep -E 'Total: [0-9]+' | tail -1)

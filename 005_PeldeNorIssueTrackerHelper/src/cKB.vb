@@ -509,7 +509,7 @@ ErrorHandler:
     '''' <summary>
     '''' Right now, this function is just a coat of paint
     '''' </summary>
-    Public Function ReplyKBToEmail(ouiOutGoingEmail As Object, strCaseID As String, intEmbedOption As Integer, objMail As Object, ByRef HasEmbeddedAttachments As Boolean) As Object
+    Public Function ReplyKBToEmail(ouiOutGoingEmail As Object, strCaseID As String, intEmbedOption As Integer, Optional objMail As Object = Nothing, Optional ByRef HasEmbeddedAttachments As Boolean = False) As Object
 
         ' Reloads body and attachment flag first, so the reply uses the current SharePoint
         ' content. HasEmbeddedAttachments reports whether the item has any attachments at all,

@@ -1,4 +1,4 @@
-Public Class cMonitoredFolderData
+Partial Public Class cMonitoredFolderData
     Public FolderPath As String
     Public DefaultProblemCategory As String
     Public DefaultProblemType As String

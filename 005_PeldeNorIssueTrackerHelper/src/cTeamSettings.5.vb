@@ -428,6 +428,7 @@ ErrHandler:
         objSettingsDataSharePoint.ListName = "TeamIssueTrackerSettings"
         objSettingsDataSharePoint.ListGUID = objMySettings.SettingsListGUID
 
+        Call EnsureTeamSettingsList(objSettingsDataSharePoint)
         objSPListItem = objSettingsDataSharePoint.GetSettingsFromSP(blnSPSettingsFound, dtSettingsListCreatedDate)
         ' If no settings item is found, the function returns False and the defaults stay as they
         ' are.

@@ -171,7 +171,7 @@ L0:
 280:                            Else
 290:                                strImageKey = "kb"
 300:                            End If
-310:                            objTreeArticle = objTreeTypes.Nodes.Add(objItemType.ID, "[KB " & objItemType.ID & "] " & objItemType.Subject, strImageKey)
+310:                            objTreeArticle = objTreeTypes.Nodes.Add(CStr(objItemType.ID), "[KB " & objItemType.ID & "] " & objItemType.Subject, strImageKey)
 320:                            objTreeArticle.Tag = CStr(objItemType.ID)
 330:                            col.Add(CStr(objItemType.ID))
 340:                        End If
@@ -197,7 +197,7 @@ L0:
 520:            End If
 
 530:            If Trim(objItemType.ProblemCategory) = "" Then
-540:                objTreeArticle = tvKB.Nodes.Add(objItemType.ID, "[KB " & objItemType.ID & "] " & objItemType.Subject, strImageKey)
+540:                objTreeArticle = tvKB.Nodes.Add(CStr(objItemType.ID), "[KB " & objItemType.ID & "] " & objItemType.Subject, strImageKey)
 550:                objTreeArticle.Tag = CStr(objItemType.ID)
 560:            Else
 570:                strProblemCategory = Trim(objItemType.ProblemCategory)
@@ -219,12 +219,12 @@ L0:
 720:                        End If
 
 730:                        If objTreeTypes IsNot Nothing Then
-740:                            objTreeArticle = objTreeTypes.Nodes.Add(objItemType.ID, "[KB " & objItemType.ID & "] " & objItemType.Subject, strImageKey)
+740:                            objTreeArticle = objTreeTypes.Nodes.Add(CStr(objItemType.ID), "[KB " & objItemType.ID & "] " & objItemType.Subject, strImageKey)
 750:                            objTreeArticle.Tag = CStr(objItemType.ID)
 
 760:                        End If
 770:                    Else
-780:                        objTreeArticle = objTreeCategories.Nodes.Add(objItemType.ID, "[KB " & objItemType.ID & "] " & objItemType.Subject, strImageKey)
+780:                        objTreeArticle = objTreeCategories.Nodes.Add(CStr(objItemType.ID), "[KB " & objItemType.ID & "] " & objItemType.Subject, strImageKey)
 790:                        objTreeArticle.Tag = CStr(objItemType.ID)
 
 800:                    End If

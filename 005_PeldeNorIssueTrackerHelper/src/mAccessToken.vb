@@ -4,7 +4,7 @@ Imports Microsoft.Identity.Client
 ''' Gets a SharePoint ClientContext by reusing the token stored in the registry, checking it against
 ''' the server, and otherwise getting a new token silently and then interactively.
 ''' </summary>
-Module mAccessToken
+Public Module mAccessToken
     Public Const LANG_ACCESS_TOKEN As String = "actk"
 
     ''' <summary>

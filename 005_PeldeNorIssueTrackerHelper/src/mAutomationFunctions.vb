@@ -4,7 +4,7 @@ Option Explicit On
 Imports Microsoft.Office.Interop
 Imports Microsoft.Office.Interop.Outlook
 
-Module mAutomationFunctions
+Public Module mAutomationFunctions
     ''' <summary>
     ''' Deletes the shared-calendar entry for the ticket. It acts only when SharePoint due-date sync
     ''' is on, through either the team flag or the general setting, and both the site URL and the

@@ -6,7 +6,7 @@ Imports Microsoft.Office.Interop
 ''' ticket in the user properties TicketSite, TicketList, TicketList2 and TicketID, which the URL
 ''' helpers read back.
 ''' </summary>
-Module mCommonCodes
+Public Module mCommonCodes
     Public Enum CallerContact
         AssistantTelephoneNumber
         BusinessFaxNumber
@@ -26,6 +26,21 @@ Module mCommonCodes
         PrimaryTelephoneNumber
         RadioTelephoneNumber
         TTYTDDTelephoneNumber
+        ' The names the admin program (037) uses for the same numbers.
+        AssistantTelephone = AssistantTelephoneNumber
+        BusinessFax = BusinessFaxNumber
+        BusinessTelephone = BusinessTelephoneNumber
+        BusinessTelephone2 = Business2TelephoneNumber
+        CarTelephone = CarTelephoneNumber
+        CompanyMainTelephone = CompanyMainTelephoneNumber
+        HomeFax = HomeFaxNumber
+        HomeTelephone = HomeTelephoneNumber
+        HomeTelephone2 = Home2TelephoneNumber
+        OtherTelephone = OtherTelephoneNumber
+        PagerTelephone = PagerNumber
+        PrimaryTelephone = PrimaryTelephoneNumber
+        RadioTelephone = RadioTelephoneNumber
+        TTYTDDTelephone = TTYTDDTelephoneNumber
     End Enum
     ''' <summary>
     ''' Values are Days = 0, Hours = 1 and Minutes = 2. fncDurationBetweenTwoDates tests the literal

@@ -1,4 +1,4 @@
-Module mExportToWordDocument
+Public Module mExportToWordDocument
 
 #Region "mExportToWordDocument: Constants"
     Private Const PDF_XPS_ADDON_SETUP_URL As String = "http://www.microsoft.com/downloads/details.aspx?familyid=4D951911-3E7E-4AE6-B059-A2E79ED87041&displaylang=en"

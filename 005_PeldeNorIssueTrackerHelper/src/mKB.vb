@@ -7,7 +7,7 @@ Imports System.Runtime.InteropServices
 ''' <summary>
 ''' Publishes knowledge-base articles and builds replies that carry an article to a caller.
 ''' </summary>
-Module mKB
+Public Module mKB
 
     ''' <summary>
     ''' Publishes the article in a saved Outlook message to SharePoint and, on success, removes the

@@ -494,6 +494,13 @@ End Module
         KBId = 39
         '
         LANG = 40
+        ' The names the admin program (037) uses for the same notifications.
+        NotifyTechnicianOnDueDateLapsed = 10
+        NotifySupervisorsOnSLABreachDueTime = 11
+        NotifyTechnicianOnRespondDateLapsed = 12
+        NotifySupervisorsOnSLABreachRespondTime = 13
+        NotifyStakeHoldersOnDueDateLapsed = 18
+        NotifyStakeHoldersOnRespondDateLapsed = 19
 
     End Enum
 
@@ -502,6 +509,10 @@ End Module
         Technicians = 2
         Supervisors = 3
         StakeHolders = 4
+        Caller = 1
+        Technician = 2
+        Supervisor = 3
+        StakeHolder = 4
     End Enum
     '
     'Shell Icon Size Enumeration type

@@ -98,6 +98,7 @@ Module mMain
                 '-------------------------------------------------------------------------
                 'read team settings from SP
                 objTeamSettings = New cTeamSettings()
+                objTeamSettings.ReadSettingsData(True)
 
                 ' All four checks are skipped when the session is not valid.
                 blnValidSession = ValidSession.IsValidSession()

@@ -207,6 +207,7 @@ Partial Class frmSettings
         Me.Panel9 = New System.Windows.Forms.Panel
         Me.optNone = New System.Windows.Forms.RadioButton
         Me.optNetworkShare = New System.Windows.Forms.RadioButton
+        Me.optAMTSite = New System.Windows.Forms.RadioButton
         Me.optELREVANSite = New System.Windows.Forms.RadioButton
         Me.lblChooseUpgradeOption = New System.Windows.Forms.Label
         Me.lblNetworkPathUpgradeNote = New System.Windows.Forms.Label
@@ -2476,6 +2477,7 @@ Partial Class frmSettings
         '
         Me.Panel9.Controls.Add(Me.optNone)
         Me.Panel9.Controls.Add(Me.optNetworkShare)
+        Me.Panel9.Controls.Add(Me.optAMTSite)
         Me.Panel9.Controls.Add(Me.optELREVANSite)
         Me.Panel9.Location = New System.Drawing.Point(11, 37)
         Me.Panel9.Name = "Panel9"
@@ -2492,6 +2494,15 @@ Partial Class frmSettings
         Me.optNone.TabStop = True
         Me.optNone.Text = "None"
         Me.optNone.UseVisualStyleBackColor = True
+        '
+        'optAMTSite
+        '
+        Me.optAMTSite.AutoSize = True
+        Me.optAMTSite.Location = New System.Drawing.Point(3, 26)
+        Me.optAMTSite.Name = "optAMTSite"
+        Me.optAMTSite.TabIndex = 1
+        Me.optAMTSite.TabStop = True
+        Me.optAMTSite.UseVisualStyleBackColor = True
         '
         'optNetworkShare
         '

@@ -411,7 +411,7 @@ PROC_ERR:
     ''' <summary>
     ''' TopMost is turned off before GetSettings fills the controls from the stored team settings.
     ''' </summary>
-    Private Sub frmSettings_Load(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frmSettings_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         Me.TopMost = False
 

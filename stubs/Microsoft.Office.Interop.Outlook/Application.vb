@@ -325,7 +325,7 @@ Namespace Microsoft.Office.Interop.Outlook
         End Sub
     End Class
 
-    Public Class [NameSpace]
+    Partial Public Class [NameSpace]
         Inherits _NameSpace
         Friend Sub New(app As _Application)
             MyBase.New(app)
@@ -471,10 +471,13 @@ Namespace Microsoft.Office.Interop.Outlook
     End Class
 
     ''' <summary>A window on one item.</summary>
+    ''' <summary>As in Outlook's interop, the method Close(SaveMode) is _Inspector's and the event Close is
+    ''' Inspector's: "Handles insp.Close" on an Inspector, "CType(insp, _Inspector).Close(mode)" or a
+    ''' late-bound "insp.Close(mode)" (the window object, LocalMailStore.Windows.Inspector, has the
+    ''' method again) to close it, which raises the event.</summary>
     Public Class _Inspector
         Protected ReadOnly m_App As _Application
         Protected ReadOnly m_Item As Object
-        Public Event Close()
         Public Event Activate()
 
         Friend Sub New(app As _Application, item As Object)
@@ -524,17 +527,26 @@ Namespace Microsoft.Office.Interop.Outlook
             RaiseEvent Activate()
         End Sub
 
-        Public Sub Close_(SaveMode As OlInspectorClose)
+        Public Sub Close(SaveMode As OlInspectorClose)
             If SaveMode = OlInspectorClose.olSave Then CallByName(m_Item, "Save", CallType.Method)
-            RaiseEvent Close()
+            OnClose()
             m_App.Inspectors.Remove(Me)
+        End Sub
+
+        Protected Overridable Sub OnClose()
         End Sub
     End Class
 
     Public Class Inspector
         Inherits _Inspector
+        Public Shadows Event Close()
+
         Friend Sub New(app As _Application, item As Object)
             MyBase.New(app, item)
+        End Sub
+
+        Protected Overrides Sub OnClose()
+            RaiseEvent Close()
         End Sub
     End Class
 
@@ -564,7 +576,7 @@ Namespace Microsoft.Office.Interop.Outlook
             For Each i In m_List
                 If i.CurrentItem Is Item Then Return i
             Next
-            Dim ins As New Inspector(m_App, Item)
+            Dim ins As Inspector = New LocalMailStore.Windows.Inspector(m_App, Item)
             m_List.Add(ins)
             RaiseEvent NewInspector(ins)
             Return ins
@@ -608,5 +620,19 @@ Namespace Microsoft.Office.Interop.Outlook
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Return m_List.GetEnumerator()
         End Function
+    End Class
+End Namespace
+
+Namespace LocalMailStore.Windows
+    ''' <summary>The object an Inspector is at run time: TypeName "Inspector", and Close(SaveMode) for late-bound callers.</summary>
+    Public Class Inspector
+        Inherits Microsoft.Office.Interop.Outlook.Inspector
+        Friend Sub New(app As Microsoft.Office.Interop.Outlook._Application, item As Object)
+            MyBase.New(app, item)
+        End Sub
+
+        Public Shadows Sub Close(SaveMode As Microsoft.Office.Interop.Outlook.OlInspectorClose)
+            DirectCast(Me, Microsoft.Office.Interop.Outlook._Inspector).Close(SaveMode)
+        End Sub
     End Class
 End Namespace

@@ -277,7 +277,30 @@ Namespace Microsoft.Office.Interop.Outlook
         Private m_Pos As Integer
         Private m_FindFilter As ItemFilter
         Private m_FindPos As Integer
-        Public Event ItemAdd(Item As Object)
+        Public Delegate Sub ItemAddEventHandler(Item As Object)
+        Private m_ItemAdd As ItemAddEventHandler
+
+        ''' <summary>Raised when an item enters the folder (a new item saved there, Move/Copy into it);
+        ''' a restricted collection raises it for the items its filter lets through.</summary>
+        Public Custom Event ItemAdd As ItemAddEventHandler
+            AddHandler(value As ItemAddEventHandler)
+                If m_ItemAdd Is Nothing Then AddHandler m_Folder.ItemAdded, AddressOf OnItemAdded
+                m_ItemAdd = DirectCast([Delegate].Combine(m_ItemAdd, value), ItemAddEventHandler)
+            End AddHandler
+            RemoveHandler(value As ItemAddEventHandler)
+                m_ItemAdd = DirectCast([Delegate].Remove(m_ItemAdd, value), ItemAddEventHandler)
+                If m_ItemAdd Is Nothing Then RemoveHandler m_Folder.ItemAdded, AddressOf OnItemAdded
+            End RemoveHandler
+            RaiseEvent(Item As Object)
+                If m_ItemAdd IsNot Nothing Then m_ItemAdd(Item)
+            End RaiseEvent
+        End Event
+
+        Private Sub OnItemAdded(i As ItemData)
+            If m_Filter IsNot Nothing AndAlso Not m_Filter.Matches(i) Then Exit Sub
+            RaiseEvent ItemAdd(OutlookItem.Wrap(i, m_App))
+        End Sub
+
         Public Event ItemChange(Item As Object)
         Public Event ItemRemove()
 

@@ -9,7 +9,7 @@ Imports LocalMailStore
 Namespace Microsoft.Office.Interop.Outlook
 
     ''' <summary>What every Outlook item has; each field is kept by name in the item's data.</summary>
-    Public Class OutlookItem
+    Partial Public Class OutlookItem
         Public ReadOnly Data As ItemData
         Protected ReadOnly m_App As _Application
         Public Event Write(ByRef Cancel As Boolean)
@@ -675,7 +675,7 @@ Namespace Microsoft.Office.Interop.Outlook
         End Function
     End Class
 
-    Public Class ContactItem
+    Partial Public Class ContactItem
         Inherits OutlookItem
         Public Sub New(d As ItemData, app As _Application)
             MyBase.New(d, app)
@@ -944,7 +944,7 @@ Namespace Microsoft.Office.Interop.Outlook
         End Property
     End Class
 
-    Public Class AddressEntry
+    Partial Public Class AddressEntry
         Public Sub New(strName As String, strAddress As String)
             Name = strName : Address = strAddress
         End Sub
@@ -965,7 +965,7 @@ Namespace Microsoft.Office.Interop.Outlook
         End Function
     End Class
 
-    Public Class Recipient
+    Partial Public Class Recipient
         Public ReadOnly Data As RecipientData
         Private ReadOnly m_Item As ItemData
         Public Sub New(d As RecipientData, item As ItemData)

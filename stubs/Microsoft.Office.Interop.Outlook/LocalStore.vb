@@ -85,8 +85,10 @@ Namespace LocalMailStore
             If Folder Is Nothing Then Throw New InvalidOperationException("The item is in no folder.")
             If Not Props.ContainsKey("CreationTime") Then Props("CreationTime") = Date.Now
             Props("LastModificationTime") = Date.Now
-            If Not Folder.Items.Contains(Me) Then Folder.Items.Add(Me)
+            Dim blnNew = Not Folder.Items.Contains(Me)
+            If blnNew Then Folder.Items.Add(Me)
             Folder.Store.WriteItem(Me)
+            If blnNew Then Folder.OnItemAdded(Me)
         End Sub
 
         Public Sub Delete()
@@ -198,6 +200,13 @@ Namespace LocalMailStore
         Public Folders As New List(Of FolderData)
         Public Items As New List(Of ItemData)
         Friend DirPath As String = ""
+
+        ''' <summary>An item entered this folder (saved there new, moved or copied in); Outlook's Items.ItemAdd hangs on it.</summary>
+        Public Event ItemAdded(i As ItemData)
+
+        Friend Sub OnItemAdded(i As ItemData)
+            RaiseEvent ItemAdded(i)
+        End Sub
 
         ''' <summary>\\Store\Folder\Sub, as Outlook's FolderPath.</summary>
         Public ReadOnly Property FolderPath As String
@@ -396,6 +405,8 @@ Namespace LocalMailStore
                                 Dim h = md5.ComputeHash(System.Text.Encoding.UTF8.GetBytes(strFile))
                                 i.EntryID = "0000000" & BitConverter.ToString(h).Replace("-", "")
                             End Using
+                            ' Saved since: its own <EntryID>.xml stands for it (one copy).
+                            If File.Exists(Path.Combine(f.DirPath, i.EntryID & ".xml")) Then Continue For
                             If Not s.IsReadOnly Then i.SourceFile = strFile
                     End Select
                     If i IsNot Nothing Then i.Folder = f : f.Items.Add(i)

@@ -52,7 +52,7 @@ Public NotInheritable Class cELREVANLibLoader
     Inherits RedemptionLoaderBase
 End Class
 
-Public NotInheritable Class cAMTLibLoader
+Partial Public NotInheritable Class cAMTLibLoader
     Inherits RedemptionLoaderBase
 End Class
 

@@ -629,6 +629,13 @@ Namespace Redemption
             Return RDOMail.Wrap(l(l.Count - 1), m_Session)
         End Function
 
+        ''' <summary>A MAPITable over these items (ExecSQL).</summary>
+        Public ReadOnly Property MAPITable As Global.MAPITable
+            Get
+                Return New Global.MAPITable With {.Item = Me}
+            End Get
+        End Property
+
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Return List().Select(Function(i) RDOMail.Wrap(i, m_Session)).ToList().GetEnumerator()
         End Function

@@ -9,7 +9,7 @@ Imports Outlook = Microsoft.Office.Interop.Outlook
 
 Namespace Redemption
 
-    Public Class RDOMail
+    Partial Public Class RDOMail
         Inherits Outlook.MessageItemBase
         Private ReadOnly m_Session As RDOSession
         ''' <summary>The .msg file this message was read from (GetMessageFromMsgFile); Save writes it.</summary>
@@ -234,7 +234,7 @@ Namespace Redemption
     End Class
 
     ''' <summary>Redemption's Safe*Item: an Outlook item (Item) read without security prompts.</summary>
-    Public Class SafeItem
+    Partial Public Class SafeItem
         Private m_Item As Object
 
         Public Property Item As Object
