@@ -98,7 +98,7 @@ End Module
 
 Public Class ExportProcessTests
 
-    <Fact(Skip:="Waits for the Redemption stand-in: RDOItems.MAPITable.ExecSQL (the export reads the folder through it)")>
+    <Fact>
     Public Sub ExportFolder_WritesEachItemToTheDatabaseAndOpensTheViewer()
         Dim objFolder As Object = MakeFolder()
         Dim strPath As String = objFolder.FolderPath

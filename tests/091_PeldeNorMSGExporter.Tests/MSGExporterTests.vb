@@ -111,6 +111,51 @@ Public Class MSGExporterTests
     End Sub
 
     <Fact>
+    Public Sub MsgFolderAndAutomation_WhenReceived_PutsOutEachNewItem()
+        Dim strOut = F.NewFolder("received")
+        Dim objFolder As Outlook.MAPIFolder = Nothing
+        UiThread.Run(Sub()
+                         objFolder = F.Inbox.Parent.Folders.Add("Incoming " & Guid.NewGuid().ToString("N").Substring(0, 6))
+                         Dim frm As New frmAttachmentFolder With {.objOutlookFolder = objFolder, .strOutlookFolderPath = objFolder.FolderPath}
+                         frm.Show()
+                         frm.optSeparate.Checked = True
+                         frm.txtAttachmentFolderPathSeparate.Text = strOut
+                         frm.optAutoOutputWhenReceived.Checked = True
+                         frm.cmdOK.PerformClick()
+                         Dim objMail As Object = objFolder.Items.Add(Outlook.OlItemType.olMailItem)
+                         objMail.Subject = "Order 99"
+                         objMail.Save()
+                         UiThread.Pump(300)
+                         objGlobalSettings.objMonitoredFolders.dicList.Clear()
+                         RefreshMonitorMailFolders(True)
+                         WriteAttachmentFolderPathToRegistry(objFolder.FolderPath, "")
+                     End Sub)
+        Assert.Equal({"Order 99.msg"}, MsgFiles(strOut))
+        Assert.Equal("MEO", CStr(objFolder.Items(1).BillingInformation))
+    End Sub
+
+    <Fact>
+    Public Sub SummaryReport_ListsTheItemsOlderThanThePeriod()
+        Dim lstRows As New List(Of String)
+        Dim strResult As String = ""
+        UiThread.Run(Sub()
+                         F.SelectAll(F.Archive)
+                         Dim frm As New frmOldEmails
+                         frm.Show()
+                         frm.chkExcludeExportedItems.Checked = False
+                         frm.cmdShow.PerformClick()
+                         For Each li As ListViewItem In frm.Lv.Items
+                             lstRows.Add(li.Text.Substring(li.Text.IndexOf(" ") + 1))
+                         Next
+                         strResult = frm.lblResult.Text
+                         frm.Close()
+                     End Sub)
+        ' "This Year" is the default period: the two mails from 2020, not yesterday's.
+        Assert.Equal({"Old offer", "Old order"}, lstRows.OrderBy(Function(x) x).ToArray())
+        Assert.EndsWith(": (2)", strResult)
+    End Sub
+
+    <Fact>
     Public Sub MappedFoldersInfo_ListsEachFolderWithItsMsgFolder()
         Dim strGlobal = F.NewFolder("mapped")
         Dim dicRows As New Dictionary(Of String, String)
