@@ -31,7 +31,7 @@ L0:
         Dim intRetCode As Long
         Dim strArgs() As String
         Dim strToken As String = ""
-        Dim objRibbonAddinModule As AddinModule
+        Dim objRibbonAddinModule As Object
 
         If InStr(iMsg, "|") > 0 Then
             strArgs = Split(iMsg, "|")
