@@ -439,7 +439,7 @@ ErrorHandler:
     ''' Returns the moved Outlook item when intEmbedOption is 2, and the path of a temporary .htm
     ''' file otherwise. Returns Nothing when ID is 0 or those steps fail.
     ''' </summary>
-    Public Function ReplyKBToEmail(ByVal ouiOutGoingEmail, ByVal strCaseID As String, ByVal intEmbedOption As Integer, ByVal objMail) As Object
+    Public Function ReplyKBToEmail(ByVal ouiOutGoingEmail As Object, ByVal strCaseID As String, ByVal intEmbedOption As Integer, ByVal objMail As Object) As Object
         On Error GoTo ErrorHandler
         Dim retval As Object = Nothing
 
@@ -472,7 +472,7 @@ ErrorHandler:
     End Function
 
     ' Send Reply to Email/Shared Mail
-    Private Function ReplyToEmail(ByRef ouiOutGoingEmail, ByVal intEmbedOption As Integer, ByVal objMail, ByVal HasAttachments As Boolean) As Object
+    Private Function ReplyToEmail(ByRef ouiOutGoingEmail As Object, ByVal intEmbedOption As Integer, ByVal objMail As Object, ByVal HasAttachments As Boolean) As Object
         ' With intEmbedOption 2, body images are embedded by CID and the outgoing mail itself is
         ' rewritten. Any other value points images at the downloaded local files and writes the
         ' body to a temporary HTML file. Files not referenced in the body are attached to the mail
@@ -702,7 +702,7 @@ ErrorHandler:
     ''' subject falls back to Me.Subject when objMail is Nothing or has no subject. Once the Resume
     ''' Next inside the mail block runs, later errors are skipped rather than reported.
     ''' </summary>
-    Private Function SubstituteVariables(ByVal strBody As String, ByVal objMail, Optional ByVal blnTakeToAddress As Boolean = False) As String
+    Private Function SubstituteVariables(ByVal strBody As String, ByVal objMail As Object, Optional ByVal blnTakeToAddress As Boolean = False) As String
 1:      On Error GoTo ErrorHandler
 2:      Dim strReturn As String = strBody
 3:      Dim strURL As String = ""

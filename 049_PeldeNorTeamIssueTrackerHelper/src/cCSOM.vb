@@ -8,7 +8,7 @@ Imports System.IO
 ''' or GUID string and send one batch. On an authentication failure they may prompt and retry
 ''' against a rebuilt context.
 ''' </summary>
-Public Class cCSOM
+Partial Public Class cCSOM
     Private context As ClientContext
     ''' <summary>
     ''' Filled only by the ADFS paths, and used by the lists web service in claims mode.

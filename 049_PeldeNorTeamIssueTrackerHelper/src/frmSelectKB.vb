@@ -145,7 +145,7 @@ L0:
                             ' Both sides are trimmed before comparing. An article whose category
                             ' or type is missing from the team lists appears nowhere in the tree.
                             If Trim(objKB.ProblemCategory) = Trim(strCategory) And Trim(objKB.ProblemType) = Trim(strType) Then
-                                objTVNodeKB = objTVNodeType.Nodes.Add(objKB.ID, "[" & objKB.ID & "] " & objKB.Subject, "kb")
+                                objTVNodeKB = objTVNodeType.Nodes.Add(CStr(objKB.ID), "[" & objKB.ID & "] " & objKB.Subject, "kb")
                                 objTVNodeKB.Tag = CStr(objKB.ID)
                             End If
                         Next
@@ -171,7 +171,7 @@ L0:
             ' Articles with a blank category are added at the root, after all the categories.
             For Each objKB In dicList.Values
                 If Trim(objKB.ProblemCategory) = "" Then
-                    objTVNodeKB = tvKB.Nodes.Add(objKB.ID, "[" & objKB.ID & "] " & objKB.Subject, "kb")
+                    objTVNodeKB = tvKB.Nodes.Add(CStr(objKB.ID), "[" & objKB.ID & "] " & objKB.Subject, "kb")
                     objTVNodeKB.Tag = CStr(objKB.ID)
                 End If
             Next

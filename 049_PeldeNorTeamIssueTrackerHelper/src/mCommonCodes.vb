@@ -5,7 +5,7 @@ Imports System.IO.Pipes
 Imports System.IO
 Imports Microsoft.Office.Interop
 
-Module mCommonCodes
+Partial Public Module mCommonCodes
     ''' <summary>
     ''' Matched case-insensitively when moving processed items; items already in a folder of this
     ''' name are not moved.
@@ -2093,6 +2093,21 @@ End Function
         PrimaryTelephoneNumber
         RadioTelephoneNumber
         TTYTDDTelephoneNumber
+        'The admin's names for the same numbers
+        eAssistantTelephoneNumber = AssistantTelephoneNumber
+        eBusinessFaxNumber = BusinessFaxNumber
+        eBusinessTelephoneNumber = BusinessTelephoneNumber
+        eBusiness2TelephoneNumber = Business2TelephoneNumber
+        eCarTelephoneNumber = CarTelephoneNumber
+        eCompanyMainTelephoneNumber = CompanyMainTelephoneNumber
+        eHomeFaxNumber = HomeFaxNumber
+        eHomeTelephoneNumber = HomeTelephoneNumber
+        eHome2TelephoneNumber = Home2TelephoneNumber
+        eOtherTelephoneNumber = OtherTelephoneNumber
+        ePagerNumber = PagerNumber
+        ePrimaryTelephoneNumber = PrimaryTelephoneNumber
+        eRadioTelephoneNumber = RadioTelephoneNumber
+        eTTY_TDDTelephoneNumber = TTYTDDTelephoneNumber
     End Enum
 
 #Enable Warning BC42105 ' Function doesn't return a value on all code paths

@@ -229,7 +229,7 @@ L0:
         'NOTE: Yes/No = boolean, Text = String, Numbers = Integer, Date/Time = Date, value obtained: vartype(value)
         'Reference: https://msdn.microsoft.com/en-us/library/cc842258.aspx
         Dim objCustomField As Outlook.UserProperty = Nothing
-        Dim objFields As Outlook.ItemProperties = Nothing
+        Dim objFields As Outlook.UserProperties = Nothing
 
         If Not ouiItem Is Nothing Then
             On Error Resume Next
@@ -668,7 +668,7 @@ L1:
             If oua.Explorers.Count = 0 Then
                 oua.Explorers.Add(GetDefaultFolder(olDefaultFolder), Outlook.OlFolderDisplayMode.olFolderDisplayNormal)
             End If
-            oua.Explorers.Item(1).Activate()
+            CObj(oua.Explorers.Item(1)).Activate()
         End If
 
         Err.Clear()
@@ -960,7 +960,7 @@ L0:
         ' Outlook's window is activated by caption before PickFolder, and the caller's form is
         ' activated again afterwards. PickFolder returns Nothing when the user cancels.
         ouiCurrExplorer = oua.ActiveExplorer
-        ouiCurrExplorer.Activate()
+        CObj(ouiCurrExplorer).Activate()
         AppActivate(oua.ActiveWindow.caption)
         oufSelected = ounCurrNameSpace.PickFolder()
 
@@ -1381,7 +1381,7 @@ L0:
     'Returns:  String for enumerated value; else, the intValue, if unsuccessful
     'Assumes:  Property is VT_I4 with values 0 => n
     'Effects:  (none)
-    Public Function GetEnumString(ByVal strField As String, ByVal intValue) As String
+    Public Function GetEnumString(ByVal strField As String, ByVal intValue As Object) As String
 
         ' Field names match in any case. An unknown field returns intValue converted to a String.
         Select Case LCase(strField)

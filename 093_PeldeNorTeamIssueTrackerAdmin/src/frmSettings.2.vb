@@ -466,7 +466,7 @@ Partial Public Class frmSettings
 3360:    chkUploadAttachments_Action()
         '#EndHide
 
-3370:    txtLogoURL.Text = mVariables.objTeamSettings.FormLogoPath()
+3370:    txtLogoURL.Text = mVariables.objTeamSettings.FormLogoPath
 3380:    If txtLogoURL.Text <> "" Then
 3390:        picAMT.ImageLocation = txtLogoURL.Text
 3400:    End If

@@ -340,7 +340,7 @@ ErrHandler:
     ''' <summary>
     ''' Fills the controls from the stored settings through GetSettings.
     ''' </summary>
-    Private Sub frmSettings_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub frmSettings_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.TopMost = False
         Call GetSettings()
     End Sub
