@@ -665,7 +665,7 @@ LocalError:
         '
         strPath = Reflection.Assembly.GetExecutingAssembly.CodeBase
         '
-        strPath = Replace(strPath, "file:///", "")
+        strPath = New Uri(strPath).LocalPath
         strPath = Replace(strPath, "/", "\")
         strPath = fncGetFolderPath(strPath)
         '

@@ -8,7 +8,7 @@ Imports FarPoint.Win.Spread.CellType
 Imports FarPoint.CalcEngine
 Imports PeldeNor.PersonalTimeSheetCommon
 
-Module mMain
+Public Module mMain
     Public Const TOOLBARNAME As String = "Personal TimeSheet Manager Process"
 
     ''' <summary>

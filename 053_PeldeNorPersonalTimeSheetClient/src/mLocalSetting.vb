@@ -13,11 +13,11 @@ Module mLocalSetting
 30:     Dim objFolders As Object = Nothing
 
 40:     objFolders = objRdoSession.GetDefaultFolder(olTasks)
-50:     strSQL = "SELECT EntryID FROM FOLDER WHERE DueDate < '" & objRedemption.GetRedemptionFriendlyDate(Now(), True) & "' AND " & """" & "http://schemas.microsoft.com/mapi/string/{00020329-0000-0000-C000-000000000046}/ReportedID" & """" & " = ''"
+50:     strSQL = "SELECT EntryID FROM FOLDER WHERE DueDate < '" & GetRedemptionFriendlyDate(Now(), True) & "' AND " & """" & "http://schemas.microsoft.com/mapi/string/{00020329-0000-0000-C000-000000000046}/ReportedID" & """" & " = ''"
 60:     SearchFolderItemsOverDue(objFolders, strSQL)
 
 70:     objFolders = objRdoSession.GetDefaultFolder(olCalendar)
-80:     strSQL = "SELECT EntryID FROM FOLDER WHERE End < '" & objRedemption.GetRedemptionFriendlyDate(Now(), True) & "' AND " & """" & "http://schemas.microsoft.com/mapi/string/{00020329-0000-0000-C000-000000000046}/ReportedID" & """" & " = ''"
+80:     strSQL = "SELECT EntryID FROM FOLDER WHERE End < '" & GetRedemptionFriendlyDate(Now(), True) & "' AND " & """" & "http://schemas.microsoft.com/mapi/string/{00020329-0000-0000-C000-000000000046}/ReportedID" & """" & " = ''"
 90:     SearchFolderItemsOverDue(objFolders, strSQL)
 
 100:    objFolders = Nothing

@@ -305,7 +305,7 @@ L0:
 
                                 If sData <> "" Then
                                     dtTemp = fNZ(.GetText(lngRow, 1), VariantType.Date, False)
-                                    sTempMsg = Year(dtTemp) & "-" & Month(dtTemp) & "-" & Day(dtTemp)
+                                    sTempMsg = Year(dtTemp) & "-" & Month(dtTemp) & "-" & DateAndTime.Day(dtTemp)
                                     If objMySettings.DBChoice = enReportTo.ReportToAccess Then
                                         If sFields = "" Then
                                             sFields = "[" & sFieldName & "] = #" & CDate(sTempMsg) & "#"

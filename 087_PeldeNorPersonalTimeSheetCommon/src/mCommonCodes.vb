@@ -72,7 +72,7 @@ ERR_RTN:
     Public Sub UpdateProjectInfo(ByRef objList As cTasksPerProject)
         On Error GoTo ERR_RTN
 
-        Dim objProject As PeldeNor.PersonalTimeSheetCommon.cProject
+        Dim objProject As Global.PeldeNor.PersonalTimeSheetCommon.cProject
 
         ' Matched on the project's ListName; when there is no match, the colour and rate are left
         ' unchanged.
@@ -779,7 +779,7 @@ ERR_RTN:
         On Error GoTo ERR_RTN
 
         ' Parts are not zero-padded: month 3 and day 7 give "-3-7", not "-03-07".
-        strRet = Year(dtDate) & "-" & Month(dtDate) & "-" & Day(dtDate)
+        strRet = Year(dtDate) & "-" & Month(dtDate) & "-" & DateAndTime.Day(dtDate)
         Return strRet
 
         Exit Function

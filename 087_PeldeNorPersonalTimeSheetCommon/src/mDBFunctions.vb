@@ -820,7 +820,7 @@ PROC_ERR:
                     iAdminSections = eAdminSections.DatabaseSettings
 
                     ' Create a new instance of the Database Settings form
-                    fManagerSettingsDB = New PeldeNor.PersonalTimeSheetCommon.frmManagerSettingsDB
+                    fManagerSettingsDB = New Global.PeldeNor.PersonalTimeSheetCommon.frmManagerSettingsDB
 
                     ' open a new form that asks user to create a new db or connect to an existing db.
                     fManagerSettingsDB.ShowDialog()
@@ -2350,7 +2350,7 @@ PROC_ERR:
             strMonth = "0" & strMonth
         End If
 
-        strDay = Day(dtDate)
+        strDay = DateAndTime.Day(dtDate)
 
         If Len(strDay) = 1 Then
             strDay = "0" & strDay

@@ -350,7 +350,7 @@ ErrHandler:
         Dim dtCreated As Date
 30:     If ouiApp Is Nothing Then Exit Function
 40:     dtCreated = ouiApp.CreationTime
-50:     If Year(dtCreated) = Year(Now) And Month(dtCreated) = Month(Now) And Day(dtCreated) = Day(Now) And Hour(dtCreated) = Hour(Now) And Minute(dtCreated) = Minute(Now) Then
+50:     If Year(dtCreated) = Year(Now) And Month(dtCreated) = Month(Now) And DateAndTime.Day(dtCreated) = DateAndTime.Day(Now) And Hour(dtCreated) = Hour(Now) And Minute(dtCreated) = Minute(Now) Then
 60:         IsJustCreated = True
 70:     End If
 ExitPoint:

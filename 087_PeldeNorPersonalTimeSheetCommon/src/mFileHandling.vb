@@ -245,13 +245,13 @@ L0:
         On Error Resume Next
         If intImgCount > 0 Then
             For intCounter = 1 To intImgCount
-                intImgPoint = InStr(intImgPoint, strTempBody, "<img")
-                intSrcStart = InStr(intImgPoint, strTempBody, "src=""")
+                intImgPoint = InStr(CInt(intImgPoint), strTempBody, "<img")
+                intSrcStart = InStr(CInt(intImgPoint), strTempBody, "src=""")
                 strDelimiter = """"
 
                 If intSrcStart = 0 Then
                     'Try another delimiter
-                    intSrcStart = InStr(intImgPoint, strTempBody, "src='")
+                    intSrcStart = InStr(CInt(intImgPoint), strTempBody, "src='")
                     strDelimiter = "'"
                 End If
 

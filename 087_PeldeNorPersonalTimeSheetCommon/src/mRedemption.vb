@@ -321,7 +321,7 @@ L0:
         ' Get the Day
         '
 
-        Dim strDay As String = Day(dtDate)
+        Dim strDay As String = DateAndTime.Day(dtDate)
 
         If Len(strDay) = 1 Then
             strDay = "0" & strDay
@@ -377,7 +377,7 @@ L0:
         ' Get the Day
         '
 
-        Dim strDay As String = Day(dtDate)
+        Dim strDay As String = DateAndTime.Day(dtDate)
         If Len(strDay) = 1 Then
             strDay = "0" & strDay
         End If

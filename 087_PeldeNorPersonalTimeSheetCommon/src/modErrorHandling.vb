@@ -2,7 +2,7 @@ Imports System.Data.SqlClient
 Imports System.Text
 
 
-Module modErrorHandling
+Public Module modErrorHandling
     Public strErrorMessage As String
     Public blnAddinMode As Boolean = False
 

@@ -215,7 +215,7 @@ Namespace AddinExpress.OL
     End Class
 
     ''' <summary>Keeps the form items of an add-in; OnInitialize is raised when the add-in connects.</summary>
-    Public Class ADXOlFormsManager
+    Partial Public Class ADXOlFormsManager
         Inherits Component
         Public Delegate Sub ADXOlFormsManagerInitialize_EventHandler()
         Public Event OnInitialize As ADXOlFormsManagerInitialize_EventHandler

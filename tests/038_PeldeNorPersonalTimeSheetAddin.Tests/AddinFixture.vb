@@ -1,0 +1,95 @@
+Imports System.IO
+Imports Microsoft.Win32
+Imports Outlook = Microsoft.Office.Interop.Outlook
+Imports PeldeNor.PersonalTimeSheetAddin
+
+''' <summary>
+''' Outlook's part, as the host example plays it: a mail store whose calendar holds a 90-minute
+''' appointment of today tagged with a project and an activity, the time sheet database set up in
+''' its Access form (the registry pointing at a folder with PersonalTimeSheet.mdb, as the Manager
+''' leaves it), and the add-in module connected and started. HKCU\Software\PeldeNor\PTO is cleared
+''' before and after.
+''' </summary>
+Public Class AddinFixture
+    Implements IDisposable
+
+    Public ReadOnly Root As String = Path.Combine(Path.GetTempPath(), "pto-addin-tests-" & Guid.NewGuid().ToString("N"))
+    Public App As Outlook.Application
+    Public AddinModule As AddinModule
+    Public Calendar As Outlook.MAPIFolder
+    Public DBFolder As String
+
+    Sub New()
+        Environment.SetEnvironmentVariable("MAILSTORE_ROOT", Path.Combine(Root, "store"))
+        LocalMailStore.StoreManager.Reset()
+        Registry.CurrentUser.DeleteSubKeyTree("Software\PeldeNor\PTO", False)
+        DBFolder = Path.Combine(Root, "db")
+        Directory.CreateDirectory(DBFolder)
+        ' the database as the Manager creates it (fncCopyNewMDBToFile writes the library's script)
+        Using s = GetType(cDBSettings).Assembly.GetManifestResourceStream("PersonalTimeSheet.sql")
+            Using f = File.Create(Path.Combine(DBFolder, "PersonalTimeSheet.mdb"))
+                s.CopyTo(f)
+            End Using
+        End Using
+        mCommonCodes.WriteSettingToRegistry("", "DBChoice", "0")
+        mCommonCodes.WriteSettingToRegistry("", "DBConnectionString", DBFolder)
+        Registry.CurrentUser.OpenSubKey("Software\PeldeNor\PTO", True).Flush()
+        UiThread.Run(Sub()
+                         App = New Outlook.Application()
+                         Calendar = App.GetNamespace("MAPI").GetDefaultFolder(Outlook.OlDefaultFolders.olFolderCalendar)
+                         Dim objAppt As Outlook.AppointmentItem = Calendar.Items.Add(Outlook.OlItemType.olAppointmentItem)
+                         objAppt.Subject = "Design review"
+                         objAppt.Start = Today.AddHours(9)
+                         objAppt.End = Today.AddHours(10).AddMinutes(30)
+                         objAppt.UserProperties.Add("ProjectValue", Outlook.OlUserPropertyType.olText).Value = "Website"
+                         objAppt.UserProperties.Add("ActivityValue", Outlook.OlUserPropertyType.olText).Value = "Design"
+                         objAppt.Save()
+                         AddinModule = New AddinModule()
+                         AddinModule.HostConnect(App)
+                         AddinModule.HostCreateRibbon("Microsoft.Outlook.Explorer")
+                         AddinModule.HostStartupComplete()
+                         UiThread.Pump(6000)
+                         UiThread.Pump(300)
+                     End Sub)
+    End Sub
+
+    ''' <summary>Shows the folder in the explorer and selects all its items, as a person does.</summary>
+    Public Sub SelectAll(objFolder As Outlook.MAPIFolder)
+        Dim objExplorer = objFolder.GetExplorer()
+        objExplorer.ClearSelection()
+        For Each objItem In objFolder.Items
+            objExplorer.AddToSelection(objItem)
+        Next
+    End Sub
+
+    ''' <summary>The add-in's ribbon control of that name.</summary>
+    Public Function Control(strName As String) As Object
+        Return GetType(AddinModule).GetProperty(strName, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public).GetValue(AddinModule)
+    End Function
+
+    ''' <summary>A query on the database file; empty while it is still the script (not opened yet).</summary>
+    Public Function ReadTable(ByVal strSql As String) As DataTable
+        Dim dt As New DataTable
+        Dim arrHead(14) As Byte
+        Using fs As FileStream = File.Open(Path.Combine(DBFolder, "PersonalTimeSheet.mdb"), FileMode.Open, FileAccess.Read, FileShare.ReadWrite)
+            fs.Read(arrHead, 0, 15)
+        End Using
+        If System.Text.Encoding.ASCII.GetString(arrHead) <> "SQLite format 3" Then Return dt
+        Using c As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & Path.Combine(DBFolder, "PersonalTimeSheet.mdb"))
+            c.Open()
+            Using da As New Mono.Data.Sqlite.SqliteDataAdapter(strSql, c)
+                da.Fill(dt)
+            End Using
+        End Using
+        Return dt
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Try
+            UiThread.Run(Sub() AddinModule.HostDisconnect())
+        Finally
+            Registry.CurrentUser.DeleteSubKeyTree("Software\PeldeNor\PTO", False)
+            Try : Directory.Delete(Root, True) : Catch : End Try
+        End Try
+    End Sub
+End Class
