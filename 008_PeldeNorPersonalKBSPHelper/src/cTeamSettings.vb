@@ -48,7 +48,7 @@ Public Class cTeamSettings
     ''' </summary>
     Public ProblemCategoriesList As List(Of String)
     Public ProblemTypesList As List(Of String)
-    Public objProblemTypesAllList As New cSingleList
+    Public objProblemTypesAllList As New PeldeNor.PersonalKBHelper.cPlainList
     Public MessageTemplates As New cMessageTemplates
     Public intUseDedicatedRibbonTabExplorer As Integer
     Public intUseDedicatedRibbonTabInspector As Integer
@@ -314,12 +314,12 @@ GlobalErrorHandler:
         '***********************************************************************
 10:     On Error GoTo GlobalErrorHandler
 
-20:     strDateFormat = Globalization.CultureInfo.CurrentCulture.DateTimeFormat.ShortDatePattern
+20:     strDateFormat = System.Globalization.CultureInfo.CurrentCulture.DateTimeFormat.ShortDatePattern
 30:     If strDateFormat = "" Then
             ' Used only when the current culture gives an empty short date pattern.
             strDateFormat = "M/d/yyyy"
         End If
-40:     strTimeFormat = Globalization.CultureInfo.CurrentCulture.DateTimeFormat.ShortTimePattern
+40:     strTimeFormat = System.Globalization.CultureInfo.CurrentCulture.DateTimeFormat.ShortTimePattern
 50:     If strTimeFormat = "" Then
             ' Used only when the current culture gives an empty short time pattern.
             strTimeFormat = "h:mm:ss tt"
@@ -376,7 +376,7 @@ GlobalErrorHandler:
 
 80:     If (dicProblemCategories.dicList.Count > 0) Then
 90:         ReDim colCategory(dicProblemCategories.dicList.Count - 1)
-100:        For Each strItem As String In dicProblemCategories.dicList.Values
+100:        For Each strItem As String In dicProblemCategories.dicList.Keys
 110:            strCategory = DecodeValue(Trim$(strItem))
 120:            colCategory(i) = New cSingleList
 130:            colCategory(i).ListName = strCategory

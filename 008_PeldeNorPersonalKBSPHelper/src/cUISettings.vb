@@ -16,7 +16,7 @@ Public Class cUISettings
     Public SelectKB_SendDirectly As Integer
     Public SelectKB_ArticleNaming As Integer
     Public SelectKB_SelectedFormat As Integer
-    Public SelectKB_SharePointLists As New cSingleList  ' site1|list1
+    Public SelectKB_SharePointLists As New PeldeNor.TeamIssueTrackerHelper.cSingleList  ' site1|list1
     Public SelectedKB_Orientation As Integer
 
     ' list of problem types/Categories

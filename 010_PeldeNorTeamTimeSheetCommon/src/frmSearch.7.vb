@@ -68,7 +68,7 @@ Partial Public Class frmSearch
         On Error GoTo L0
 20:
         Dim lstKey = CStr(Me.cboCustomFieldNames.SelectedItem)
-        Dim objCustomList As PeldeNor.TeamTimeSheetClassLibrary.cCustomList
+        Dim objCustomList As cCustomList
 30:
 40:
         ' Cleared before the lookup, so a name with no list never keeps the previous field's

@@ -934,7 +934,7 @@ ErrHandler:
     Public Function ToTeamTimeSheetDateFormat(ByVal dtDate As Date) As String
 10:     Dim strDate As String
 20:     On Error GoTo ErrHandler
-30:     strDate = Year(dtDate) & "-" & Month(dtDate) & "-" & Day(dtDate)
+30:     strDate = Year(dtDate) & "-" & Month(dtDate) & "-" & DateAndTime.Day(dtDate)
 40:     Return strDate
 ErrHandler:
 60:     Call subGlobalErrorHandler(Err, Erl(), "Global.ToTeamTimeSheetDateFormat", "")

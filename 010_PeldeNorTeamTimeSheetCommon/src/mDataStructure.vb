@@ -434,7 +434,7 @@ LogError:
 
 60:     dateLoop = ouiApp.CreationTime
 
-70:     If Year(dateLoop) = Year(Now) And Month(dateLoop) = Month(Now) And Day(dateLoop) = Day(Now) And Hour(dateLoop) = Hour(Now) And Minute(dateLoop) = Minute(Now) Then
+70:     If Year(dateLoop) = Year(Now) And Month(dateLoop) = Month(Now) And DateAndTime.Day(dateLoop) = DateAndTime.Day(Now) And Hour(dateLoop) = Hour(Now) And Minute(dateLoop) = Minute(Now) Then
 80:         bFlag = True
 90:     End If
 

@@ -21,7 +21,7 @@ Public Module mListViewFunctions
 
 	Public Sub SortListViewGroups(ByRef LV As ListView, ByVal RequiredSortOrder As SortOrder)
 10:			On Error GoTo L0
-20:			Dim SortList As List(Of ListViewGroup) = (From it As ListViewGroup In LV.Groups).ToList
+20:			Dim SortList As List(Of ListViewGroup) = LV.Groups.Cast(Of ListViewGroup)().ToList
 
 30:			SortList.Sort(New groupSorter(RequiredSortOrder))
 

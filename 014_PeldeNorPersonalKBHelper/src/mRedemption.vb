@@ -464,7 +464,13 @@ L1:
             objRdoSession = RedemptionLoaded.new_RDOSession
             If Not objRdoSession Is Nothing Then
                 objRdoSession.AuthKey = REDEMPTIONKEY
-                objRdoSession.MAPIOBJECT = ounCurrNameSpace.MAPIOBJECT
+                ' Inside Outlook the session shares Outlook's MAPI session; a client process
+                ' without Outlook logs on by itself.
+                If ounCurrNameSpace Is Nothing Then
+                    objRdoSession.Logon()
+                Else
+                    objRdoSession.MAPIOBJECT = ounCurrNameSpace.MAPIOBJECT
+                End If
 
                 If Err.Number = 0 Then
                     StartRdoSession = True
@@ -588,7 +594,7 @@ L1:
         Dim strMonth As String = Month(dtDate)
         If Len(strMonth) = 1 Then strMonth = "0" & strMonth
 
-        Dim strDay As String = Day(dtDate)
+        Dim strDay As String = DateAndTime.Day(dtDate)
         If Len(strDay) = 1 Then strDay = "0" & strDay
         Return Year(dtDate) & "-" & strMonth & "-" & strDay & " " & strTime
 
@@ -612,7 +618,7 @@ L0:
         strMonth = Month(dtDate)
         If Len(strMonth) = 1 Then strMonth = "0" & strMonth
 
-        strDay = Day(dtDate)
+        strDay = DateAndTime.Day(dtDate)
         If Len(strDay) = 1 Then strDay = "0" & strDay
         Return Year(dtDate) & "-" & strMonth & "-" & strDay & " " & strTime
 

@@ -435,7 +435,7 @@ Err_Handler:
                             'Dont move the item to communicate via MAPI to avoid attachments missing
 1930:                       If lngCount > 0 Then
 1940:                           Dim objNewItemParent As Object = Nothing
-1950:                           objNewItemParent = MoveToDraftAndBackToOpenFolderRDO(KBPostitem)
+1950:                           objNewItemParent = mRedemption.MoveToDraftAndBackToOpenFolderRDO(KBPostitem)
 1960:                           If Not objNewItemParent Is Nothing Then
 1970:                               KBPostitem = objNewItemParent
 1980:                           End If

@@ -61,7 +61,7 @@ err_Renamed:
     ''' Always refetches the body and attachment flag from SharePoint first, so values set on this
     ''' object beforehand are replaced. The return value is that of ReplyToEmail.
     ''' </summary>
-    Public Function ReplyKBToEmail(ByVal ouiOutGoingEmail, ByVal strCaseID As String, ByVal intEmbedOption As Integer, ByVal objMail) As Object
+    Public Function ReplyKBToEmail(ByVal ouiOutGoingEmail As Object, ByVal strCaseID As String, ByVal intEmbedOption As Integer, ByVal objMail As Object) As Object
 10:     On Error GoTo err_Renamed
 20:     Dim StrAdditionalAttachment As Object = Nothing
 
@@ -107,7 +107,7 @@ err_Renamed:
     ''' template is used, Me.HTMLBody is overwritten with the rewritten body before substitution, so
     ''' KB_BODY expands to the CID or local-path version.
     ''' </summary>
-    Private Function ReplyToEmail(ByRef ouiOutGoingEmail, ByVal intEmbedOption As Integer, ByVal objMail, ByVal HasAttachments As Boolean) As Object
+    Private Function ReplyToEmail(ByRef ouiOutGoingEmail As Object, ByVal intEmbedOption As Integer, ByVal objMail As Object, ByVal HasAttachments As Boolean) As Object
 
 10:     On Error GoTo err_Renamed
         Dim FileName As String
@@ -255,7 +255,7 @@ err_Renamed:
     ''' a template only the link is inserted. Either goes above the existing body, separated by two
     ''' line breaks. Errors before the On Error line reach the caller instead of the global handler.
     ''' </summary>
-    Public Function InsertKBURLIntoEmail(ByVal strCaseID As String, ByRef ouiOutGoingEmail, ByVal ouiOriginalEmail As Object) As Object
+    Public Function InsertKBURLIntoEmail(ByVal strCaseID As String, ByRef ouiOutGoingEmail As Object, ByVal ouiOriginalEmail As Object) As Object
         Dim strOldBodyContent As String
 
         Dim strURL As String
@@ -301,7 +301,7 @@ err_Renamed:
     Public Function DateToString(ByVal dt As Date) As String
 10:     On Error GoTo err_Renamed
 
-20:     DateToString = Year(dt) & vbTab & Month(dt) & vbTab & Day(dt) & vbTab & Hour(dt) & vbTab & Minute(dt)
+20:     DateToString = Year(dt) & vbTab & Month(dt) & vbTab & DateAndTime.Day(dt) & vbTab & Hour(dt) & vbTab & Minute(dt)
 
         Exit Function
 err_Renamed:

@@ -96,7 +96,7 @@ Partial Public Class cKB
 
         End If
 
-        Dim objMapping As cMapping
+        Dim objMapping As PeldeNor.TeamIssueTrackerHelper.cMapping
 
 130:    listCustomFields.Add("ID")
 140:    listCustomFields.Add("Created")
@@ -271,7 +271,7 @@ L0:
 
 490:    Dim shortValue As String = ""
 
-500:    For Each objMapping As cMapping In mVariables.objSelectedConfigureList.Mappings.dicList.Values
+500:    For Each objMapping As PeldeNor.TeamIssueTrackerHelper.cMapping In mVariables.objSelectedConfigureList.Mappings.dicList.Values
 
 510:        If objMapping IsNot Nothing Then
 
@@ -433,7 +433,7 @@ L0:
 30:
 40:
 
-50:     Dim itmMapping As cMapping
+50:     Dim itmMapping As PeldeNor.TeamIssueTrackerHelper.cMapping
         ' Reset to "" for every mapping so a value never carries over from the previous field.
         Dim ovVarValue As Object
 70:     Dim isExisting As Boolean = False
@@ -614,7 +614,7 @@ L0:
 
 60:     If mVariables.objSelectedConfigureList.Mappings.dicList.Count > 0 Then
 
-            Dim itmMapping As cMapping
+            Dim itmMapping As PeldeNor.TeamIssueTrackerHelper.cMapping
             Dim ovVarValue As Object
 
 100:        For Each itmMapping In mVariables.objSelectedConfigureList.Mappings.dicList.Values

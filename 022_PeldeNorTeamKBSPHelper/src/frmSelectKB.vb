@@ -405,7 +405,7 @@ L0:
                 ' each search. Running this twice on the same root would add a second suffix.
                 ndRootParent.Text = ndRootParent.Text & " (" & intKBCount & ")"
 
-140:            For Each strCategory In objTeamSettings.dicProblemCategories.dicList.Values
+140:            For Each strCategory In objTeamSettings.dicProblemCategories.dicList.Keys
 
 150:                ndCategory = ndRootParent.Nodes.Add(strCategory, strCategory, "category")
 160:                ndCategory.Tag = "category"
@@ -428,7 +428,7 @@ L0:
 220:                        If Trim(objKB.ProblemCategory) = Trim(strCategory) And
                                Trim(objKB.ProblemType) = Trim(strType) Then
 
-230:                            ndArticle = ndType.Nodes.Add(objKB.ID, "[KB " & objKB.ID & "] " & objKB.Subject, strImageKey)
+230:                            ndArticle = ndType.Nodes.Add(CStr(objKB.ID), "[KB " & objKB.ID & "] " & objKB.Subject, strImageKey)
 240:                            ndArticle.Tag = CStr(objKB.ID)
 
 250:                            col_del.Add(CStr(objKB.ID))
@@ -471,7 +471,7 @@ L0:
 
 510:                If Trim(objKB.ProblemCategory) = "" Then
 
-520:                    ndArticle = ndRootParent.Nodes.Add(objKB.ID, "[KB " & objKB.ID & "] " & objKB.Subject, strImageKey)
+520:                    ndArticle = ndRootParent.Nodes.Add(CStr(objKB.ID), "[KB " & objKB.ID & "] " & objKB.Subject, strImageKey)
 530:                    ndArticle.Tag = CStr(objKB.ID)
 
 540:                Else
@@ -504,13 +504,13 @@ L0:
 
 710:                            If Not ndType Is Nothing Then
 
-720:                                ndArticle = ndType.Nodes.Add(objKB.ID, "[KB " & objKB.ID & "] " & objKB.Subject, strImageKey)
+720:                                ndArticle = ndType.Nodes.Add(CStr(objKB.ID), "[KB " & objKB.ID & "] " & objKB.Subject, strImageKey)
 730:                                ndArticle.Tag = CStr(objKB.ID)
 
 740:                            End If
 
 750:                        Else
-760:                            ndArticle = ndCategory.Nodes.Add(objKB.ID, "[KB " & objKB.ID & "] " & objKB.Subject, strImageKey)
+760:                            ndArticle = ndCategory.Nodes.Add(CStr(objKB.ID), "[KB " & objKB.ID & "] " & objKB.Subject, strImageKey)
 770:                            ndArticle.Tag = CStr(objKB.ID)
 
 780:                        End If

@@ -41,7 +41,7 @@ Epic_Fail:
 
 10:     On Error GoTo Epic_Fail
 
-20:     Return Year(dt) & ControlChars.Tab & Month(dt) & ControlChars.Tab & Day(dt) & ControlChars.Tab & Hour(dt) & ControlChars.Tab & Minute(dt)
+20:     Return Year(dt) & ControlChars.Tab & Month(dt) & ControlChars.Tab & DateAndTime.Day(dt) & ControlChars.Tab & Hour(dt) & ControlChars.Tab & Minute(dt)
 
         Exit Function
 
@@ -89,7 +89,7 @@ Epic_Fail:
 
 10:     On Error GoTo Epic_Fail
 
-20:     Return Year(dt) & "-" & Month(dt) & "-" & Day(dt)
+20:     Return Year(dt) & "-" & Month(dt) & "-" & DateAndTime.Day(dt)
 
         Exit Function
 

@@ -22,7 +22,7 @@ Public Module mKB
 40:     Dim intNewItemID As Integer = 0
 50:     Dim bNewItem As Boolean = False
 60:     On Error Resume Next
-70:     oMail = GetItemFromID_RDO(EntryID, StoreID)
+70:     oMail = mRedemption.GetItemFromID_RDO(EntryID, StoreID)
 80:     Err.Clear()
 90:     On Error GoTo Epic_Fail
 
@@ -40,7 +40,7 @@ Public Module mKB
                 End If
 190:            If intNewItemID > 0 Then
 200:                On Error Resume Next
-210:                DeleteItemFromOutlookPermanentlyRDO(oMail)
+210:                mRedemption.DeleteItemFromOutlookPermanentlyRDO(oMail)
 220:                ReleaseCOM(oMail)
 230:                oMail = Nothing
 

@@ -5,7 +5,7 @@
 ''' reference or the build fails. Text in square brackets is a placeholder token filled in at
 ''' runtime; keep each token spelled exactly as written when rewording.
 ''' </summary>
-Module mLanguages
+Public Module mLanguages
 
     ''' <summary>
     ''' [TEMPLATE_NAME] is the only token and sits inside single quotes in the text.

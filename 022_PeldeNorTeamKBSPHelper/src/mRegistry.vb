@@ -9,7 +9,7 @@ Imports System.Math
 ''' Helpers for reading, writing, probing and deleting registry keys. Each maps a RegistryHive value
 ''' to its root key, and a hive not listed in the Select leaves the root key as Nothing.
 ''' </summary>
-Module mRegistry
+Public Module mRegistry
   
   
   #Region "  Write Value In Registry       "

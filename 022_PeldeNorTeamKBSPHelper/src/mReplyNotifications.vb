@@ -1,4 +1,4 @@
-Module mReplyNotifications
+Public Module mReplyNotifications
 
   ''' <summary>
   ''' Must equal the number of members in enNotificationReply (0 to 2).

@@ -1,6 +1,6 @@
 Imports Microsoft.Office.Interop.Outlook
 Imports System.Windows.Forms
-Module mReplyToTickets
+Public Module mReplyToTickets
 
   ''' <summary>
   ''' Builds the reply body from the ticket and adds its files. Files referenced in the body are

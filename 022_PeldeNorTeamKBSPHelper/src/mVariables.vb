@@ -3,7 +3,7 @@ Imports PeldeNor.TeamKBSPHelper.FormAuthenticationService
 ''' <summary>
 ''' Process-wide shared state; each field stays Nothing until assigned.
 ''' </summary>
-Module mVariables
+Public Module mVariables
    Public CommonConfiguredLists As cConfiguredLists
    Public objSelectedConfigureList As cConfiguredList
    Public objMySettings As cMySettings

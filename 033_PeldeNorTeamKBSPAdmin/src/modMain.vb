@@ -73,7 +73,8 @@ Public Module modMain
 270:
             End If
 280:        showProgressDialog()
-290:        blnValidSession = objTeamSettings.ReadSettingsData(False)
+            ShareSettingsWithTeamHelper()
+290:        blnValidSession = objTeamSettings.ReadSettingsData()
 
 300:        If blnValidSession = True Then
 310:            objUISettings = New cUISettings
@@ -130,6 +131,7 @@ Public Module modMain
                                 ' top of the loop.
                                 Continue Do
                             End If
+                            ShareSettingsWithTeamHelper()
 690:                        fCommonMappingDialog = New fCommonMappings
 700:                        fCommonMappingDialog.ConfigureListSetting = objConfigureList
 710:                        fCommonMappingDialog.LoadForm(blnNew)
@@ -205,6 +207,7 @@ Err_Handler:
 10:     On Error GoTo Err_Handler
 
 20:     iAdminSections = iLocalAdminSections
+            ShareSettingsWithTeamHelper()
 30:     Select Case iLocalAdminSections
             Case eAdminSections.SharePointSettingsList
 40:             Dim objSettings As New frmManagerSettings

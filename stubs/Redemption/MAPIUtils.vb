@@ -10,6 +10,8 @@ Namespace Redemption
     Public Class MAPIUtils
         Public Property AuthKey As String = ""
         Private Shared ReadOnly m_NamedTags As New Dictionary(Of String, Integer)(StringComparer.OrdinalIgnoreCase)
+        Private Shared ReadOnly m_PublicNames As New Dictionary(Of Integer, String)
+        Private Const PS_PUBLIC_STRINGS As String = "{00020329-0000-0000-C000-000000000046}"
 
         Private Shared Function MailOf(Item As Object) As RDOMail
             Dim r = TryCast(Item, RDOMail)
@@ -27,9 +29,20 @@ Namespace Redemption
                 If Not m_NamedTags.TryGetValue(strKey, intTag) Then
                     intTag = (&H8000 + m_NamedTags.Count) << 16
                     m_NamedTags(strKey) = intTag
+                    If String.Equals(GUID, PS_PUBLIC_STRINGS, StringComparison.OrdinalIgnoreCase) Then m_PublicNames((intTag >> 16) And &HFFFF) = CStr(ID)
                 End If
                 Return intTag
             End SyncLock
+        End Function
+
+        ''' <summary>The name of the public-strings named property whose tag this is (type bits ignored), or Nothing.</summary>
+        Friend Shared Function PublicStringName(PropTag As Object) As String
+            If PropTag Is Nothing OrElse TypeOf PropTag Is String OrElse Not IsNumeric(PropTag) Then Return Nothing
+            Dim strName As String = Nothing
+            SyncLock m_NamedTags
+                m_PublicNames.TryGetValue(CInt((CLng(PropTag) >> 16) And &HFFFF), strName)
+            End SyncLock
+            Return strName
         End Function
 
         Public Function HrGetOneProp(Item As Object, PropTag As Integer) As Object

@@ -7,21 +7,12 @@ Imports LocalMailStore
 Namespace Redemption
     Partial Public Class RDOMail
 
-        Private Const PS_PUBLIC_STRINGS As String = "{00020329-0000-0000-C000-000000000046}"
-
         ''' <summary>
         ''' The tag of a named property (the same numbering as MAPIUtils.GetIDsFromNames). For the
         ''' public-strings set the item's user property of that name is what Fields(tag) reads.
         ''' </summary>
         Public Function GetIDsFromNames(GUID As String, ID As Object, Optional bCreate As Object = Nothing) As Integer
-            Dim intTag As Integer = New MAPIUtils().GetIDsFromNames(Me, GUID, ID, bCreate)
-            If String.Equals(GUID, PS_PUBLIC_STRINGS, StringComparison.OrdinalIgnoreCase) Then
-                Dim strHex As String = "0x" & ((intTag >> 16) And &HFFFF).ToString("X4")
-                For Each u In Data.UserProps
-                    If String.Equals(u.Name, CStr(ID), StringComparison.OrdinalIgnoreCase) Then Data.SetProp(strHex, u.Value)
-                Next
-            End If
-            Return intTag
+            Return New MAPIUtils().GetIDsFromNames(Me, GUID, ID, bCreate)
         End Function
 
         Public Property Duration As Integer

@@ -187,6 +187,11 @@ Namespace Redemption
         ''' <summary>A field by MAPI property tag (PR_SUBJECT = &amp;H0037001F …) or by name.</summary>
         Default Public Property Fields(PropTag As Object) As Object
             Get
+                Dim strUser = MAPIUtils.PublicStringName(PropTag)
+                If strUser IsNot Nothing Then
+                    Dim u = UserPropOf(strUser)
+                    Return If(u Is Nothing, Nothing, u.Value)
+                End If
                 Dim strName = FieldName(PropTag)
                 Select Case strName
                     Case "To", "CC", "BCC" : Return ItemFilter.FieldValue(Data, strName)
@@ -197,6 +202,17 @@ Namespace Redemption
                 Return Data.GetProp(strName)
             End Get
             Set(value As Object)
+                Dim strUser = MAPIUtils.PublicStringName(PropTag)
+                If strUser IsNot Nothing Then
+                    Dim u = UserPropOf(strUser)
+                    If u Is Nothing Then
+                        ' olDateTime, olYesNo, olNumber, else olText
+                        u = New UserPropData With {.Name = strUser, .Type = If(TypeOf value Is Date, 5, If(TypeOf value Is Boolean, 6, If(value IsNot Nothing AndAlso Not TypeOf value Is String AndAlso IsNumeric(value), 3, 1)))}
+                        Data.UserProps.Add(u)
+                    End If
+                    u.Value = value
+                    Exit Property
+                End If
                 Dim strName = FieldName(PropTag)
                 Select Case strName
                     Case "To", "CC", "BCC" : CallByName(Me, strName, CallType.Let, value)
@@ -204,6 +220,11 @@ Namespace Redemption
                 End Select
             End Set
         End Property
+
+        ''' <summary>The item's user property of that name (a public-strings named property), or Nothing.</summary>
+        Private Function UserPropOf(strName As String) As UserPropData
+            Return Data.UserProps.Find(Function(u) String.Equals(u.Name, strName, StringComparison.OrdinalIgnoreCase))
+        End Function
 
         Private Shared Function FieldName(PropTag As Object) As String
             Dim intTag As Integer

@@ -1,0 +1,100 @@
+''' <summary>
+''' Writing a KB to its SharePoint list and the printable page of a KB: the list's field mappings
+''' (objSelectedConfigureList.Mappings) carry each Outlook-side value of dicList to its column.
+''' </summary>
+Partial Public Class cKB
+
+    ''' <summary>
+    ''' Creates the KB as a new item of the list in use, or updates the item of this KB's ID (a
+    ''' KB whose ID is no longer in the list is created anew). Returns the item's ID, 0 on failure.
+    ''' </summary>
+    Public Function ToSharePoint(ByVal iOperationMode As mSharePoint.SharePointActionMode, ByVal blnMailItem As Boolean, ByVal objMailItem As Object) As Integer
+10:     On Error GoTo L0
+        Dim dicFields As New Dictionary(Of String, PeldeNor.TeamIssueTrackerHelper.cNameValuePair)
+        Dim blnAuthenticated As Boolean
+        Dim intNewID As Integer = 0
+
+20:     If mSharePoint.ConnectToSharePointListCommonCode() Is Nothing Then Return 0
+
+30:     For Each itmMapping As PeldeNor.TeamIssueTrackerHelper.cMapping In objSelectedConfigureList.Mappings.dicList.Values
+40:         If itmMapping Is Nothing OrElse Trim(itmMapping.SharePointField & "") = "" Then Continue For
+50:         If Not Me.dicList.ContainsKey(itmMapping.OutlookField) Then Continue For
+60:         dicFields(itmMapping.SharePointField) = New PeldeNor.TeamIssueTrackerHelper.cNameValuePair With {.FieldName = itmMapping.SharePointField, .FieldValue = Me.dicList(itmMapping.OutlookField)}
+70:     Next
+
+80:     If iOperationMode = mSharePoint.SharePointActionMode.UpdateListItem And Me.ID > 0 Then
+90:         If mSharePoint.ItemIDExistsInSharePointList(Me.ID) Then
+100:            If objSharePoint.UpdateListItem(Me.ID, dicFields) Then Return Me.ID
+110:            Return 0
+120:        End If
+130:    End If
+
+140:    intNewID = objSharePoint.AddNewListItem(dicFields, blnAuthenticated)
+150:    If intNewID > 0 Then Me.ID = intNewID
+160:    Return intNewID
+L0:
+170:    Call subGlobalErrorHandler(Err, Erl, "cKB.ToSharePoint", CStr(Me.ID))
+        Return 0
+    End Function
+
+    ''' <summary>
+    ''' The KB as one HTML page: its title with the KB number, the list it lives in, category and
+    ''' type, and the article body.
+    ''' </summary>
+    Private Function GetTicketHTMLFile(Optional ByVal MSWordProcessing As Boolean = False) As String
+10:     On Error GoTo L0
+        Dim strHTML As String
+        Dim strTitle As String = "KB #" & Me.ID & ": " & Me.Subject
+
+20:     strHTML = "<html><head><title>" & System.Net.WebUtility.HtmlEncode(strTitle) & "</title></head><body>"
+30:     strHTML &= "<p align='center'><font size='4'><b>" & System.Net.WebUtility.HtmlEncode(strTitle) & "</b></font></p>"
+40:     strHTML &= "<table border='0' width='100%'>"
+50:     If objSelectedConfigureList IsNot Nothing Then
+60:         strHTML &= "<tr><td width='250' align='right' valign='top'>SharePoint Site</td><td valign='top'>" & System.Net.WebUtility.HtmlEncode(objSelectedConfigureList.ListSiteURL & "") & "</td></tr>"
+70:         strHTML &= "<tr><td width='250' align='right' valign='top'>List Name</td><td valign='top'>" & System.Net.WebUtility.HtmlEncode(objSelectedConfigureList.ListName & "") & "</td></tr>"
+80:     End If
+90:     strHTML &= "<tr><td width='250' align='right' valign='top'>Category</td><td valign='top'>" & System.Net.WebUtility.HtmlEncode(Me.ProblemCategory & "") & "</td></tr>"
+100:    strHTML &= "<tr><td width='250' align='right' valign='top'>Type</td><td valign='top'>" & System.Net.WebUtility.HtmlEncode(Me.ProblemType & "") & "</td></tr>"
+110:    strHTML &= "</table><hr/>" & Me.HTMLBody & "</body></html>"
+120:    Return strHTML
+L0:
+130:    Call subGlobalErrorHandler(Err, Erl, "cKB.GetTicketHTMLFile", "")
+        Return ""
+    End Function
+
+    ''' <summary>
+    ''' Saves this KB to a file the user names (or to strPath): as a web page (HTM/HTML), plain text
+    ''' (TXT) or XML of its fields. Other formats of the search window are not written here.
+    ''' </summary>
+    Public Sub ExportToFile(ByVal Ext As String, ByVal fps As Object, ByVal SaveFileDialog1 As SaveFileDialog, Optional ByVal strPath As String = "")
+10:     On Error GoTo L0
+        Dim strFileName As String = strPath
+        Dim strFilter As String
+20:     Select Case UCase(Ext)
+            Case "HTM", "HTML" : strFilter = "Web page (*.htm)|*.htm"
+            Case "TXT" : strFilter = "Plain text (*.txt)|*.txt"
+            Case "XML" : strFilter = "XML (*.xml)|*.xml"
+            Case Else : Exit Sub
+        End Select
+30:     If strFileName = "" Then
+40:         SaveFileDialog1.FileName = ""
+50:         SaveFileDialog1.Filter = strFilter
+60:         If SaveFileDialog1.ShowDialog() <> DialogResult.OK Then Exit Sub
+70:         strFileName = SaveFileDialog1.FileName
+80:     End If
+90:     If strFileName = "" Then Exit Sub
+100:    Select Case UCase(Ext)
+            Case "HTM", "HTML"
+110:            IO.File.WriteAllText(strFileName, GetTicketHTMLFile(False))
+            Case "TXT"
+120:            IO.File.WriteAllText(strFileName, "KB #" & Me.ID & ": " & Me.Subject & vbCrLf & "Category: " & Me.ProblemCategory & vbCrLf & "Type: " & Me.ProblemType & vbCrLf & vbCrLf & System.Text.RegularExpressions.Regex.Replace(Me.HTMLBody & "", "<[^>]+>", ""))
+            Case "XML"
+130:            Dim xKB As New XElement("KB", New XAttribute("ID", Me.ID), New XElement("Subject", Me.Subject & ""), New XElement("ProblemCategory", Me.ProblemCategory & ""), New XElement("ProblemType", Me.ProblemType & ""), New XElement("HTMLBody", Me.HTMLBody & ""))
+140:            xKB.Save(strFileName)
+        End Select
+        Exit Sub
+L0:
+150:    Call subGlobalErrorHandler(Err, Erl, "cKB.ExportToFile", Ext)
+    End Sub
+
+End Class
