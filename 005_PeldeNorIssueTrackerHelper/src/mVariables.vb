@@ -208,6 +208,7 @@ Public Module mVariables
         Search = 0
         AddToTicket = 1
         SummaryReport = 2
+        Dashboard = 3
     End Enum
     ''''
     'VERSION NUMBER OF YOUR CURRENT OUTLOOK

@@ -23,6 +23,15 @@ Public Class cDBSettings
     '**
     Private TasksPerProject As cSingleList
     Public currentMember As cMember
+    ''' <summary>When the settings list item was created: the start of the trial (mLicense.GetDBCreatedDate).</summary>
+    ''' <summary>The fields of the settings list item, one per section.</summary>
+    Public Shared ReadOnly SettingsListFieldNames As New List(Of String)(New String() {"tProjects", "tTasks", "tMembers", "tNotificationTemplates", "tGeneralSettings", "tCustomFields", "tCustomLists"})
+
+    Public ReadOnly Property InstallDate As Date
+        Get
+            Return dtSettingsListCreatedDate
+        End Get
+    End Property
     Public GeneralSettings As New cGeneralSettings
     ''' <summary>
     ''' Keyed by project name. LoadTasksProjectsCollection rebuilds it from scratch, so entries
@@ -392,6 +401,12 @@ ErrorRoutine:
 160:            objSettingsDataSharePoint = New cSharePointConnection
 170:        End If
 180:    End If
+185:    With objSettingsDataSharePoint
+            .ServerPath = objMySettings.SharePointSettingsSiteURL
+            .ListName = "TeamTimeSheetSettings"
+            .ListGUID = objMySettings.SettingsListGUID
+            .SettingsFieldNames = SettingsListFieldNames
+        End With
         '*********************************************************
 190:    oSettingList = objSettingsDataSharePoint.GetSettingsFromSP(bFieldExists, dtSettingsListCreatedDate)
 

@@ -78,6 +78,8 @@ Public Class cMySettings
     ''duration or cost
     Public CostBillableOrDuration As Integer
     Public intShowDurationIn As Integer
+    ' the name shown as publisher of shared-calendar items (tpoUserNameForSharedCalendar)
+    Public PublisherName As Integer
     Public UseDefaultCalendarFolderOnly As Integer
     Public UseDefaultTaskFolderOnly As Integer
     Public AllowUpdateToReportedData As Integer

@@ -437,13 +437,6 @@ ErrorHandler:
     End Sub
 End Class
 
-Public Class cNameValuePair
-    Public FieldName As String 'stores the column name
-    Public FieldValue As Object
-    Public ServerRelativeUrl As String
-    Public CID As String
-    Public Size As Integer
-End Class
 Public Class cProjectClient
     Public ListName As String
     Public intColorCode As Integer

@@ -25,9 +25,9 @@ Partial Public Class frmSearch
 20:     objSetting = objUISettings
 
 30:     objColumnsWidths = New cColumnsWidths
-50:     Dim objColWidth As DataModel.cColumnWidth
+50:     Dim objColWidth As cColumnWidth
 60:     For Each hdColumnHeader As System.Windows.Forms.ColumnHeader In lvResult.Columns
-70:         objColWidth = New DataModel.cColumnWidth
+70:         objColWidth = New cColumnWidth
 80:         objColWidth.ColumnName = CStr(hdColumnHeader.Tag)
 90:         objColWidth.ColumnWidth = CInt(hdColumnHeader.Width)
 100:        objColWidth.DisplayIndex = CInt(hdColumnHeader.DisplayIndex)

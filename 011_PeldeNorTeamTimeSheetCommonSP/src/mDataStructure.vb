@@ -1,7 +1,7 @@
 Imports Microsoft.Office.Interop
 Imports PeldeNor.Core.SP
 
-Module mDataStructure
+Public Module mDataStructure
     Public Const NEW_CUSTOM_LIST = "New List..."
     Public Const ROW_SEPARATOR = ":"
     ''' <summary>
@@ -1475,7 +1475,7 @@ Err_Handler:
         dateApptCreated = ouiApp.CreationTime
         ' Fields are compared down to the minute. An item created at 10:14:59 and checked at
         ' 10:15:00 counts as not just created.
-        If Year(dateApptCreated) = Year(Now) And Month(dateApptCreated) = Month(Now) And Day(dateApptCreated) = Day(Now) And Hour(dateApptCreated) = Hour(Now) And Minute(dateApptCreated) = Minute(Now) Then
+        If Year(dateApptCreated) = Year(Now) And Month(dateApptCreated) = Month(Now) And DateAndTime.Day(dateApptCreated) = DateAndTime.Day(Now) And Hour(dateApptCreated) = Hour(Now) And Minute(dateApptCreated) = Minute(Now) Then
             IsJustCreated = True
         End If
 
@@ -1504,6 +1504,35 @@ Err_Handler:
 
 Err_Handler:
         subGlobalErrorHandler(Err, Erl, "DataStructure.GetValidPrintTemplate", "")
+    End Function
+
+    ''' <summary>True when the project has a finish date that lies before today.</summary>
+    Public Function HideExpiredProject(strProject As String) As Boolean
+10:     On Error GoTo LogError
+20:     If objGlobalSettings.Projects.dicList.ContainsKey(strProject) Then
+30:         With objGlobalSettings.Projects.dicList(strProject)
+40:             Return .FinishDate <> Date.MinValue AndAlso .FinishDate.Date < Today
+50:         End With
+60:     End If
+70:     Return False
+        Exit Function
+LogError:
+80:     subGlobalErrorHandler(Err, Erl, "DataStructure.HideExpiredProject", "")
+    End Function
+
+    ''' <summary>True when the project has expired or the activity has a due date that lies before today.</summary>
+    Public Function HideExpiredTask(strProject As String, strTask As String) As Boolean
+10:     On Error GoTo LogError
+20:     If HideExpiredProject(strProject) Then Return True
+30:     For Each objTask As cTask In objGlobalSettings.Tasks.dicList.Values
+40:         If objTask.Project = strProject And objTask.TaskName = strTask Then
+50:             Return objTask.DueDate <> Date.MinValue AndAlso objTask.DueDate.Date < Today
+60:         End If
+70:     Next
+80:     Return False
+        Exit Function
+LogError:
+90:     subGlobalErrorHandler(Err, Erl, "DataStructure.HideExpiredTask", "")
     End Function
 
 End Module

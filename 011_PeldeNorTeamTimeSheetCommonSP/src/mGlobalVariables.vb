@@ -1,6 +1,6 @@
 Imports System.Threading
 
-Module mGlobalVariables
+Public Module mGlobalVariables
 
     Public objMySettings As cMySettings
     Public objGlobalSettings As cDBSettings

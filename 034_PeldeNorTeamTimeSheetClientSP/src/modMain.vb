@@ -117,7 +117,7 @@ Module modMain
                         Call AutoReportOverdueItems()
 700:                End If
 710:            ElseIf iSelection = eAdminSections.UpdateProjects Or iSelection = eAdminSections.UpdateTimeSheetConfigSettings Then
-720:                Dim blnSynched As Boolean = SynchNonCustomizableSettingsFromDBToLocal(True, True)
+720:                Dim blnSynched As Boolean = mDataStructure.SynchNonCustomizableSettingsFromDBToLocal(True, True)
 730:                subSendMessage(0, False)
 740:                If iSelection = eAdminSections.UpdateProjects Then
 750:                    If blnSynched Then
@@ -143,7 +143,7 @@ Module modMain
 950:
 960:
 970:
-980:                Dim blnSynched As Boolean = SynchNonCustomizableSettingsFromDBToLocal(True, True)
+980:                Dim blnSynched As Boolean = mDataStructure.SynchNonCustomizableSettingsFromDBToLocal(True, True)
 990:                subSendMessage(0, False)
 1000:               Dim vTmp = Split(strCmd, "|")
                     ' Each entry is "EntryID;StartTime". The start time is only present for one
@@ -352,8 +352,8 @@ Error_Handler:
 340:                    On Error GoTo Error_Handler
 350:                    If Not objRpt Is Nothing Then
 360:                        If objRpt.NoEndDate = False Then
-370:                            dtaStartDate = New Date(Year(objRpt.PatternStartDate), Month(objRpt.PatternStartDate), Day(objRpt.PatternStartDate), Hour(objRpt.StartTime), Minute(objRpt.StartTime), 0)
-380:                            dtaEndDate = New Date(Year(objRpt.PatternEndDate), Month(objRpt.PatternEndDate), Day(objRpt.PatternEndDate), Hour(objRpt.EndTime), Minute(objRpt.EndTime), 0)
+370:                            dtaStartDate = New Date(Year(objRpt.PatternStartDate), Month(objRpt.PatternStartDate), DateAndTime.Day(objRpt.PatternStartDate), Hour(objRpt.StartTime), Minute(objRpt.StartTime), 0)
+380:                            dtaEndDate = New Date(Year(objRpt.PatternEndDate), Month(objRpt.PatternEndDate), DateAndTime.Day(objRpt.PatternEndDate), Hour(objRpt.EndTime), Minute(objRpt.EndTime), 0)
 390:
 400:                            iDayCount = DateDiff(DateInterval.Day, dtaStartDate, dtaEndDate)
 410:                            If objRpt.Occurrences > 1 Then

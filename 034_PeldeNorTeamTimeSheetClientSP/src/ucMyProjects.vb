@@ -44,10 +44,10 @@ Public Class ucMyProjects
 40:         MyProjectsTasks = New cTasksPerProjectList
 50:         MyProjectsTasks.FromString(objGlobalSettings.Projects.ToTextClient)
         Else
-70:         UpdateMyProjectTasksList(MyProjectsTasks)
+70:         mDataStructure.UpdateMyProjectTasksList(MyProjectsTasks)
         End If
 90:     objMySettings.MyProjectsTasks = MyProjectsTasks
-100:    SynchNonCustomizableSettingsFromDBToLocal(False, False)
+100:    mDataStructure.SynchNonCustomizableSettingsFromDBToLocal(False, False)
 110:    objMySettings.SaveSettings()
 
 120:    If blnNewProjectAdded Then

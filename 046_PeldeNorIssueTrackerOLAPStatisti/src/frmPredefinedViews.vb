@@ -77,7 +77,7 @@ L0:
                 SelectedViewKey = tvReports.SelectedNode.Name
                 ' Hide rather than Close keeps the form, and SelectedViewKey with it, readable by
                 ' the caller.
-                Me.Hide()
+                Me.DialogResult = DialogResult.OK ' ends ShowDialog (Mono keeps a hidden modal form's loop running)
             End If
         End If
     End Sub
@@ -85,7 +85,7 @@ L0:
     Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
         ' An empty key tells the caller that no view was chosen.
         SelectedViewKey = ""
-        Me.Hide()
+        Me.DialogResult = DialogResult.Cancel ' ends ShowDialog (Mono keeps a hidden modal form's loop running)
     End Sub
 
     Private Sub tvReports_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles tvReports.DoubleClick
@@ -94,7 +94,7 @@ L0:
             If tvReports.SelectedNode.Nodes.Count = 0 Then
                 Me.Visible = False
                 SelectedViewKey = tvReports.SelectedNode.Name
-                Me.Hide()
+                Me.DialogResult = DialogResult.OK ' ends ShowDialog (Mono keeps a hidden modal form's loop running)
             End If
         End If
     End Sub

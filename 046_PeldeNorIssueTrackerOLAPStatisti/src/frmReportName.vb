@@ -6,7 +6,7 @@ Public Class frmReportName
 
     Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
         strReportName = ""
-        Me.Hide()
+        Me.DialogResult = DialogResult.Cancel ' ends ShowDialog (Mono keeps a hidden modal form's loop running)
     End Sub
 
     Private Sub cmdSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSave.Click
@@ -16,7 +16,7 @@ Public Class frmReportName
             ' The dialog stays open for another try.
             MsgBox("Please enter a valid name", MsgBoxStyle.Information, "Helpdesk Statistics")
         Else
-            Me.Hide()
+            Me.DialogResult = DialogResult.OK ' ends ShowDialog (Mono keeps a hidden modal form's loop running)
         End If
     End Sub
 

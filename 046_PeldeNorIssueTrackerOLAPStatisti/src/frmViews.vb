@@ -59,7 +59,7 @@ L0:
             ' readable by the caller.
             Me.Visible = False
             ViewFieldPath = lv.SelectedItems(0).Tag
-            Me.Hide()
+            Me.DialogResult = DialogResult.OK ' ends ShowDialog (Mono keeps a hidden modal form's loop running)
         End If
     End Sub
 
@@ -86,7 +86,7 @@ L0:
     Private Sub cmdCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCancel.Click
         ' Cleared so the caller can tell a cancel from a load.
         ViewFieldPath = ""
-        Me.Hide()
+        Me.DialogResult = DialogResult.Cancel ' ends ShowDialog (Mono keeps a hidden modal form's loop running)
     End Sub
 
     Private Sub frmViews_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

@@ -325,8 +325,8 @@ ErrorHandler:
 300:                    On Error GoTo ErrorHandler
 310:                    If Not objRecur Is Nothing Then
 320:                        If objRecur.NoEndDate = False Then
-330:                            dateStartDate = New Date(Year(objRecur.PatternStartDate), Month(objRecur.PatternStartDate), Day(objRecur.PatternStartDate), Hour(objRecur.StartTime), Minute(objRecur.StartTime), 0)
-340:                            dateEndDate = New Date(Year(objRecur.PatternEndDate), Month(objRecur.PatternEndDate), Day(objRecur.PatternEndDate), Hour(objRecur.EndTime), Minute(objRecur.EndTime), 0)
+330:                            dateStartDate = New Date(Year(objRecur.PatternStartDate), Month(objRecur.PatternStartDate), DateAndTime.Day(objRecur.PatternStartDate), Hour(objRecur.StartTime), Minute(objRecur.StartTime), 0)
+340:                            dateEndDate = New Date(Year(objRecur.PatternEndDate), Month(objRecur.PatternEndDate), DateAndTime.Day(objRecur.PatternEndDate), Hour(objRecur.EndTime), Minute(objRecur.EndTime), 0)
 
 
 360:                            intTotalOccurences = DateDiff(DateInterval.Day, dateStartDate, dateEndDate, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1)

@@ -353,7 +353,7 @@ Error_Handler:
     Public Sub subExecute(strApp As String, strCommand As String)
 10:         On Error GoTo Error_Handler
 20:         Dim strAppFolder As String = GetAppFolderPath()
-30:         Dim strAppPath As String = mCommonCodes.fncClearEndSlash(strAppFolder) & "\" & strApp & ".exe"
+30:         Dim strAppPath As String = System.IO.Path.Combine(strAppFolder, strApp & ".exe")
 40:         Process.Start(strAppPath, strCommand)
 50:         Exit Sub
 Error_Handler:
@@ -362,10 +362,8 @@ Error_Handler:
 
     Public Function GetAppFolderPath() As String
 10:         On Error GoTo Error_Handler
-20:         Dim strPath As String = System.Reflection.Assembly.GetExecutingAssembly().CodeBase
-30:         strPath = Replace(strPath, "file:///", "")
-40:         strPath = Replace(strPath, "/", "\")
-50:         strPath = mFileHandling.fncGetFolderPath(strPath)
+20:         Dim strPath As String = System.Reflection.Assembly.GetExecutingAssembly().Location
+50:         strPath = System.IO.Path.GetDirectoryName(strPath)
 60:         GetAppFolderPath = strPath
 70:         Exit Function
 Error_Handler:

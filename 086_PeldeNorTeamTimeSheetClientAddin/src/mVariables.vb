@@ -8,9 +8,17 @@ Module mVariables
 
 
     Public blnActionFromCalendarUI As Boolean
+    Public blnProcessing As Boolean
     Public blnActionFromInspectorUI As Boolean
 
     Public blnActionChangeStatusManualEdit As Boolean
 
     Public intFolderHavingFocus As TPODefaultFolders
 End Module
+
+''' <summary>The Outlook folder whose items the add-in reports (Outlook's default-folder numbers).</summary>
+Public Enum TPODefaultFolders
+    tpoOtherFolder = 0
+    tpoCalendar = 9
+    tpoTasks = 13
+End Enum

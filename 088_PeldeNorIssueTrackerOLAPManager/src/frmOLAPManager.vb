@@ -151,7 +151,7 @@ err_Handler:
 460:    Me.Cursor = Cursors.Default
 
 470:    If intRecordCount > 0 Then
-480:        System.Diagnostics.Process.Start(fncClearEndSlash(Application.StartupPath) & "\PeldeNor.IssueTrackerOLAPStatistics.exe", CStr(mVariables.intOutlookVersion) & "||" & Replace(strFullAccessFilePathOLAP, " ", "*_*"))
+480:        System.Diagnostics.Process.Start(System.IO.Path.Combine(Application.StartupPath, "PeldeNor.IssueTrackerOLAPStatistics.exe"), CStr(mVariables.intOutlookVersion) & "||" & Replace(strFullAccessFilePathOLAP, " ", "*_*"))
 490:    Else
 500:        subSendMessage(mLanguages.LANG_NO_TICKETS_IN_LIST)
 510:    End If

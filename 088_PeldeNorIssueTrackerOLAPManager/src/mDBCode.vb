@@ -162,6 +162,9 @@ L0:
         '---------------------------------------------------------------
 
         ExtractOLAP_MDB(strDBPath)
+        ' The template ships as its schema script (Resources\OLAP.sql): written over the empty
+        ' extract, the Access stand-in builds tblTable from it when the file is first opened.
+        If My.Computer.FileSystem.FileExists(strDBPath) AndAlso FileLen(strDBPath) = 0 Then System.IO.File.WriteAllText(strDBPath, My.Resources.Resources.OLAPSchema)
 
         If My.Computer.FileSystem.FileExists(strDBPath) Then
             Return True

@@ -127,7 +127,7 @@ Namespace RadarSoft.WinForms.Desktop
     End Class
 
     ''' <summary>The OLAP cube over a DataTable.</summary>
-    Public Class TOLAPCube
+    Partial Public Class TOLAPCube
         Inherits System.ComponentModel.Component
 
         Public ReadOnly Property Measures As New TCubeMeasures

@@ -11,7 +11,10 @@ Namespace RadarSoft.Common
         Median = 5
         DistinctCount = 6
         Minimum = Min
+        Avg = Average
         Maximum = Max
+        flSum = Sum
+        flCount = Count
     End Enum
 
     ''' <summary>Axis of the pivot layout.</summary>
@@ -22,6 +25,10 @@ Namespace RadarSoft.Common
         laRows = laRow
         Column = laColumn
         laColumns = laColumn
+        LayoutAreaRows = laRow
+        LayoutAreaColumns = laColumn
+        gaRows = laRow
+        gaColumns = laColumn
     End Enum
 
     ''' <summary>Where the measures stand among the column headers.</summary>
@@ -37,6 +44,10 @@ Namespace RadarSoft.Common
         hsInitialized = 1
         hsActive = 2
         hsAdditional = 3
+        HierarchyStateUnused = hsNone
+        HierarchyStateHidden = hsNone
+        gsNone = hsNone
+        gsUndefined = hsNotInitialized
     End Enum
 
     ''' <summary>Date breakdowns of a business-intelligence hierarchy.</summary>
@@ -50,6 +61,15 @@ Namespace RadarSoft.Common
         byWeek
         byMonthNum
         byHour
+        ltTimeYear = byYear
+        ltTimeQuarter = byQuarter
+        ltTimeMonthLong = byMonth
+        ltTimeDayOfWeekLong = byWeekDay
+        ltTimeDayOfMonth = byMonthDay
+        ltTimeDayOfYear = byYearDay
+        ltTimeWeekOfYear = byWeek
+        ltTimeMonthNumber = byMonthNum
+        ltTimeHour = byHour
     End Enum
 
 End Namespace

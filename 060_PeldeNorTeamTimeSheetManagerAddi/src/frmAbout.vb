@@ -1,0 +1,41 @@
+' Copied from the Personal line's add-in (038).
+''' <summary>
+''' The add-in's About window: product, version and copyright of the add-in, and the licence state.
+''' </summary>
+Public Class frmAbout
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents lblInfo As New Label
+    Friend WithEvents cmdOK As New Button
+
+    Public Sub New()
+        Me.Text = "About " & My.Application.Info.ProductName
+        Me.StartPosition = FormStartPosition.CenterScreen
+        Me.FormBorderStyle = FormBorderStyle.FixedDialog
+        Me.MinimizeBox = False
+        Me.MaximizeBox = False
+        Me.ClientSize = New Size(380, 150)
+        lblInfo.SetBounds(12, 12, 356, 96)
+        cmdOK.Text = "OK"
+        cmdOK.Name = "cmdOK"
+        cmdOK.SetBounds(288, 114, 80, 26)
+        cmdOK.DialogResult = DialogResult.OK
+        Me.AcceptButton = cmdOK
+        Me.Controls.Add(lblInfo)
+        Me.Controls.Add(cmdOK)
+    End Sub
+
+    Private Sub frmAbout_Load(sender As Object, e As EventArgs) Handles Me.Load
+        On Error Resume Next
+        Dim strLicence As String
+        If blnRegistered Then
+            strLicence = "Registered to " & strRegisteredEmail
+        ElseIf intRemainingdays > 0 Then
+            strLicence = "Trial: " & intRemainingdays & " day(s) left"
+        Else
+            strLicence = "Unregistered"
+        End If
+        lblInfo.Text = My.Application.Info.ProductName & vbNewLine & "Version " & My.Application.Info.Version.ToString & vbNewLine & My.Application.Info.Copyright & vbNewLine & vbNewLine & strLicence
+        Err.Clear()
+    End Sub
+End Class

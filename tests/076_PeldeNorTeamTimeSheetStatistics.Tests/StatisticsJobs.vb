@@ -1,0 +1,65 @@
+Imports System.IO
+Imports PeldeNor.TeamTimeSheetStatistics
+Imports RadarSoft.WinForms.Grid
+
+''' <summary>
+''' The statistics viewer (076) over a team database in an Access folder holding the entries two
+''' members reported (through the library's reporting class, as the client process does).
+''' </summary>
+<Collection("registry")>
+Public Class StatisticsJobs
+
+    Private Function TeamDatabaseWithEntries() As String
+        Dim strFolder As String = Path.Combine(Path.GetTempPath(), "tto-stat-tests-" & Process.GetCurrentProcess().Id, Guid.NewGuid().ToString("N").Substring(0, 8))
+        Directory.CreateDirectory(strFolder)
+        Environment.SetEnvironmentVariable("MAILSTORE_ROOT", Path.Combine(strFolder, "MailStore"))
+        LocalMailStore.StoreManager.Reset()
+        Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\PeldeNor\TTO", False)
+        mCommonCodes.WriteSettingToRegistry("", "DBChoice", "0")
+        mCommonCodes.WriteSettingToRegistry("", "DBConnectionString", strFolder)
+        mDBFunctions.subCloseConnection()
+        IsAdminMode = False
+        objMySettings = New cMySettings()
+        objMySettings.ReadSettings(False)
+        objGlobalSettings = New cDBSettings
+        Assert.True(mDBFunctions.fncCopyNewMDBToFile(Path.Combine(strFolder, mDBFunctions.DB_ACCESS)))
+        Assert.True(objGlobalSettings.LoadGlobalSettings(False))
+        mCommonCodes.SynchNonCustomizableSettingsFromDBToLocal(True, False)
+        Dim objSession As New Redemption.RDOSession
+        objSession.Logon()
+        For Each strEntry As String In {"Carl Member|Website|60", "Carl Member|Intranet|30", "Dana Member|Website|45"}
+            Dim arr() As String = strEntry.Split("|"c)
+            Dim objAppt As Object = objSession.GetDefaultFolder(9).Items.Add("IPM.Appointment")
+            objAppt.Subject = arr(1) & " work"
+            objAppt.Start = Today.AddHours(9)
+            objAppt.End = Today.AddHours(9).AddMinutes(CInt(arr(2)))
+            objAppt.Save()
+            mOutlookCode.subSetUserDefinedFieldValueRDO(objAppt.UserProperties, "ProjectValue", arr(1))
+            objAppt.Save()
+            mOutlookCode.strCurrentUserName = arr(0)
+            Dim objData As New cAppointmentData
+            Assert.True(objData.ReadDataFromRDOItem(objAppt))
+            Assert.True(Val(objData.AddUpdateRecordToTable("0")) > 0)
+        Next
+        mDBFunctions.subCloseConnection()
+        Return "Provider=Microsoft.ACE.OLEDB.12.0;Data Source=" & Path.Combine(strFolder, mDBFunctions.DB_ACCESS)
+    End Function
+
+    Private Function GridText(ByVal f As frmMain) As List(Of String)
+        Dim g As TOLAPGrid = CType(f.Controls.Find("TolapGrid1", True)(0), TOLAPGrid)
+        Return g.DataGrid.Rows.Cast(Of DataGridViewRow)().Select(Function(r) String.Join("|", r.Cells.Cast(Of DataGridViewCell)().Select(Function(c) Convert.ToString(c.Value)))).ToList()
+    End Function
+
+    <Fact>
+    Public Sub MemberSeesOnlyOwnEntriesPerProject()
+        Dim strConn As String = TeamDatabaseWithEntries()
+        Using f As New frmMain
+            f.subLoadAppointmentCube(strConn, "Carl Member")
+            f.ShowReportGrid2Dimensions1Measure("", "Project", "Items")
+            Dim rows As List(Of String) = GridText(f)
+            Assert.Contains("Intranet|1", rows)
+            Assert.Contains("Website|1", rows)
+            Assert.Contains("Grand Total|2", rows)
+        End Using
+    End Sub
+End Class
