@@ -735,7 +735,7 @@ Partial Public Class frmSearch
 5010:       strXMLDateQuery = "<Query><Where>" & strXMLDateQuery & "</Where></Query>"
 5020:   End If
 
-5030:   dicItems = mSharePoint.fncReturnSharePointListItems(lstSelectFields, strXMLDateQuery, False, False)
+5030:   dicItems = mClientSharePoint.fncReturnSharePointListItems(lstSelectFields, strXMLDateQuery, False, False)
 5040:   If Not dicItems Is Nothing Then
 
 5050:       lngID = 1

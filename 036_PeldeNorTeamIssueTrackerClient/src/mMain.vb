@@ -53,7 +53,7 @@ Public Module mMain
         Dim blnDebug As Boolean = False
 70:
 80:
-        Dim intActionMode As mVariables.enActionMode
+        Dim intActionMode As enActionMode
 90:
         Dim ControlVar1 As String = ""
 100:
@@ -625,7 +625,7 @@ Public Module mMain
 2630:
                                 ' Threading is switched off for publishing, whatever field 10
                                 ' said.
-                                ThreadEntry = mThreading.EmailThreadEntries.None
+                                ThreadEntry = CType(-1, mThreading.EmailThreadEntries)
 2640:
                                 itmNewIssue = UpdateExistingIssueItem(intControlVar3, RootFolderStoreID, ControlVar1, ThreadEntry, strAutomatedNotificationSnippetEntry, False, blnTicketDoesNotExist)
 2650:
@@ -1650,7 +1650,7 @@ L0:
     ''' Looks up one email and publishes it with the given category, type, status, service level
     ''' and technicians.
     ''' </summary>
-    Public Function CreateUpdateItemToSharePoint(ByVal StoreID As String, ByVal EntryID As String, ByVal ActionMode As mVariables.enActionMode, Optional ByVal strProblemCategory As String = "", Optional ByVal strProblemType As String = "", Optional ByVal strProblemStatus As String = "", Optional ByVal strServiceLevel As String = "", Optional ByVal strTechnicians As String = "") As Boolean
+    Public Function CreateUpdateItemToSharePoint(ByVal StoreID As String, ByVal EntryID As String, ByVal ActionMode As enActionMode, Optional ByVal strProblemCategory As String = "", Optional ByVal strProblemType As String = "", Optional ByVal strProblemStatus As String = "", Optional ByVal strServiceLevel As String = "", Optional ByVal strTechnicians As String = "") As Boolean
 10:
         On Error GoTo L0
 20:
@@ -1755,7 +1755,7 @@ L0:
     ''' end, also for Nothing. Returns False when the item is skipped as already processed,
     ''' rejected by the domain filter, or when an error reaches the handler.
     ''' </summary>
-    Function ToSharePointFromMailItem(ByVal ouiItem As Object, ByVal ActionMode As mVariables.enActionMode, Optional ByVal strProblemCategory As String = "", Optional ByVal strProblemType As String = "", Optional ByVal strProblemStatus As String = "", Optional ByVal strServiceLevel As String = "", Optional ByVal strTechnicians As String = "", Optional ByVal blnOpenInBrowser As Boolean = False, Optional ByVal intSkipProcessedItem As Integer = 0) As Boolean
+    Function ToSharePointFromMailItem(ByVal ouiItem As Object, ByVal ActionMode As enActionMode, Optional ByVal strProblemCategory As String = "", Optional ByVal strProblemType As String = "", Optional ByVal strProblemStatus As String = "", Optional ByVal strServiceLevel As String = "", Optional ByVal strTechnicians As String = "", Optional ByVal blnOpenInBrowser As Boolean = False, Optional ByVal intSkipProcessedItem As Integer = 0) As Boolean
         Dim blnIsNewTicket As Boolean
 10:
         On Error GoTo L2
@@ -2004,7 +2004,7 @@ L1:
 1140:
                                 If (objTeamSettings.SharePointContactsListSiteURL <> "") And (objTeamSettings.SharePointContactsListName <> "") Then
 1150:
-                                    mSharePoint.AddUpdateCallerInfoToSharePointContactsList(objEmpty.objCaller)
+                                    mClientSharePoint.AddUpdateCallerInfoToSharePointContactsList(objEmpty.objCaller)
 1160:
                                 End If
 1170:
@@ -2158,7 +2158,7 @@ L2:
 310:
                         If (objTeamSettings.SharePointContactsListSiteURL <> "") And (objTeamSettings.SharePointContactsListName <> "") Then
 320:
-                            mSharePoint.AddUpdateCallerInfoToSharePointContactsList(objEmpty.objCaller)
+                            mClientSharePoint.AddUpdateCallerInfoToSharePointContactsList(objEmpty.objCaller)
 330:
                         End If
 340:

@@ -1,4 +1,4 @@
-Module mServiceHours
+Public Module mServiceHours
     ''' <summary>
     ''' Uses the calculation that counts only service hours when they are enabled; otherwise it
     ''' counts whole days on business days only.
