@@ -33,7 +33,7 @@ Partial Public Class AddinModule
 				' load the view
 80:					LoadView(objFolder, strSelectedViewtoLoad)
 90:				Else
-100:				oua.ActiveExplorer.CurrentView = strSelectedViewtoLoad
+100:				oua.ActiveExplorer.CurrentFolder.Views(strSelectedViewtoLoad).Apply()
 
 110:			End If
 
@@ -316,7 +316,7 @@ ErrorHandler:
 
 10:			On Error GoTo ErrorHandler
 
-20:			If LayOut Is SelectedLayOutIDCalendar Then
+20:			If LayOut = SelectedLayOutIDCalendar Then
 30:				GetSelectedFormLayOutImageCalendar = "AcceptTask"
 40:			Else
 50:				GetSelectedFormLayOutImageCalendar = ""
@@ -331,7 +331,7 @@ ErrorHandler:
 
 10:			On Error GoTo ErrorHandler
 
-20:			If LayOut Is SelectedLayOutIDTask Then
+20:			If LayOut = SelectedLayOutIDTask Then
 30:				GetSelectedFormLayOutImageTask = "AcceptTask"
 40:			Else
 50:				GetSelectedFormLayOutImageTask = ""
@@ -346,7 +346,7 @@ ErrorHandler:
 
 10:			On Error GoTo ErrorHandler
 
-20:			If LayOut Is SelectedLayOutIDInspectorAppointment Then
+20:			If LayOut = SelectedLayOutIDInspectorAppointment Then
 30:				GetSelectedFormLayOutImageInspectorAppointment = "AcceptTask"
 40:			Else
 50:				GetSelectedFormLayOutImageInspectorAppointment = ""
@@ -361,7 +361,7 @@ ErrorHandler:
 
 10:			On Error GoTo ErrorHandler
 
-20:			If LayOut Is SelectedLayOutIDInspectorTask Then
+20:			If LayOut = SelectedLayOutIDInspectorTask Then
 30:				GetSelectedFormLayOutImageInspectorTask = "AcceptTask"
 40:			Else
 50:				GetSelectedFormLayOutImageInspectorTask = ""

@@ -302,7 +302,7 @@ Error_Handler:
 50:         Dim strImageNameTimeUntagdraw As String
 
 
-60:         If mOutlookCode.OutlookVersion <= 12 Then
+60:         If OutlookVersion <= 12 Then
 70:             strImageNameTimeReport = "Report"
 80:             strImageNameTimeWithdraw = "Withdraw"
 90:             strImageNameTimeUntagdraw = "ViewsFormView"
@@ -354,7 +354,7 @@ Error_Handler:
     Private Sub adxOutlookEvents_InspectorActivate(sender As Object, inspector As Object, folderName As String) Handles adxOutlookEvents.InspectorActivate
 10:         On Error GoTo Error_Handler
 
-20:         If mOutlookCode.OutlookVersion <= 11 Then
+20:         If OutlookVersion <= 11 Then
 
 30:             Dim strMsgClass As String
             ' Stays Nothing if CurrentItem throws, and the check below then skips the item.

@@ -680,7 +680,7 @@ subError:
         mMain.subLoadSection(PersonalTimeSheetCommonSP.eAdminSections.Search)
     End Sub
 
-    Private Sub cmdStatistics1_OnClick(ByVal sender As System.Object, ByVal control As AddinExpress.MSO.IRibbonControl)
+    Private Sub cmdStatistics1_OnClick(ByVal sender As System.Object, ByVal control As AddinExpress.MSO.IRibbonControl) Handles cmdStatistics1.OnClick
         mMain.subLoadOLAPStatistics()
     End Sub
 

@@ -333,7 +333,7 @@ L0:
         If oua.Inspectors.count > 0 Then
             For Each oInsp In oua.Inspectors
                 If oInsp.CurrentItem.EntryID = strItemEntryID Then
-                    oInsp.Close(OlInspectorClose.olDiscard)
+                    CType(oInsp, Object).Close(OlInspectorClose.olDiscard)
                     Exit For
                 End If
             Next
@@ -1152,6 +1152,15 @@ L0:
 
 L0:
         Call subGlobalErrorHandler(Err, Erl, "Main.CreateNewCopyItem", "")
+    End Sub
+
+    ''' <summary>Opens the product's web site (the reading pane's site link).</summary>
+    Public Sub OpenAMTSite()
+        On Error GoTo L0
+10:     mUrl.ProductUrl()
+        Exit Sub
+L0:
+20:     Call subGlobalErrorHandler(Err, Erl, "mActions.OpenAMTSite", "")
     End Sub
 
 End Module

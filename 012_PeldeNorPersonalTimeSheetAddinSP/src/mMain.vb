@@ -71,12 +71,12 @@ Module mMain
 
 140:    If objMySettings.AppointmentListURL <> "" Or objMySettings.TaskListURL <> "" Then
 150:        If objMySettings.ReportIemsOnDueDateLapsedAutomatically Then
-160:            Call subLoadSectionClient(eAdminSections.intReportScheduler, False)
+160:            Call subLoadSectionClient(eAdminSections.ReportOverdueAutomatically, False)
 170:        End If
 180:    End If
 
 190:    If objMySettings.intCheckUpdate Then
-200:        Call subLoadSectionClient(eAdminSections.intNewUpdate, False)
+200:        Call subLoadSectionClient(eAdminSections.AutoUpgrade_Check, False)
 210:    End If
 
 220:    On Error Resume Next
@@ -100,7 +100,7 @@ ErrorHandler:
 10:     On Error GoTo ErrorHandler
 20:     Dim blnFreeMode As Boolean = True
 30:     Dim blnAllow As Boolean
-40:     If iLocalAdminSections = eAdminSections.intNewUpdate Or iLocalAdminSections = eAdminSections.intReportScheduler Then
+40:     If iLocalAdminSections = eAdminSections.AutoUpgrade_Check Or iLocalAdminSections = eAdminSections.ReportOverdueAutomatically Then
 50:         blnFreeMode = False
 60:     End If
 70:     blnAllow = mLicense.subGetLicense(blnFreeMode)
@@ -363,9 +363,8 @@ ErrorHandler:
     End Sub
 
     ''' <summary>
-    ''' The parameter uses single "|" separators, unlike the client and manager, and its second
-    ''' field is always "0". CInt(True) is -1, so appointment mode gives "-1|0|name|email" and task
-    ''' mode gives "0|0|name|email".
+    ''' The parameter uses single "|" separators, unlike the client and manager: mode|name|email, where
+    ''' CInt(True) is -1, so appointment mode gives "-1|name|email" and task mode "0|name|email".
     ''' </summary>
     Public Sub subLoadOLAPStatistics()
 10:     On Error GoTo ErrorHandler
@@ -375,7 +374,7 @@ ErrorHandler:
 40:     frmStat.ShowDialog()
 50:     If blnProceedStatistics Then
 60:         Dim strParameter As String = ""
-70:         strParameter = CStr(CInt(blnAppointmentMode)) & "|" & "0|" & mCommonSubs.EncodeValue(mOutlookCode.strCurrentUserName) & "|" & mCommonSubs.EncodeValue(mOutlookCode.strCurrentUserEmail)
+70:         strParameter = CStr(CInt(blnAppointmentMode)) & "|" & mCommonSubs.EncodeValue(mOutlookCode.strCurrentUserName) & "|" & mCommonSubs.EncodeValue(mOutlookCode.strCurrentUserEmail)
 80:         strParameter = Replace(strParameter, " ", "*")
 90:         Call subExecute("PeldeNor.PersonalTimeSheetOLAPManager", strParameter)
 100:    End If
@@ -434,7 +433,7 @@ ErrorHandler:
     Public Function GetAppFolderPath() As String
 10:     On Error GoTo ErrorHandler
 20:     Dim strAppPath As String = Reflection.Assembly.GetExecutingAssembly.CodeBase
-30:     strAppPath = Replace(strAppPath, "file:///", "")
+30:     strAppPath = New Uri(strAppPath).LocalPath
 40:     strAppPath = Replace(strAppPath, "/", "\")
 50:     strAppPath = fncGetFolderPath(strAppPath)
 
@@ -533,6 +532,36 @@ ErrorHandler:
     Public Sub subKBSite()
         Dim strURL As String = "https://www.peldenor.com/kb/category/timesheet-for-outlook/"
         ExecuteShell(strURL)
+    End Sub
+
+    ''' <summary>
+    ''' A message from the ClientSP or ManagerSP on pipe "PeldeNor.PTS" (PipeServer): "0"/"1" reload the
+    ''' settings and the project colour categories, "3" rebuilds the ribbons, "PUBLISH|file" and
+    ''' "WITHDRAW|file" tag or untag the reported items, any other text is shown to the user.
+    ''' </summary>
+    Public Sub InterProcessMessages(ByVal iMsg As String)
+        On Error GoTo LocalError
+10:     If IsNumeric(iMsg) Then
+20:         Select Case CInt(iMsg)
+                Case 0, 1
+30:                 objMySettings.ReadSettings(True)
+40:                 LoadProjectColorCodesToOutlook()
+50:                 If Not objAddinInstance Is Nothing Then objAddinInstance.InvalidateRibbon()
+60:             Case 3
+70:                 If Not objAddinInstance Is Nothing Then objAddinInstance.InvalidateRibbon()
+80:         End Select
+90:     ElseIf InStr(iMsg, "PUBLISH") = 1 Then
+100:        UpdatePublishedItem(iMsg)
+110:        If Not objAddinInstance Is Nothing Then objAddinInstance.InvalidateRibbon()
+120:    ElseIf InStr(iMsg, "WITHDRAW") = 1 Then
+130:        WithdrawPublishedItem(iMsg)
+140:        If Not objAddinInstance Is Nothing Then objAddinInstance.InvalidateRibbon()
+150:    ElseIf Trim(iMsg) <> "" Then
+160:        PopupMessage(iMsg)
+170:    End If
+        Exit Sub
+LocalError:
+180:    Call subGlobalErrorHandler(Err, Erl, "Main.InterProcessMessages", iMsg)
     End Sub
 
 End Module

@@ -144,6 +144,7 @@ ErrHandler:
 310:    frmOLAPManager.Dispose()
 
 320:    blnProcessing = False
+325:    StartStatisticsViewer(strFullAccessFilePathOLAP)
 
 330:    Exit Sub
 ErrHandler:

@@ -423,7 +423,7 @@ PROC_ERR:
 
     Public Function ExecuteActionAgain(ByVal errObject As ErrObject) As Boolean
         On Error GoTo PROC_ERR
-        Dim errtype As mSharePoint.CSOMErrorType = mSharePoint.GetErrorType(errObject)
+        Dim errtype As CSOMErrorType = GetErrorType(errObject)
         Return ExecuteActionAgain(errtype, errObject.Description)
 PROC_ERR:
         subGlobalErrorHandler(Err, Erl, "SharePointObject.ExecuteActionAgain2", "")

@@ -1,4 +1,4 @@
-Public Class cMember
+Partial Public Class cMember
 
     Public Name As String
     Public Email As String

@@ -5,12 +5,12 @@ Imports System.Windows.Forms
 ''' dicList, which FromString sorts by name.
 ''' </summary>
 Public Class cProjects
-    Public dicList As New Dictionary(Of String, PeldeNor.PersonalTimeSheetCommonSP.cProject)
+    Public dicList As New Dictionary(Of String, cProject)
     ''' <summary>
     ''' Rebuilt on each ToObject call. Holds rows whose manager is new or differs, ignoring case and
     ''' outer spaces, from the list held before that call.
     ''' </summary>
-    Private dicNewOrModifiedProjects As New Dictionary(Of String, PeldeNor.PersonalTimeSheetCommonSP.cProject)
+    Private dicNewOrModifiedProjects As New Dictionary(Of String, cProject)
 
     ''' <summary>
     ''' Returns the name at 1-based Index, or "" when Index falls outside 1 to Count.

@@ -407,7 +407,7 @@ subsetupListViewColumns_Error:
 80:                 strResult = "Creation Time"
 90:             Case "Duration"
 
-100:                If objMySettings.intShowDurationIn <> DurationUnits.Minutes Then
+100:                If objMySettings.intShowDurationIn <> DurationCountMode.Minutes Then
 110:                    strResult = "Duration (Hrs)"
 120:                Else
 130:                    strResult = "Duration (Mins)"
@@ -438,7 +438,7 @@ subsetupListViewColumns_Error:
 340:                strResult = "Activity"
 350:            Case "BillableHours"
 
-360:                If objMySettings.intShowDurationIn <> DurationUnits.Minutes Then
+360:                If objMySettings.intShowDurationIn <> DurationCountMode.Minutes Then
 370:                    strResult = "Billable Hours (Hrs)"
 380:                Else
 390:                    strResult = "Billable Hours (Mins)"

@@ -428,7 +428,7 @@ ShowInfo_Error:
     ' Holds the edited duration in minutes. For example, 2 in hours and 30 in minutes gives 2 * 60
     ' + 30 = 150.
     Dim lItems As Long
-    Dim entActivity As cActivity
+    Dim entActivity As cTask
 
 50: Dim objObject As Object = Nothing
     Dim objData As cSPData

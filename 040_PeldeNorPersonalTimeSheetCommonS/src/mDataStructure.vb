@@ -898,7 +898,7 @@ Proc_Err:
             ' This tests for the same calendar minute, not a 60-second window. An item created at
             ' 10:00:00 and checked at 10:00:59 counts, but one created at 10:59:59 and checked at
             ' 11:00:00 does not.
-            If Year(dtCreation) = Year(Now) And Month(dtCreation) = Month(Now) And Day(dtCreation) = Day(Now) And
+            If Year(dtCreation) = Year(Now) And Month(dtCreation) = Month(Now) And DateAndTime.Day(dtCreation) = DateAndTime.Day(Now) And
                     Hour(dtCreation) = Hour(Now) And Minute(dtCreation) = Minute(Now) Then
                 blnJustCreated = True
             End If

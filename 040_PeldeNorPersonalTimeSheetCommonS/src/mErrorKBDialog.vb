@@ -6,7 +6,7 @@ Option Strict On
 ''' <summary>
 ''' Shows run-time errors to the user together with a help-article link.
 ''' </summary>
-Module mErrorKBDialog
+Public Module mErrorKBDialog
     ''' <summary>
     ''' These help-article addresses are meant to be passed as strKBURL.
     ''' </summary>

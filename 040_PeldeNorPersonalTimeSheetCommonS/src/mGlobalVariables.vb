@@ -6,6 +6,13 @@ Public Module mGlobalVariables
 
     Public objSharePoint As cSharePointConnection
 
+    ''' <summary>The settings under the name the forms shared with the database line (087 frmColumns) read.</summary>
+    Public ReadOnly Property objGlobalSettings As cMySettings
+        Get
+            Return objMySettings
+        End Get
+    End Property
+
     Public CurrentUserID As String = ""
     Public CurrrentUserDisplayName As String = ""
     Public CurrentUserLoginName As String = ""

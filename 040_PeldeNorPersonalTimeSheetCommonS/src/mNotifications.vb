@@ -4,7 +4,7 @@ Option Explicit On
 Imports Microsoft.Office.Core
 Imports Microsoft.Office.Interop
 
-Module mNotifications
+Public Module mNotifications
     ''' <summary>
     ''' The To part is everything before the first semicolon, e.g. "a@x;b@y;c@z" gives "a@x". With
     ''' no semicolon the whole string is used, and an empty string gives an empty To.

@@ -4,7 +4,7 @@ Option Explicit On
 Imports Microsoft.Office.Core
 Imports Microsoft.Office.Interop
 Imports Microsoft.Office.Interop.Outlook
-Module modErrorHandling
+Public Module modErrorHandling
 
     ''' <summary>
     ''' Each error report replaces this form with a new instance.
@@ -164,7 +164,7 @@ L0:
             ' If the session still cannot be started, nothing is created and no message is shown.
             If objRdoSession Is Nothing Then StartRdoSession(False)
             If Not objRdoSession Is Nothing Then
-                objRdoMsg = objRdoSession.GetDefaultFolder(olFolderOutbox).Items.Add("IPM.Note")
+                objRdoMsg = objRdoSession.GetDefaultFolder(OlDefaultFolders.olFolderOutbox).Items.Add("IPM.Note")
                 objRdoMsg.Recipients.Add("error@support.example")
                 objRdoMsg.Subject = "Exception: Personal TimeSheet Common Library " & fncAppVersion()
                 objRdoMsg.Body = strToSend

@@ -186,9 +186,9 @@ Catch_Err:
                                 ' StartTime hour and minute. Seconds are zeroed, so the value can
                                 ' match an occurrence start.
                                 datPatStartDate = New DateTime(Year(objPattern.PatternStartDate),
-                                            Month(objPattern.PatternStartDate), Day(objPattern.PatternStartDate), Hour(objPattern.StartTime), Minute(objPattern.StartTime), 0)
+                                            Month(objPattern.PatternStartDate), DateAndTime.Day(objPattern.PatternStartDate), Hour(objPattern.StartTime), Minute(objPattern.StartTime), 0)
                                 datPatEndDate = New DateTime(Year(objPattern.PatternEndDate),
-                                            Month(objPattern.PatternEndDate), Day(objPattern.PatternEndDate), Hour(objPattern.EndTime), Minute(objPattern.EndTime), 0)
+                                            Month(objPattern.PatternEndDate), DateAndTime.Day(objPattern.PatternEndDate), Hour(objPattern.EndTime), Minute(objPattern.EndTime), 0)
                                 Dim intDayDiff As Integer
                                 intDayDiff = DateDiff(DateInterval.Day, datPatStartDate, datPatEndDate) 'Remember datEndTime must be > datStartTime otherwise must add 1 day
                                 If objPattern.Occurrences > 1 Then
