@@ -1,5 +1,6 @@
 ' Stand-in for FarPoint Spread's control (FarPoint.Win.Spread.FpSpread and its event arguments):
-' shows the active SheetView in a DataGridView, hands the user's edits back to the sheet and
+' shows the active SheetView in a DataGridView in virtual mode (values, looks and notes are read
+' from the sheet as rows are drawn), hands the user's edits back to the sheet and
 ' raises the spread's events; saves to Excel (NPOI 2.7.2), to its own XML file and, when printing
 ' to PDF, through PDFsharp 6.2.4.
 Imports System.ComponentModel
@@ -62,6 +63,7 @@ Namespace FarPoint.Win.Spread
         Private intActive As Integer = -1
         Private intInit As Integer
         Private blnFilling As Boolean
+        Private objShown As SheetView
         Private enH As ScrollBarPolicy, enV As ScrollBarPolicy
 
         Public Property About As String = ""
@@ -82,6 +84,10 @@ Namespace FarPoint.Win.Spread
         Public Sub New()
             Sheets = New SheetViewCollection(Me)
             Controls.Add(Grid)
+            Grid.VirtualMode = True
+            AddHandler Grid.CellValueNeeded, AddressOf Grid_CellValueNeeded
+            AddHandler Grid.CellValuePushed, AddressOf Grid_CellValuePushed
+            AddHandler Grid.CellFormatting, AddressOf Grid_CellFormatting
             AddHandler Grid.CellValueChanged, AddressOf Grid_CellValueChanged
             AddHandler Grid.CurrentCellDirtyStateChanged, AddressOf Grid_DirtyStateChanged
             AddHandler Grid.CellContentClick, AddressOf Grid_CellContentClick
@@ -178,8 +184,14 @@ Namespace FarPoint.Win.Spread
 
         Friend Sub SheetCellChanged(ByVal s As SheetView, ByVal r As Integer, ByVal c As Integer)
             If s IsNot ActiveSheet OrElse intInit > 0 Then Exit Sub
-            If r >= Grid.RowCount OrElse c >= Grid.ColumnCount Then Render() : Exit Sub
-            ShowCell(s, r, c)
+            If s IsNot objShown OrElse r >= Grid.RowCount OrElse c >= Grid.ColumnCount Then Render() : Exit Sub
+            blnFilling = True
+            Try
+                FitCell(s, r, c)
+            Finally
+                blnFilling = False
+            End Try
+            Grid.InvalidateCell(c, r)
         End Sub
 
         Friend Sub SheetActiveCellChanged(ByVal s As SheetView)
@@ -194,6 +206,14 @@ Namespace FarPoint.Win.Spread
             End If
         End Sub
 
+        ''' <summary>The grid cell class that shows a cell type.</summary>
+        Private Shared Function CellClass(ByVal ct As ICellType) As Type
+            If TypeOf ct Is CheckBoxCellType Then Return GetType(DataGridViewCheckBoxCell)
+            If TypeOf ct Is ButtonCellType Then Return GetType(DataGridViewButtonCell)
+            If TypeOf ct Is ComboBoxCellType Then Return GetType(DataGridViewComboBoxCell)
+            Return GetType(DataGridViewTextBoxCell)
+        End Function
+
         Private Shared Function MakeCell(ByVal ct As ICellType) As DataGridViewCell
             If TypeOf ct Is CheckBoxCellType Then Return New DataGridViewCheckBoxCell
             If TypeOf ct Is ButtonCellType Then Return New DataGridViewButtonCell
@@ -205,73 +225,123 @@ Namespace FarPoint.Win.Spread
             Return New DataGridViewTextBoxCell
         End Function
 
-        Private Sub ShowCell(ByVal s As SheetView, ByVal r As Integer, ByVal c As Integer)
-            Dim gc As DataGridViewCell = Grid(c, r)
+        ''' <summary>Gives the grid cell the class, list, lock and note of the sheet's cell; its value
+        ''' and looks are read when it is drawn.</summary>
+        Private Sub FitCell(ByVal s As SheetView, ByVal r As Integer, ByVal c As Integer)
+            Dim gc As DataGridViewCell = Grid.Rows(r).Cells(c)
             Dim ct As ICellType = s.GetCellType(r, c)
-            Dim blnWas As Boolean = blnFilling
+            If gc.GetType() IsNot CellClass(ct) Then
+                gc = MakeCell(ct)
+                Grid.Rows(r).Cells(c) = gc
+            ElseIf TypeOf gc Is DataGridViewComboBoxCell Then
+                Dim cb As DataGridViewComboBoxCell = DirectCast(gc, DataGridViewComboBoxCell)
+                Dim items As String() = DirectCast(ct, ComboBoxCellType).Items
+                If cb.Items.Count <> items.Distinct().Count() Then
+                    cb.Items.Clear()
+                    cb.Items.AddRange(items.Where(Function(x) x IsNot Nothing).Distinct().Cast(Of Object)().ToArray())
+                End If
+            End If
+            If TypeOf gc Is DataGridViewComboBoxCell Then
+                Dim t As String = s.GetText(r, c)
+                If t <> "" AndAlso Not DirectCast(gc, DataGridViewComboBoxCell).Items.Contains(t) Then DirectCast(gc, DataGridViewComboBoxCell).Items.Add(t)
+            End If
+            Dim blnRO As Boolean = (s.IsReadOnly(r, c) AndAlso Not TypeOf gc Is DataGridViewButtonCell) OrElse TypeOf ct Is ColorPickerCellType
+            If gc.ReadOnly <> blnRO Then gc.ReadOnly = blnRO
+            Dim d As CellData = s.GetData(r, c, False)
+            Dim strNote As String = If(d Is Nothing, "", d.Note)
+            If gc.ToolTipText <> strNote Then gc.ToolTipText = strNote
+        End Sub
+
+        Private Sub Grid_CellValueNeeded(ByVal sender As Object, ByVal e As DataGridViewCellValueEventArgs)
+            Dim s As SheetView = ActiveSheet
+            If s Is Nothing OrElse e.RowIndex < 0 OrElse e.ColumnIndex < 0 OrElse e.RowIndex >= s.RowCount OrElse e.ColumnIndex >= s.ColumnCount Then Exit Sub
+            Dim r As Integer = e.RowIndex, c As Integer = e.ColumnIndex
+            Dim gc As DataGridViewCell = Grid.Rows(r).Cells(c)
+            If TypeOf gc Is DataGridViewCheckBoxCell Then
+                e.Value = CheckBoxCellType.IsTrue(s.GetValue(r, c))
+            ElseIf TypeOf gc Is DataGridViewButtonCell Then
+                Dim t As String = s.GetText(r, c)
+                Dim bt = TryCast(s.GetCellType(r, c), ButtonCellType)
+                e.Value = If(t = "" AndAlso bt IsNot Nothing, bt.Text, t)
+            ElseIf TypeOf gc Is DataGridViewComboBoxCell Then
+                Dim t As String = s.GetText(r, c)
+                e.Value = If(t = "", Nothing, t)
+            Else
+                e.Value = s.GetText(r, c)
+            End If
+        End Sub
+
+        ''' <summary>The user's edit goes to the sheet; CellValueChanged then raises the spread's events.</summary>
+        Private Sub Grid_CellValuePushed(ByVal sender As Object, ByVal e As DataGridViewCellValueEventArgs)
+            Dim s As SheetView = ActiveSheet
+            If blnFilling OrElse s Is Nothing OrElse e.RowIndex < 0 OrElse e.ColumnIndex < 0 Then Exit Sub
             blnFilling = True
             Try
-                Dim want As Type = MakeCell(ct).GetType()
-                If gc.GetType() IsNot want Then
-                    gc = MakeCell(ct)
-                    Grid.Rows(r).Cells(c) = gc
-                ElseIf TypeOf gc Is DataGridViewComboBoxCell Then
-                    Dim cb As DataGridViewComboBoxCell = DirectCast(gc, DataGridViewComboBoxCell)
-                    Dim items As String() = DirectCast(ct, ComboBoxCellType).Items
-                    If cb.Items.Count <> items.Distinct().Count() Then
-                        cb.Items.Clear()
-                        cb.Items.AddRange(items.Where(Function(x) x IsNot Nothing).Distinct().Cast(Of Object)().ToArray())
-                    End If
-                End If
-                Dim v As Object = s.GetValue(r, c)
-                If TypeOf gc Is DataGridViewCheckBoxCell Then
-                    gc.Value = CheckBoxCellType.IsTrue(v)
-                ElseIf TypeOf gc Is DataGridViewButtonCell Then
-                    Dim t As String = s.GetText(r, c)
-                    gc.Value = If(t = "", DirectCast(ct, ButtonCellType).Text, t)
-                ElseIf TypeOf gc Is DataGridViewComboBoxCell Then
-                    Dim t As String = s.GetText(r, c)
-                    Dim cb As DataGridViewComboBoxCell = DirectCast(gc, DataGridViewComboBoxCell)
-                    If t <> "" AndAlso Not cb.Items.Contains(t) Then cb.Items.Add(t)
-                    gc.Value = If(t = "", Nothing, t)
+                If TypeOf Grid(e.ColumnIndex, e.RowIndex) Is DataGridViewCheckBoxCell Then
+                    s.SetValue(e.RowIndex, e.ColumnIndex, CheckBoxCellType.IsTrue(e.Value))
                 Else
-                    gc.Value = s.GetText(r, c)
+                    s.SetText(e.RowIndex, e.ColumnIndex, Convert.ToString(e.Value))
                 End If
-                gc.ReadOnly = (s.IsReadOnly(r, c) AndAlso Not TypeOf gc Is DataGridViewButtonCell) OrElse TypeOf ct Is ColorPickerCellType
-                Dim d As CellData = s.GetData(r, c, False)
-                Dim bc As Color = If(d IsNot Nothing AndAlso Not d.BackColor.IsEmpty, d.BackColor, If(Not s.RowList(r).BackColor.IsEmpty, s.RowList(r).BackColor, s.Columns(c).BackColor))
-                If bc.IsEmpty AndAlso gc.ReadOnly AndAlso Not s.LockBackColor.IsEmpty Then bc = s.LockBackColor
-                If bc.IsEmpty Then bc = s.DefaultStyle.BackColor
-                If TypeOf ct Is ColorPickerCellType AndAlso TypeOf v Is Color Then bc = DirectCast(v, Color)
-                gc.Style.BackColor = bc
-                gc.Style.ForeColor = If(d IsNot Nothing AndAlso Not d.ForeColor.IsEmpty, d.ForeColor, s.Columns(c).ForeColor)
-                If d IsNot Nothing AndAlso d.Font IsNot Nothing Then gc.Style.Font = d.Font
-                Select Case If(d IsNot Nothing AndAlso d.HorizontalAlignment.HasValue, d.HorizontalAlignment.Value, s.Columns(c).HorizontalAlignment)
-                    Case CellHorizontalAlignment.Right : gc.Style.Alignment = DataGridViewContentAlignment.MiddleRight
-                    Case CellHorizontalAlignment.Center : gc.Style.Alignment = DataGridViewContentAlignment.MiddleCenter
-                    Case CellHorizontalAlignment.Left : gc.Style.Alignment = DataGridViewContentAlignment.MiddleLeft
-                End Select
-                gc.ToolTipText = If(d Is Nothing, "", d.Note)
             Finally
-                blnFilling = blnWas
+                blnFilling = False
             End Try
         End Sub
 
-        ''' <summary>Rebuilds the grid from the active sheet.</summary>
+        ''' <summary>The cell's colours, font and alignment from the sheet (cell, row, column, lock, default).</summary>
+        Private Sub Grid_CellFormatting(ByVal sender As Object, ByVal e As DataGridViewCellFormattingEventArgs)
+            Dim s As SheetView = ActiveSheet
+            If s Is Nothing OrElse e.RowIndex < 0 OrElse e.ColumnIndex < 0 OrElse e.RowIndex >= s.RowCount OrElse e.ColumnIndex >= s.ColumnCount Then Exit Sub
+            Dim r As Integer = e.RowIndex, c As Integer = e.ColumnIndex
+            Dim ct As ICellType = s.GetCellType(r, c)
+            Dim d As CellData = s.GetData(r, c, False)
+            Dim bc As Color = If(d IsNot Nothing AndAlso Not d.BackColor.IsEmpty, d.BackColor, If(Not s.RowList(r).BackColor.IsEmpty, s.RowList(r).BackColor, s.Columns(c).BackColor))
+            If bc.IsEmpty AndAlso Grid.Rows(r).Cells(c).ReadOnly AndAlso Not s.LockBackColor.IsEmpty Then bc = s.LockBackColor
+            If bc.IsEmpty Then bc = s.DefaultStyle.BackColor
+            Dim v As Object = If(d Is Nothing, Nothing, d.Value)
+            If TypeOf ct Is ColorPickerCellType AndAlso TypeOf v Is Color Then bc = DirectCast(v, Color)
+            If Not bc.IsEmpty Then e.CellStyle.BackColor = bc
+            Dim fc As Color = If(d IsNot Nothing AndAlso Not d.ForeColor.IsEmpty, d.ForeColor, s.Columns(c).ForeColor)
+            If Not fc.IsEmpty Then e.CellStyle.ForeColor = fc
+            If d IsNot Nothing AndAlso d.Font IsNot Nothing Then e.CellStyle.Font = d.Font
+            Select Case If(d IsNot Nothing AndAlso d.HorizontalAlignment.HasValue, d.HorizontalAlignment.Value, s.Columns(c).HorizontalAlignment)
+                Case CellHorizontalAlignment.Right : e.CellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+                Case CellHorizontalAlignment.Center : e.CellStyle.Alignment = DataGridViewContentAlignment.MiddleCenter
+                Case CellHorizontalAlignment.Left : e.CellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+            End Select
+        End Sub
+
+        ''' <summary>Brings the grid in line with the active sheet: columns and rows are rebuilt only
+        ''' when the sheet, its column count or a column's cell class changed; otherwise headers,
+        ''' widths, row count, heights and the cells that differ from their column are updated, and
+        ''' the grid is redrawn from the sheet.</summary>
         Public Sub Render()
             If intInit > 0 Then Exit Sub
             Dim s As SheetView = ActiveSheet
             blnFilling = True
             Grid.SuspendLayout()
             Try
-                Grid.Rows.Clear()
-                Grid.Columns.Clear()
-                If s Is Nothing Then Exit Sub
+                Dim blnRebuild As Boolean = s Is Nothing OrElse s IsNot objShown OrElse Grid.ColumnCount <> s.ColumnCount
+                If Not blnRebuild Then
+                    For c As Integer = 0 To s.ColumnCount - 1
+                        If Grid.Columns(c).CellTemplate.GetType() IsNot CellClass(s.Columns(c).CellType) Then blnRebuild = True : Exit For
+                    Next
+                End If
+                objShown = s
+                If blnRebuild Then
+                    Grid.Rows.Clear()
+                    Grid.Columns.Clear()
+                    If s Is Nothing Then Exit Sub
+                    For c As Integer = 0 To s.ColumnCount - 1
+                        Grid.Columns.Add(New DataGridViewColumn(MakeCell(s.Columns(c).CellType)) With {.SortMode = DataGridViewColumnSortMode.Programmatic})
+                    Next
+                End If
                 For c As Integer = 0 To s.ColumnCount - 1
-                    Dim col As New DataGridViewColumn(MakeCell(s.Columns(c).CellType)) With {
-                        .HeaderText = s.HeaderText(c), .Width = Math.Max(5, s.Columns(c).intWidth), .Visible = s.Columns(c).blnVisible,
-                        .SortMode = DataGridViewColumnSortMode.Programmatic}
-                    Grid.Columns.Add(col)
+                    Dim col As DataGridViewColumn = Grid.Columns(c)
+                    Dim strHeader As String = s.HeaderText(c)
+                    If col.HeaderText <> strHeader Then col.HeaderText = strHeader
+                    Dim intWidth As Integer = Math.Max(5, s.Columns(c).intWidth)
+                    If col.Width <> intWidth Then col.Width = intWidth
+                    If col.Visible <> s.Columns(c).blnVisible Then col.Visible = s.Columns(c).blnVisible
                 Next
                 Grid.ColumnHeadersVisible = s.ColumnHeader.Visible
                 Grid.RowHeadersVisible = s.RowHeader.Visible
@@ -279,18 +349,24 @@ Namespace FarPoint.Win.Spread
                                         DataGridViewSelectionMode.FullRowSelect, DataGridViewSelectionMode.CellSelect)
                 Grid.MultiSelect = s.OperationMode <> OperationMode.SingleSelect AndAlso s.OperationMode <> OperationMode.RowMode
                 If s.ColumnCount = 0 Then Exit Sub
-                If s.RowCount > 0 Then Grid.Rows.Add(s.RowCount)
+                ' (fewer rows: cleared and added anew, far quicker than removing rows one by one)
+                If Grid.RowCount > s.RowCount Then Grid.Rows.Clear()
+                Dim intFrom As Integer = Grid.RowCount
+                If Grid.RowCount < s.RowCount Then Grid.Rows.Add(s.RowCount - Grid.RowCount)
                 For r As Integer = 0 To s.RowCount - 1
-                    Grid.Rows(r).HeaderCell.Value = CStr(r + 1)
-                    Grid.Rows(r).Height = Math.Max(5, s.RowList(r).Height)
-                    Grid.Rows(r).Visible = s.RowList(r).Visible
+                    Dim gr As DataGridViewRow = Grid.Rows(r)
+                    If r >= intFrom Then gr.HeaderCell.Value = CStr(r + 1)
+                    Dim intHeight As Integer = Math.Max(5, s.RowList(r).Height)
+                    If gr.Height <> intHeight Then gr.Height = intHeight
+                    If gr.Visible <> s.RowList(r).Visible Then gr.Visible = s.RowList(r).Visible
                     For c As Integer = 0 To s.ColumnCount - 1
-                        ShowCell(s, r, c)
+                        FitCell(s, r, c)
                     Next
                 Next
                 SheetActiveCellChanged(s)
             Finally
                 Grid.ResumeLayout()
+                Grid.Invalidate()
                 blnFilling = False
             End Try
         End Sub
@@ -306,16 +382,6 @@ Namespace FarPoint.Win.Spread
             Dim s As SheetView = ActiveSheet
             If s Is Nothing Then Exit Sub
             Dim gc As DataGridViewCell = Grid(e.ColumnIndex, e.RowIndex)
-            blnFilling = True
-            Try
-                If TypeOf gc Is DataGridViewCheckBoxCell Then
-                    s.SetValue(e.RowIndex, e.ColumnIndex, CheckBoxCellType.IsTrue(gc.Value))
-                Else
-                    s.SetText(e.RowIndex, e.ColumnIndex, Convert.ToString(gc.Value))
-                End If
-            Finally
-                blnFilling = False
-            End Try
             If TypeOf gc Is DataGridViewCheckBoxCell Then
                 RaiseEvent ButtonClicked(Me, New EditorNotifyEventArgs(s, Nothing, e.RowIndex, e.ColumnIndex))
             End If

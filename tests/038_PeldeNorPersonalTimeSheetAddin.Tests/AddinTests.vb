@@ -83,6 +83,39 @@ Public Class AddinTests
     End Function
 
     <Fact>
+    Public Sub WithdrawButton_RemovesTheReportedAppointmentFromTheDatabase()
+        UiThread.DialogHandler = AddressOf AnswerYes
+        Dim objAppt As Object = Nothing
+        UiThread.Run(Sub()
+                         objAppt = F.Calendar.Items.Add(Microsoft.Office.Interop.Outlook.OlItemType.olAppointmentItem)
+                         objAppt.Subject = "Sprint planning"
+                         objAppt.Start = Today.AddHours(11)
+                         objAppt.End = Today.AddHours(12)
+                         objAppt.UserProperties.Add("ProjectValue", Microsoft.Office.Interop.Outlook.OlUserPropertyType.olText).Value = "Website"
+                         objAppt.UserProperties.Add("ActivityValue", Microsoft.Office.Interop.Outlook.OlUserPropertyType.olText).Value = "Planning"
+                         objAppt.Save()
+                         Dim objExplorer = F.Calendar.GetExplorer()
+                         objExplorer.ClearSelection()
+                         objExplorer.AddToSelection(objAppt)
+                         F.Control("cmdReportEC").PerformClick(F.App.ActiveExplorer())
+                     End Sub)
+        Dim strID As String = WaitForTag(objAppt, Function(s) s <> "")
+        Assert.True(strID <> "", String.Join(vbLf, UiThread.SeenWindows))
+        ' Withdraw reads the report ID through the Redemption utility and asks the Client to remove it
+        UiThread.SeenWindows.Clear()
+        UiThread.Run(Sub() F.Control("cmdWithdrawReportEC").PerformClick(F.App.ActiveExplorer()))
+        Assert.Contains(UiThread.SeenWindows, Function(w) w.Contains("(ID #" & strID & ")"))
+        Dim dt As DataTable = Nothing
+        Dim objWatch = Stopwatch.StartNew()
+        Do While objWatch.ElapsedMilliseconds < 60000
+            dt = F.ReadTable("SELECT ID FROM tReportedAppointments WHERE ID = " & CInt(strID))
+            If dt.Rows.Count = 0 Then Exit Do
+            Threading.Thread.Sleep(500)
+        Loop
+        Assert.Equal(0, dt.Rows.Count)
+    End Sub
+
+    <Fact>
     Public Sub ExpiredTrial_PublishShowsTheLicenceWindowAndReportsNothing()
         UiThread.DialogHandler = AddressOf AnswerYes
         Dim objAppt As Object = Nothing
