@@ -498,7 +498,7 @@ Error_Handler:
 180:        cb = New AddinExpress.MSO.ADXRibbonButton(components)
 
 190:        With cb
-200:          .Caption = oMF.DisplayName
+200:          .Caption = oMF.FolderName
 210:          .ImageList = Me.il16
 220:          .Image = 2
 230:          .Id = strName & GroupIndex
@@ -564,7 +564,7 @@ Error_Handler:
 180:        cb = New AddinExpress.MSO.ADXRibbonButton(components)
 
 190:        With cb
-200:          .Caption = oMF.DisplayName
+200:          .Caption = oMF.FolderName
 210:          .ImageList = Me.il16
 220:          .Image = 2
 230:          .Id = strName & GroupIndex
@@ -644,7 +644,7 @@ Error_Handler:
 160:        cb = New AddinExpress.MSO.ADXRibbonButton(components)
 
 170:        With cb
-180:          .Caption = oMF.DisplayName
+180:          .Caption = oMF.FolderName
 190:          .ImageList = Me.il16
           .Image = 2
 200:          .Id = strName & GroupIndex

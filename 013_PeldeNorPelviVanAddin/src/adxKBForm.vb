@@ -110,7 +110,7 @@ L0:
 
         With mVariables.objUISettings
             ' The layout chosen with the left/right buttons is saved each time the pane hides.
-            .KBForm_Layout = CType(Me.AddinModule.getKBFormLayOut, Integer)
+            KBForm_Layout = CType(Me.AddinModule.getKBFormLayOut, Integer)
 
             .SaveKBFormvalues()
         End With
@@ -277,7 +277,7 @@ L0:
         cbExit.Text = mLanguages.LANG_EXIT
 
         ' Any nonzero saved layout means docked right; zero means left.
-        If mVariables.objUISettings.KBForm_Layout Then
+        If KBForm_Layout Then
             cbRight.Checked = True
         Else
             cbLeft.Checked = True
@@ -485,7 +485,7 @@ L0:
                 Dim cbxCell As New FarPoint.Win.Spread.CellType.ComboBoxCellType
                 .Cells(rowCustomLists, 1).CellType = cbxCell
                 Dim lbValues As New ListBox
-                objCustomList.objValues.ToListbox(lbValues)
+                Dim objValues As New cPlainList : objValues.FromString(objCustomList.Values) : lbValues.Items.AddRange(objValues.dicList.ToArray())
                 lbValues.BackColor = Color.Beige
                 lbValues.BorderStyle = BorderStyle.Fixed3D
                 lbValues.ForeColor = Color.Red

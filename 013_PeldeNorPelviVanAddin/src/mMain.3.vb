@@ -66,7 +66,7 @@ Partial Public Module mMain
         'must load here. Since first time not always loading the way it should
 140:    PopulateTPOViews()
 
-150:    If objTeamSettings.DBChoice = enReportTo.Web And Trim(objTeamSettings.DBConnectionString) = "" Then
+150:    If Trim(objTeamSettings.DBConnectionString) = "" Then
 160:        subLoadSectionAdmin(eAdminSections.Settings)
 170:    Else
 180:        subLoadSectionClient(enActionMode.ViewOpen)
@@ -98,7 +98,7 @@ HandleError:
 
 30:     Dim strError As String = ""
 
-40:     If objTeamSettings.DBChoice = enReportTo.Web And Trim(objTeamSettings.DBConnectionString) = "" Then
+40:     If Trim(objTeamSettings.DBConnectionString) = "" Then
 50:         If iLocalAdminSections <> eAdminSections.Settings Then
 60:             PopupMessage("You need to first configure the TeamKnowledgebase database!", PRODUCTNAME)
 70:         End If
@@ -127,7 +127,7 @@ HandleError:
 
 30:     Dim strError As String = ""
 
-40:     If objTeamSettings.DBChoice = enReportTo.Web And Trim(objTeamSettings.DBConnectionString) = "" Then
+40:     If Trim(objTeamSettings.DBConnectionString) = "" Then
 50:         If iLocalAdminSections <> enActionMode.Settings Then
 60:             PopupMessage("You need to first configure the TeamKnowledgebase database!", PRODUCTNAME)
 70:         End If

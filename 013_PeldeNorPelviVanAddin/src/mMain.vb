@@ -372,7 +372,7 @@ HandleError:
 40:         objTeamSettings.ReadSettingsFromRegistry()
 50:     End If
 
-60:     If objTeamSettings.DBChoice = enReportTo.Web And objTeamSettings.DBConnectionString = "" Then
+60:     If objTeamSettings.DBConnectionString = "" Then
 
 70:         If Not AdminMode() Then
 
@@ -461,7 +461,7 @@ HandleError:
 
 50:             If ins.CurrentItem.EntryID = strItemEntryID Then
 
-60:                 ins.Close(Outlook.OlInspectorClose.olDiscard)
+60:                 CType(ins, Outlook._Inspector).Close(Outlook.OlInspectorClose.olDiscard)
 
 70:                 Exit For
 

@@ -116,7 +116,7 @@ namespace PeldeNor.OLAP.SharePoint.Statistics
                 if (Operators.CompareString(strTempVal, "", false) != 0)
                 {
                     l = 110;
-                    objArrTemp = strTempVal.Split('|');
+                    objArrTemp = (strTempVal + "|").Split('|'); // a token without "|" gives a blank second part
                     l = 120;
                     strOfflineCubeFile = DecodeParameterFriendly(Conversions.ToString(modGlobal.fNZ(RuntimeHelpers.GetObjectValue(NewLateBinding.LateIndexGet(objArrTemp, new object[] { 0 }, null)), Microsoft.VisualBasic.VariantType.Char, false)));
                     l = 130;

@@ -111,7 +111,7 @@ Public Module mVariables
         DataSource = DatabaseSettings
         Settings = DatabaseSettings
         TEMPLATES_MANAGER = ReplyTemplates
-        ViewOpen
+        ViewOpen = EnsureIDs + 1
     End Enum
     Public Enum enDefaultFolderMode
         MailFolder '  = 0

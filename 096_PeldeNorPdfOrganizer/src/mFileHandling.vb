@@ -516,7 +516,7 @@ L0:
 
         For i = Len(strFilePath) To 0 Step -1
 
-            If Mid(strFilePath, i, 1) = "\" Then
+            If Mid(strFilePath, i, 1) = "\" Or Mid(strFilePath, i, 1) = "/" Then
                 Exit For
             End If
 
