@@ -137,6 +137,8 @@ Public Class PublisherAddinTests
         Assert.Equal(F.Inbox.EntryID, objData.EntryID)
         Assert.Equal("*COMMON*" & GetKeyName(F.SiteUrl, "Published Mail"), objData.ListKey)
         Assert.True(objData.blnActive)
+        ' the Inbox stays unwatched for the other tests
+        UiThread.Run(Sub() StopAutomatedMonitoring())
     End Sub
 
     <Fact>
