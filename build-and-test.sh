@@ -12,7 +12,10 @@ passed=0; failed=0; skipped=0
 for proj in $(grep -o '"tests\\[^"]*\.vbproj"' PeldeNor.sln | tr -d '"' | tr '\\' /); do
   name=$(basename "$proj" .vbproj)
   dll=$(dirname "$proj")/bin/Debug/$name.dll
-  out=$(cd "$(dirname "$dll")" && timeout 900 mono "$runner" "$name.dll" -noappdomain -parallel none 2>&1)
+  # the runner's output goes to a file: a program a test starts may keep running until the X server ends
+  log=$(mktemp)
+  (cd "$(dirname "$dll")" && timeout 900 mono "$runner" "$name.dll" -noappdomain -parallel none > "$log" 2>&1)
+  out=$(cat "$log"); rm -f "$log"
   echo "$out" | grep -E '\[FAIL\]|^\s+(Assert|Expected|Actual|at )|Total:' | head -60
   line=$(echo "$out" | grep -E '=== TEST EXECUTION SUMMARY ===' -A 5 | grep -E 'Total: ' | tail -1)
   [ -n "$line" ] || line=$(echo "$out" | grep -E 'Total: [0-9]+' | tail -1)
