@@ -44,7 +44,7 @@ Imports AddinExpress.MSO
             Pump(CInt(If(Environment.GetEnvironmentVariable("OUTLOOKHOST_SETTLE_MS"), "4000")))
 
             If args.Length < 2 Then
-                ListControls(objModule)
+                ListControls(objModule, objApp)
             Else
                 ClickControl(objModule, objApp, args(1))
                 Pump(1500)
@@ -181,13 +181,14 @@ Imports AddinExpress.MSO
             Return dicParents
         End Function
 
-        ''' <summary>Shown as Outlook's ribbon shows it: visible only when it and all its parents are.</summary>
-        Function IsShown(objControl As Object, dicParents As Dictionary(Of Object, Object), blnEnabled As Boolean) As Boolean
+        ''' <summary>Shown as Outlook's ribbon shows it: visible only when it and all its parents are,
+        ''' asked with the window (explorer or inspector) whose ribbon holds it.</summary>
+        Function IsShown(objControl As Object, dicParents As Dictionary(Of Object, Object), blnEnabled As Boolean, objContext As Object) As Boolean
             Do While objControl IsNot Nothing
                 If TypeOf objControl Is ADXRibbonCustomControl Then
                     Dim c = CType(objControl, ADXRibbonCustomControl)
-                    If Not CBool(c.GetRibbonValue(ADXRibbonControlPropertyType.Visible)) Then Return False
-                    If blnEnabled AndAlso Not CBool(c.GetRibbonValue(ADXRibbonControlPropertyType.Enabled)) Then Return False
+                    If Not CBool(c.GetRibbonValue(ADXRibbonControlPropertyType.Visible, objContext)) Then Return False
+                    If blnEnabled AndAlso Not CBool(c.GetRibbonValue(ADXRibbonControlPropertyType.Enabled, objContext)) Then Return False
                 ElseIf TypeOf objControl Is ADXCommandBarControl Then
                     Dim c = CType(objControl, ADXCommandBarControl)
                     If Not c.Visible OrElse (blnEnabled AndAlso Not c.Enabled) Then Return False
@@ -203,12 +204,22 @@ Imports AddinExpress.MSO
             Return ""
         End Function
 
-        Sub ListControls(objModule As ADXAddinModule)
+        ''' <summary>True for a control only an inspector's ribbon holds.</summary>
+        Function IsInspectorOnly(objControl As Object) As Boolean
+            Return TypeOf objControl Is ADXRibbonCustomControl AndAlso
+               (CType(objControl, ADXRibbonCustomControl).Ribbons And ADXRibbons.msrOutlookExplorer) = 0
+        End Function
+
+        Sub ListControls(objModule As ADXAddinModule, objApp As Object)
             Dim colControls = GetControls(objModule)
             Dim dicParents = GetParents(colControls)
             Console.WriteLine("Controls (name, type, caption, state):")
             For Each kv In colControls
-                Dim strState = If(IsShown(kv.Value, dicParents, False), If(IsShown(kv.Value, dicParents, True), "shown", "disabled"), "hidden")
+                ' an inspector's control is asked with the inspector of the selected item, as when it opens
+                Dim objContext As Object = objApp.ActiveExplorer()
+                If IsInspectorOnly(kv.Value) Then objContext = If(CInt(objContext.Selection.Count) = 0, Nothing, objContext.Selection.Item(1).GetInspector)
+                Dim strState = If(objContext Is Nothing, "inspector",
+                    If(IsShown(kv.Value, dicParents, False, objContext), If(IsShown(kv.Value, dicParents, True, objContext), "shown", "disabled"), "hidden"))
                 Console.WriteLine("  {0,-32} {1,-26} {2,-40} {3}", kv.Key, kv.Value.GetType().Name, """" & CaptionOf(kv.Value) & """", strState)
                 If TypeOf kv.Value Is ADXRibbonMenu AndAlso CType(kv.Value, ADXRibbonMenu).Dynamic Then
                     For Each objItem In CType(kv.Value, ADXRibbonMenu).OpenMenu()
@@ -228,13 +239,10 @@ Imports AddinExpress.MSO
             If objControl Is Nothing Then
                 Console.Error.WriteLine("No control named '" & arrName(0) & "'") : mintExitCode = 2 : Exit Sub
             End If
-            If Not IsShown(objControl, dicParents, True) Then
-                Console.Error.WriteLine("The control '" & strName & "' is not shown on the ribbon (hidden or disabled)") : mintExitCode = 3 : Exit Sub
-            End If
             Dim objContext As Object = objApp.ActiveExplorer()
-            If TypeOf objControl Is ADXRibbonCustomControl AndAlso
-               (CType(objControl, ADXRibbonCustomControl).Ribbons And ADXRibbons.msrOutlookExplorer) = 0 Then
-                objContext = OpenInspector(objModule, objApp)
+            If IsInspectorOnly(objControl) Then objContext = OpenInspector(objModule, objApp)
+            If Not IsShown(objControl, dicParents, True, objContext) Then
+                Console.Error.WriteLine("The control '" & strName & "' is not shown on the ribbon (hidden or disabled)") : mintExitCode = 3 : Exit Sub
             End If
             If arrName.Length = 2 Then
                 If Not TypeOf objControl Is ADXRibbonMenu Then

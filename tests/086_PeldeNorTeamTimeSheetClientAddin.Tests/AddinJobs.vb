@@ -65,7 +65,10 @@ Public Class AddinJobs
                                              End Sub
             p.Start()
             p.BeginOutputReadLine()
-            Assert.True(p.WaitForExit(120000), "the host did not end")
+            If Not p.WaitForExit(120000) Then
+                p.Kill()
+                Assert.Fail("the host did not end: " & sbOut.ToString())
+            End If
         End Using
         Dim strOut As String
         SyncLock sbOut
