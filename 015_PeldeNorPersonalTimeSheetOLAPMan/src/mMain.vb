@@ -144,7 +144,6 @@ ErrHandler:
 310:    frmOLAPManager.Dispose()
 
 320:    blnProcessing = False
-325:    StartStatisticsViewer(strFullAccessFilePathOLAP)
 
 330:    Exit Sub
 ErrHandler:

@@ -1,11 +1,8 @@
 ''' <summary>
 ''' What the OLAP manager's Main calls besides its own module: the list it reads (the appointment or
-''' task list of the settings) and the statistics viewer it hands the filled database to (the OLAP
-''' client, "folder|database|Outlook version" with "*_*" for spaces, as the OLAP process starts it).
+''' task list of the settings).
 ''' </summary>
 Module mOLAPStart
-    Public Const OLAP_CLIENT As String = "PeldeNor.OLAP.Client"
-
     ''' <summary>Points the connection at the appointment list (blnAppointmentMode) or the task list of the settings.</summary>
     Public Sub AssignSharePointPathAndName(ByRef objConnection As cSharePointConnection)
 10:     On Error GoTo ErrHandler
@@ -21,24 +18,5 @@ Module mOLAPStart
         Exit Sub
 ErrHandler:
 110:    subGlobalErrorHandler(Err, Erl, "mOLAPStart.AssignSharePointPathAndName", "")
-    End Sub
-
-    ''' <summary>Starts the OLAP viewer beside this program over the database just filled.</summary>
-    Public Sub StartStatisticsViewer(ByVal strDBPath As String)
-        Dim strExe As String
-        Dim strArgs As String
-        Dim strList As String
-10:     On Error GoTo ErrHandler
-20:     strExe = IO.Path.Combine(IO.Path.GetDirectoryName(Reflection.Assembly.GetExecutingAssembly.Location), OLAP_CLIENT & ".exe")
-30:     strList = IIf(blnAppointmentMode, objMySettings.AppointmentListName, objMySettings.TaskListName)
-40:     strArgs = EncodeParameterFriendly(EncodeFolderPath(strList)) & "|" & EncodeParameterFriendly(strDBPath) & "|" & intOutlookVersion
-50:     If Type.GetType("Mono.Runtime") IsNot Nothing Then
-60:         Process.Start("mono", """" & strExe & """ """ & strArgs & """")
-70:     Else
-80:         Process.Start(strExe, strArgs)
-90:     End If
-        Exit Sub
-ErrHandler:
-100:    subGlobalErrorHandler(Err, Erl, "mOLAPStart.StartStatisticsViewer", strExe)
     End Sub
 End Module

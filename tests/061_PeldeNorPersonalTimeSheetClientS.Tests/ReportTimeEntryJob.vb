@@ -106,7 +106,7 @@ Public Class ReportTimeEntryJob
     ''' <summary>
     ''' Statistics: the OLAP manager, started as the add-in starts it ("-1|name|email" for
     ''' appointments), reads every item of the list, writes one row per entry into the Access
-    ''' statistics database and hands the database to the OLAP viewer.
+    ''' statistics database.
     ''' </summary>
     <Fact>
     Public Sub ReportedEntryIsExportedToTheStatisticsDatabase()
@@ -116,7 +116,6 @@ Public Class ReportTimeEntryJob
             ConfigureList()
             RunClient(SelectedAppointmentArgs())
             RunClient("-1|Jane*Doe|jane@example.com", "PeldeNor.PersonalTimeSheetOLAPManager.exe")
-            Assert.True(StopViewer(strDB), "the OLAP viewer was not started over the database")
 
             Using c As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & strDB & ";Version=3")
                 c.Open()
@@ -135,31 +134,5 @@ Public Class ReportTimeEntryJob
             Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\PeldeNor\PTS", False)
         End Try
     End Sub
-
-    ''' <summary>Ends the OLAP viewer that the manager started over strDB (found by its command line); True when there was one.</summary>
-    Private Function StopViewer(strDB As String) As Boolean
-        Dim blnFound As Boolean = False
-        For i As Integer = 1 To 20
-            For Each strDir As String In IO.Directory.GetDirectories("/proc")
-                Dim intPid As Integer
-                If Not Integer.TryParse(IO.Path.GetFileName(strDir), intPid) Then Continue For
-                Dim strCmd As String = ""
-                Try
-                    strCmd = IO.File.ReadAllText(IO.Path.Combine(strDir, "cmdline")).Replace(ChrW(0), " ")
-                Catch
-                End Try
-                If strCmd.Contains("PeldeNor.OLAP.Client.exe") AndAlso strCmd.Contains("PersonalTimeSheetSPAppointment.mdb") Then
-                    Try
-                        Process.GetProcessById(intPid).Kill()
-                    Catch
-                    End Try
-                    blnFound = True
-                End If
-            Next
-            If blnFound Then Return True
-            Threading.Thread.Sleep(250)
-        Next
-        Return False
-    End Function
 
 End Class
