@@ -72,7 +72,7 @@ Partial Public Class fMain
                     ' Text that already ends in ")" is taken to carry an earlier count. It is
                     ' rebuilt through RemoveBracketsFromName instead of having a second count
                     ' appended.
-                    If Right(objSelectedNode.Text, 1) <> ")" Then
+                    If Strings.Right(objSelectedNode.Text, 1) <> ")" Then
                         objSelectedNode.Text = objSelectedNode.Text & " (" & objSelectedImapConnector.TotalEmails & ")"
                     Else
                         objSelectedNode.Text = RemoveBracketsFromName(objSelectedNode.Text) & " (" & objSelectedImapConnector.TotalEmails & ")"

@@ -168,7 +168,7 @@ L0:
 30:         Dim di As System.IO.DirectoryInfo = Nothing
 40:         Dim fSelected As cFileInfo = Nothing
 
-50:         For Each str In files
+50:         For Each str As String In files
 
 60:             If My.Computer.FileSystem.DirectoryExists(str) Then
                 '//Its directory

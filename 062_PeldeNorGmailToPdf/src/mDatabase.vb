@@ -6,6 +6,7 @@ Imports PeldeNorFIWrapper64
 Imports System.Data.SQLite
 
 Module mDatabase
+    Public adcConnectionSQL As SqliteConnection
 
     ''' <summary>
     ''' These are the column names created by CreateTableInDb, and the two must stay in step.
@@ -186,5 +187,62 @@ ErrorHandler:
         subGlobalErrorHandler(Err.Description, Err.Number, Erl(), "mDatabase.CreateTableInDb")
         Exit Sub
     End Sub
+
+
+    ''' <summary>
+    ''' The cached rows of the folder whose UIDs are in the given list (IMAP message infos or UID
+    ''' strings). The UIDs go in as parameters; a missing database or table is created empty.
+    ''' </summary>
+    Public Function getDBRecordsForUIDs(ByVal GmailUserAddress As String, ByVal FolderName As String, ByVal colUids As IEnumerable) As cEmailItems
+10:     On Error GoTo ErrorHandler
+20:     Dim objItems As New cEmailItems
+30:     Dim lstUids As New List(Of String)
+40:     For Each objUid As Object In colUids
+50:         If TypeOf objUid Is GemBox.Email.Imap.ImapMessageInfo Then
+60:             lstUids.Add(CType(objUid, GemBox.Email.Imap.ImapMessageInfo).Uid)
+70:         Else
+80:             lstUids.Add(CStr(objUid))
+90:         End If
+100:    Next
+110:    If lstUids.Count = 0 Then Return objItems
+120:    If Not ConnectToLocalDb(GmailUserAddress, FolderName) Then Return objItems
+
+130:    Dim dtRows As New DataTable
+140:    For intStart As Integer = 0 To lstUids.Count - 1 Step 500
+150:        Using cmd As SqliteCommand = adcConnectionSQL.CreateCommand()
+160:            Dim lstNames As New List(Of String)
+170:            For i As Integer = intStart To Math.Min(intStart + 499, lstUids.Count - 1)
+180:                lstNames.Add("@u" & i)
+190:                cmd.Parameters.AddWithValue("@u" & i, CLng(Val(lstUids(i))))
+200:            Next
+210:            cmd.CommandText = "SELECT * FROM [" & GetSafeTableName(FolderName) & "] WHERE UID IN (" & String.Join(",", lstNames) & ")"
+220:            Using rdr = cmd.ExecuteReader()
+230:                dtRows.Load(rdr)
+240:            End Using
+250:        End Using
+260:    Next
+270:    adcConnectionSQL.Close()
+280:    objItems.FromTable(dtRows)
+290:    Return objItems
+ErrorHandler:
+300:    subGlobalErrorHandler(Err.Description, Err.Number, Erl(), "mDatabase.getDBRecordsForUIDs")
+    End Function
+
+    ''' <summary>
+    ''' Runs the INSERT that cEmailItems.ToTable built on the folder's table and returns the number
+    ''' of rows added.
+    ''' </summary>
+    Public Function UpdateRecordsInTable(ByVal strSQL As String, ByVal GmailUserAddress As String, ByVal FolderName As String) As Integer
+10:     On Error GoTo ErrorHandler
+20:     If Not ConnectToLocalDb(GmailUserAddress, FolderName) Then Return 0
+30:     Using cmd As SqliteCommand = adcConnectionSQL.CreateCommand()
+40:         cmd.CommandText = strSQL
+50:         UpdateRecordsInTable = cmd.ExecuteNonQuery()
+60:     End Using
+70:     adcConnectionSQL.Close()
+80:     Exit Function
+ErrorHandler:
+90:     subGlobalErrorHandler(Err.Description, Err.Number, Erl(), "mDatabase.UpdateRecordsInTable")
+    End Function
 
 End Module

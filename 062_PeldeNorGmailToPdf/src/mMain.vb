@@ -133,6 +133,7 @@ Public Module mMain
 E_Handle:
         subGlobalErrorHandler(Err.Description, Err.Number, Erl, "mMain.subEnd")
     End Sub
+    <STAThread()>
     Sub Main()
         On Error GoTo E_Handle
 
@@ -927,6 +928,8 @@ E_Handle:
                                                     End If
                                                     strOutputFile = ProcessPasswordAction(strOutputFile, False, "")
                                                 End If
+                                                ' With attachments ignored the e-mail PDF still gets the watermark, stamps and password.
+                                                If intAttachmentType = enPDFExportMode.None And Not blnMergeFolderToOnePdf And Not blnMergeMailboxToOnePdf Then strOutputFile = ProcessPasswordAction(strOutputFile, False, "")
                                                 If intAttachmentType = enPDFExportMode.CombineAttachmentsToOnePdf Then
                                                     If strOutputFileFromAttachments <> "" Then
                                                         If My.Computer.FileSystem.FileExists(strOutputFileFromAttachments) Then
@@ -1321,6 +1324,8 @@ E_Handle:
                                             End If
                                             strOutputFile = ProcessPasswordAction(strOutputFile, False, "")
                                         End If
+                                        ' With attachments ignored the e-mail PDF still gets the watermark, stamps and password.
+                                        If intAttachmentType = enPDFExportMode.None And Not blnMergeFolderToOnePdf And Not blnMergeMailboxToOnePdf Then strOutputFile = ProcessPasswordAction(strOutputFile, False, "")
                                         If intAttachmentType = enPDFExportMode.CombineAttachmentsToOnePdf Then
                                             If strOutputFileFromAttachments <> "" Then
                                                 If My.Computer.FileSystem.FileExists(strOutputFileFromAttachments) Then
@@ -1615,6 +1620,8 @@ E_Handle:
                             strAttachmentPrefix = GetValidWindowsFileName(strDefaultNameMail)
                         End If
 
+                        ' The e-mail's PDF gets its extension and a free name, as in the folder conversion.
+                        If strOutputFile <> "" Then strOutputFile = GetFileNamePathAfterOverwritePolicy(strOutputFile & ".pdf")
                         SaveToPdfFromMessage(msgItem, strOutputFile)
 
                         If My.Computer.FileSystem.FileExists(strOutputFile) Then
@@ -1669,6 +1676,8 @@ E_Handle:
                                             End If
                                             strOutputFile = ProcessPasswordAction(strOutputFile, False, "")
                                         End If
+                                        ' With attachments ignored the e-mail PDF still gets the watermark, stamps and password.
+                                        If intAttachmentType = enPDFExportMode.None And Not blnMergeEmailsToOnePdf Then strOutputFile = ProcessPasswordAction(strOutputFile, False, "")
                                         If intAttachmentType = enPDFExportMode.CombineAttachmentsToOnePdf Then
                                             If strOutputFileFromAttachments <> "" Then
                                                 If My.Computer.FileSystem.FileExists(strOutputFileFromAttachments) Then
@@ -1985,6 +1994,8 @@ E_Handle:
                                 strAttachmentPrefix = GetValidWindowsFileName(strDefaultNameMail)
                             End If
 
+                            ' The e-mail's PDF gets its extension and a free name, as in the folder conversion.
+                            If strOutputFile <> "" Then strOutputFile = GetFileNamePathAfterOverwritePolicy(strOutputFile & ".pdf")
                             SaveToPdfFromMessage(msgItem, strOutputFile)
 
                             If My.Computer.FileSystem.FileExists(strOutputFile) Then
@@ -2039,6 +2050,8 @@ E_Handle:
                                                 End If
                                                 strOutputFile = ProcessPasswordAction(strOutputFile, False, "")
                                             End If
+                                            ' With attachments ignored the e-mail PDF still gets the watermark, stamps and password.
+                                            If intAttachmentType = enPDFExportMode.None And Not blnMergeEmailsToOnePdf Then strOutputFile = ProcessPasswordAction(strOutputFile, False, "")
                                             If intAttachmentType = enPDFExportMode.CombineAttachmentsToOnePdf Then
                                                 If strOutputFileFromAttachments <> "" Then
                                                     If My.Computer.FileSystem.FileExists(strOutputFileFromAttachments) Then

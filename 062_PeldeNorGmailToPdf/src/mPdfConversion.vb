@@ -946,4 +946,29 @@ L0:
 L0:
         Call subGlobalErrorHandler(Err.Description, Err.Number, Erl(), "mBestFitImage.GetPdfPageSize_GemBoxLib")
     End Function
+
+    ''' <summary>
+    ''' Writes one e-mail as a PDF at PdfFile: a header table (from, sent, to, subject) and the body
+    ''' (HTML with its inline images, or plain text), with the chosen page setup. Page numbers,
+    ''' captions, watermark and passwords come later (mPDFMerger.ProcessPasswordAction).
+    ''' </summary>
+    Public Sub SaveToPdfFromMessage(message As GemBox.Email.MailMessage, ByVal PdfFile As String)
+        On Error GoTo L0
+        Dim document As New DocumentModel()
+        LoadHeaders(message, document)
+        LoadBody(message, document)
+        For Each objSection As Section In document.Sections
+            If selectedOverwritePageSetup Then
+                objSection.PageSetup.PaperType = GetPdfPageSize_GemBoxLib(selectedPaperSize)
+                objSection.PageSetup.Orientation = selectedPaperOrientation
+            End If
+            ScaleLargerPictureElementToFitMargin(objSection)
+        Next
+        Dim pdfOptions As New PdfSaveOptions With {.ConformanceLevel = GemBoxPdfConformanceLevel(), .ImageDpi = GemBoxPdfImageDpi()}
+        document.Save(PdfFile, pdfOptions)
+        document.Dispose()
+        Exit Sub
+L0:
+        Call subGlobalErrorHandler(Err.Description, Err.Number, Erl(), "mPdfConversion.SaveToPdfFromMessage")
+    End Sub
 End Module

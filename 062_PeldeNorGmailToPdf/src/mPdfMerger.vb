@@ -668,7 +668,7 @@ L0:
 
         Dim needAppearances As Boolean = document.Form.NeedAppearances
 
-        Using fields = document.Form.Fields.GetEnumerator()
+        Dim fields = document.Form.Fields.GetEnumerator()
 
             Do While fields.MoveNext()
 
@@ -701,7 +701,7 @@ L0:
 
             Loop
 
-        End Using
+        fields.Dispose()
         Err.Clear()
         Exit Sub
 L0:

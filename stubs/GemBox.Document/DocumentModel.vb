@@ -34,6 +34,15 @@ Namespace GemBox.Document
         Tabloid = 12
         Executive = 13
         Statement = 14
+        B5JIS = 15
+        A6Paper105x148mm = 16
+        Standard16k195x260mm = 17
+        Standard32k97x151mm = 18
+        Envelope9 = 19
+        Envelope10 = 20
+        Envelope12 = 21
+        Envelope14 = 22
+        JapanesePostcardReply = 23
     End Enum
 
     Public Enum Orientation
@@ -331,7 +340,7 @@ Namespace GemBox.Document
         Public MustOverride ReadOnly Property ElementType As ElementType
     End Class
 
-    Public Class Section
+    Partial Public Class Section
         Inherits Element
         Private ReadOnly _sp As W.SectionProperties
         Private ReadOnly _content As List(Of OpenXmlElement)
@@ -453,7 +462,12 @@ Namespace GemBox.Document
             {PaperType.A3, Tuple.Create(297.0, 420.0)}, {PaperType.A4, Tuple.Create(210.0, 297.0)}, {PaperType.A5, Tuple.Create(148.0, 210.0)},
             {PaperType.A6, Tuple.Create(105.0, 148.0)}, {PaperType.B4, Tuple.Create(250.0, 353.0)}, {PaperType.B5, Tuple.Create(176.0, 250.0)},
             {PaperType.Letter, Tuple.Create(215.9, 279.4)}, {PaperType.Legal, Tuple.Create(215.9, 355.6)}, {PaperType.Tabloid, Tuple.Create(279.4, 431.8)},
-            {PaperType.Executive, Tuple.Create(184.15, 266.7)}, {PaperType.Statement, Tuple.Create(139.7, 215.9)}}
+            {PaperType.Executive, Tuple.Create(184.15, 266.7)}, {PaperType.Statement, Tuple.Create(139.7, 215.9)},
+            {PaperType.B5JIS, Tuple.Create(182.0, 257.0)}, {PaperType.A6Paper105x148mm, Tuple.Create(105.0, 148.0)},
+            {PaperType.Standard16k195x260mm, Tuple.Create(195.0, 260.0)}, {PaperType.Standard32k97x151mm, Tuple.Create(97.0, 151.0)},
+            {PaperType.Envelope9, Tuple.Create(98.4, 225.4)}, {PaperType.Envelope10, Tuple.Create(104.8, 241.3)},
+            {PaperType.Envelope12, Tuple.Create(120.7, 279.4)}, {PaperType.Envelope14, Tuple.Create(127.0, 292.1)},
+            {PaperType.JapanesePostcardReply, Tuple.Create(200.0, 148.0)}}
 
         Friend Sub New(ByVal sp As W.SectionProperties)
             _sp = sp

@@ -113,7 +113,7 @@ Namespace GemBox.Pdf.Content
         End Sub
     End Class
 
-    Public Class PdfContent
+    Partial Public Class PdfContent
         Private ReadOnly _page As PdfPage
         Friend Sub New(ByVal page As PdfPage)
             _page = page

@@ -378,7 +378,7 @@ Namespace GemBox.Pdf
         End Property
     End Class
 
-    Public Class PdfPages
+    Partial Public Class PdfPages
         Implements IEnumerable(Of PdfPage)
 
         Private ReadOnly _owner As PdfDocument
@@ -499,7 +499,7 @@ Namespace GemBox.Pdf
         Public Property Page As PdfPage
     End Class
 
-    Public Class PdfOutline
+    Partial Public Class PdfOutline
         Private ReadOnly _doc As PdfDocument
         Friend ReadOnly Inner As PS.PdfOutline
         Friend Sub New(ByVal doc As PdfDocument, ByVal inner As PS.PdfOutline)
@@ -533,7 +533,7 @@ Namespace GemBox.Pdf
         End Property
     End Class
 
-    Public Class PdfOutlineCollection
+    Partial Public Class PdfOutlineCollection
         Implements IEnumerable(Of PdfOutline)
         Private ReadOnly _doc As PdfDocument
         Private ReadOnly _inner As PS.PdfOutlineCollection

@@ -179,7 +179,7 @@ Namespace GemBox.Spreadsheet
         End Function
     End Class
 
-    Public Class ExcelWorksheet
+    Partial Public Class ExcelWorksheet
         Friend ReadOnly Sheet As ISheet
         Friend Sub New(ByVal sheet As ISheet)
             Me.Sheet = sheet
