@@ -12,6 +12,10 @@ Public Module mFileHandling
             eFolder = 0
             eEmail = 1
             eAttachment = 2
+            ' the names of the PST to PDF Converter (029)
+            StatusTextWithTitle = eFolder
+            StatusText = eEmail
+            Normal = eAttachment
         End Enum
         Public Text As String
         Public Maximum As Integer
