@@ -88,7 +88,7 @@ bail:
 310:        .Items.Add("CompletedBy", LANG_COMPLETED_BY, "field").Checked = IsColumnChecked("CompletedBy", CurrentChosenColumns)
             ' Duration and cost columns are not offered in ticket search mode. A saved choice for
             ' them is therefore not carried into NewChosenColumns on confirm.
-            If searchMode <> enSearchMode.SearchTickets Then
+            If searchMode <> enSearchMode.Search Then
 320:            .Items.Add("RaiseDuration", LANG_RAISE_DURATION, "field").Checked = IsColumnChecked("RaiseDuration", CurrentChosenColumns)
 330:            .Items.Add("ResponseDuration", LANG_RESPONSE_DURATION, "field").Checked = IsColumnChecked("ResponseDuration", CurrentChosenColumns)
 340:            .Items.Add("OpenDuration", LANG_OPEN_DURATION, "field").Checked = IsColumnChecked("OpenDuration", CurrentChosenColumns)

@@ -240,25 +240,25 @@ PROC_ERR:
 20:     On Error GoTo PROC_ERR
 30:     Select Case UCase(Ext)
             Case "PDF"
-40:             GetDocFormatToSave = typExportToFile.ExportAs_PDF_17
+40:             GetDocFormatToSave = typExportToFile.wdFormatPDF
 
 50:         Case "XPS"
-60:             GetDocFormatToSave = typExportToFile.ExportAs_XPS_18
+60:             GetDocFormatToSave = typExportToFile.wdFormatXPS
 
 70:         Case "MHT"
-80:             GetDocFormatToSave = typExportToFile.ExportAs_MHT_9
+80:             GetDocFormatToSave = typExportToFile.wdFormatMHT
 
 90:         Case "DOC"
-100:            GetDocFormatToSave = typExportToFile.ExportAs_DOC_0
+100:            GetDocFormatToSave = typExportToFile.wdFormatDocument
 
 110:        Case "DOCX"
-120:            GetDocFormatToSave = typExportToFile.ExportAs_DOCX_16
+120:            GetDocFormatToSave = typExportToFile.wdFormatDocumentDefault
 
 130:        Case "RTF"
-140:            GetDocFormatToSave = typExportToFile.ExportAs_RTF_6
+140:            GetDocFormatToSave = typExportToFile.wdFormatRTF
 
 150:        Case "ODT"
-160:            GetDocFormatToSave = typExportToFile.ExportAs_ODT_23
+160:            GetDocFormatToSave = typExportToFile.wdFormatOpenDocumentText
 
 170:    End Select
 180:    Exit Function
@@ -350,7 +350,7 @@ PROC_ERR:
     ''' </summary>
     Private Sub lvResult_MouseClick(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles lvResult.MouseClick
 10:     On Error Resume Next
-20:     If SearchMode = enSearchMode.SearchModeListview Then
+20:     If SearchMode = enSearchMode.Search Then
 30:         If e.Button = MouseButtons.Right Then
 40:             cmsEdit.Show(sender, e.Location)
 50:         End If

@@ -27,7 +27,7 @@ Partial Public Class frmSearch
 40:
 50:     On Error GoTo L0
 
-60:     If Me.SearchMode = enSearchMode.enDashboard Then
+60:     If Me.SearchMode = enSearchMode.Dashboard Then
 70:         Me.tlpDashboard.Dock = DockStyle.Fill
 80:         Me.tlpDashboard.Controls.Add(Me.tSearchLayout, 0, 1)
 90:         Me.tlpDashboard.Visible = True
@@ -361,7 +361,7 @@ Partial Public Class frmSearch
 3120:   Me.dtEnd.Value = Now
 3130:   Me.dtOn.Value = Now
 
-3140:   If Me.SearchMode = enSearchMode.enAddToTickets Then
+3140:   If Me.SearchMode = enSearchMode.AddToTicket Then
 3150:       Me.tSearchLayout.Controls.Remove(Me.tb)
 3160:       Me.tb.Visible = False
 3170:       Me.tSearchLayout.Controls.Add(Me.tlpAddToTicket, 0, 1)
@@ -371,7 +371,7 @@ Partial Public Class frmSearch
 
 3210:       Me.Text = LANG_ADD_EMAILS_TO_TICKET
 
-3220:   ElseIf Me.SearchMode = enSearchMode.enSummaryReport Then
+3220:   ElseIf Me.SearchMode = enSearchMode.SummaryReport Then
 
 3230:       Me.tSearchLayout.Controls.Remove(Me.tb)
 3240:       Me.tb.Visible = False
@@ -393,7 +393,7 @@ Partial Public Class frmSearch
 
 3360:       Me.Text = LANG_SUMMARY_REPORTS
 
-3370:   ElseIf Me.SearchMode = enSearchMode.enDashboard Then
+3370:   ElseIf Me.SearchMode = enSearchMode.Dashboard Then
 
 3380:       'reset timer according to the configured refresh duration
 3390:       Dim intDuration As Integer = GetRefreshDashboardDuration()

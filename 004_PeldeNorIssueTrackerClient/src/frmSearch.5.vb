@@ -121,7 +121,7 @@ Partial Public Class frmSearch
 ' Erl() reports the last numbered label reached, so the numeric line labels in this function have
 ' to stay. The label is reached only through On Error, because Return comes before it.
 GetTimePeriod_Error:
-590:    Call subGlobalErrorHandler(Err.Number, Erl(), "GetTimePeriod", Err.Description)
+590:    Call subGlobalErrorHandler(Err, Erl(), "GetTimePeriod", Err.Description)
 
     End Function
 

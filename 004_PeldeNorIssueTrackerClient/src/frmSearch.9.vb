@@ -173,7 +173,7 @@ ErrorHandler:
     Private Sub lvResult_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvResult.SelectedIndexChanged
 10:     On Error GoTo ErrorHandler
 
-20:     If SearchMode = enSearchMode.eFolderTicketSelection Then
+20:     If SearchMode = enSearchMode.AddToTicket Then
 30:         lblOutcome.Text = ""
 
 40:         If lvResult.SelectedItems Is Nothing Then Exit Sub
@@ -336,7 +336,7 @@ ErrorHandler:
     Private Sub EditTicketInit()
 10:     On Error GoTo ErrorHandler
 
-20:     If SearchMode <> enSearchMode.eNormalSeach Then Exit Sub
+20:     If SearchMode <> enSearchMode.Search Then Exit Sub
 30:     If lvResult.SelectedItems.Count = 1 Then
 40:         Dim itmList As ListViewItem = lvResult.SelectedItems.Item(0)
 50:         If itmList IsNot Nothing Then
@@ -365,7 +365,7 @@ ErrorHandler:
     Private Sub EditTicket()
 10:     On Error GoTo ErrorHandler
         'only for normal mode
-20:     If SearchMode <> enSearchMode.eNormalSeach Then Exit Sub
+20:     If SearchMode <> enSearchMode.Search Then Exit Sub
 
 40:     If lvResult.SelectedItems.Count = 1 Then
 50:         Dim itmList As ListViewItem = lvResult.SelectedItems.Item(0)

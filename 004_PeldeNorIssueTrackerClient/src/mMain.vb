@@ -162,13 +162,13 @@ L0:
             objTeamSettings.ReadSettingsFromLocalCache()
 
             ' These four modes run before the session check and before Redemption is started.
-            If enCurrentActionMode = enActionMode.SyncTeamSettingsFromServer Then
+            If enCurrentActionMode = enActionMode.SyncSettings Then
                 EndProgressDialog()
 
                 SyncTeamSettingsFromSharePointList()
                 subSendMessage(1)
                 GoTo L5
-            ElseIf enCurrentActionMode = enActionMode.ShowReportTemplates Then
+            ElseIf enCurrentActionMode = enActionMode.ReplyTemplates Then
                 EndProgressDialog()
                 Dim objISFReports As New frmTemplates
 
@@ -176,7 +176,7 @@ L0:
                 objISFReports.ShowDialog()
                 objISFReports = Nothing
                 GoTo L5
-            ElseIf enCurrentActionMode = enActionMode.ApplyLicense Then
+            ElseIf enCurrentActionMode = enActionMode.RegisterLicense Then
                 If objTeamSettings.ReadSettingsData(False) Then
                     EndProgressDialog()
                     Dim objLicense As New fLicense
@@ -187,7 +187,7 @@ L0:
                 End If
                 EndProgressDialog()
                 GoTo L5
-            ElseIf enCurrentActionMode = enActionMode.ShowSupportSubscription Then
+            ElseIf enCurrentActionMode = enActionMode.SupportSubscription Then
                 EndProgressDialog()
                 mLicense.ShowSupportSubscription()
                 GoTo L5
@@ -204,7 +204,7 @@ L0:
             mRedemption.StartRdoSession()
 
             If blnValidSession Then
-                If enCurrentActionMode = enActionMode.ShowSearchTicket Then
+                If enCurrentActionMode = enActionMode.SearchTickets Then
                     EndProgressDialog()
                     If Not CheckIfSharePointListsConfigured() Then
                         GoTo L5
@@ -214,13 +214,13 @@ L0:
                     objformSearch.TopMost = True
                     objformSearch.ShowDialog()
                     objformSearch = Nothing
-                ElseIf enCurrentActionMode = enActionMode.OpenSummaryReports Then
+                ElseIf enCurrentActionMode = enActionMode.SummaryReports Then
                     EndProgressDialog()
                     If Not CheckIfSharePointListsConfigured() Then
                         GoTo L5
                     End If
                     ShowSummaryReports()
-                ElseIf enCurrentActionMode = enActionMode.OpenNewKBFromVB Then
+                ElseIf enCurrentActionMode = enActionMode.EmptyKB Then
                     If objTeamSettings.KBListSiteURL <> "" And objTeamSettings.KBListName <> "" Then
                         Dim strKBListAsURL As String
 
@@ -237,7 +237,7 @@ L0:
                     Else
                         subSendMessage(mLanguages.LANG_WARNING_CONFIGURE_KB_SHAREPOINT_LIST)
                     End If
-                ElseIf enCurrentActionMode = enActionMode.ReplyKBToSelectedEmail Then
+                ElseIf enCurrentActionMode = enActionMode.ReplyWithKB Then
                     ' Several modes re-split the same input and read fields 3 onward with their
                     ' own layout. Fields 3 and 4 are used raw here, while field 5 is decoded.
                     objReqItems = Split(varInput, "|")
@@ -263,7 +263,7 @@ L0:
                             subSendMessage(Replace(LANG_KB_ID_DOES_NOT_EXIST_IN_LIST, "[ID]", intKBID) & " '" & objTeamSettings.KBListName & " (" & objTeamSettings.KBListSiteURL & ")'")
                         End If
                     End If
-                ElseIf enCurrentActionMode = enActionMode.OpenTicket Then
+                ElseIf enCurrentActionMode = enActionMode.EditTicket Then
 
                     Dim intOpenTicketID As Integer = 0
                     Dim strPrefixCode As String = ""
@@ -297,7 +297,7 @@ L0:
                             End If
                         End If
                     End If
-                ElseIf enCurrentActionMode = enActionMode.ReplyKBToSharePoint Then
+                ElseIf enCurrentActionMode = enActionMode.AddComment Or enCurrentActionMode = enActionMode.AddToTicketID Then
                     If intTicketID > 0 Then
                         objSelectedConfigureList = objTeamSettings.GetCommonConfigureListFromKey(SelectedKey)
                         If Not objSelectedConfigureList Is Nothing Then
@@ -340,7 +340,7 @@ L0:
                             End If
                         End If
                     End If
-                ElseIf enCurrentActionMode = enActionMode.AddEmailToExistingTicket Then
+                ElseIf enCurrentActionMode = enActionMode.AddToTicket Then
                     EndProgressDialog()
                     If Not CheckIfSharePointListsConfigured() Then
                         GoTo L5
@@ -353,7 +353,7 @@ L0:
                     objOutput = DecodeValue(objReqItems(8))
                     vstrAttachmentEmails = Split(objOutput, vbCrLf)
                     AddEmailToExistingTicket(vstrEmailItems, vstrAttachmentEmails)
-                ElseIf enCurrentActionMode = enActionMode.DeleteTicketfromSharePoint Then
+                ElseIf enCurrentActionMode = enActionMode.DeleteTicket Then
                     If intTicketID > 0 Then
                         objSelectedConfigureList = objTeamSettings.GetCommonConfigureListFromKey(SelectedKey)
                         If Not objSelectedConfigureList Is Nothing Then
@@ -369,7 +369,7 @@ L0:
                         ' The selected list is cleared whether or not the delete succeeded.
                         objSelectedConfigureList = Nothing
                     End If
-                ElseIf enCurrentActionMode = enActionMode.DeleteKBfromSharePoint Then
+                ElseIf enCurrentActionMode = enActionMode.DeleteKB Then
                     ' The numeric subject field doubles as the KB article ID for this mode.
                     If intTicketID > 0 Then
                         Dim strProgressDisc As String
@@ -387,7 +387,7 @@ L0:
 
                     ' Every mode except KB publishing needs a configured list for SelectedKey.
                     ' Without one the run ends with the sync error message.
-                    If enCurrentActionMode <> enActionMode.CreateNewPublishedItemWithKBAttachment Then
+                    If enCurrentActionMode <> enActionMode.NewKB Then
                         objSelectedConfigureList = New cConfiguredList
                         objSelectedConfigureList = objTeamSettings.GetCommonConfigureListFromKey(SelectedKey)
                         If objSelectedConfigureList Is Nothing Then
@@ -397,7 +397,7 @@ L0:
                     End If
                     ' Message paths from field 8 are matched by position to the entry IDs from
                     ' field 6. An empty path skips its entry.
-                    If enCurrentActionMode = enActionMode.ForceUpdate Or enCurrentActionMode = enActionMode.CreateTicket Then
+                    If enCurrentActionMode = enActionMode.AutoTicket Or enCurrentActionMode = enActionMode.NewTicketFromEmail Then
                         Dim strProgressMsg As String = "Preparing to raise new tickets. Please Wait..."
 
                         showProgressDialog(strProgressMsg)
@@ -417,7 +417,7 @@ L0:
                             intIndex += 1
                         Next
 
-                    ElseIf enCurrentActionMode = enActionMode.CreateTicketFromPostMail Then
+                    ElseIf enCurrentActionMode = enActionMode.NewTicketFromDraft Then
                         Dim strEmailEntryID As String = ""
                         Dim strEmailStoreID As String = ""
                         Dim strTextFile1 As String = ""
@@ -441,13 +441,13 @@ L0:
                         ' The arguments are positional: field 8 becomes blnDirectMode, field 9
                         ' blnSendAlert and field 10 blnInstantAlert of the callee.
                         CreateSharePointTicketFromOutlookDraftPostItem(strTicketMSGPath, strEmailMSGPath, strEmailStoreID, strEmailEntryID, blnDirectResolution, blnDirectResolvedMode, blnSendAlertOnTicketCompletionToSupervisors)
-                    ElseIf enCurrentActionMode = enActionMode.ReplyToSharePoint Then
+                    ElseIf enCurrentActionMode = enActionMode.ReplyToCallerOfTicket Then
                         Dim strProgressDisc As String
 
                         strProgressDisc = "Preparing to reply to caller of ticket #" & intTicketID & ". Please Wait..."
                         showProgressDialog(strProgressDisc)
                         ReplyToCallerOfTicketOperation(intTicketID)
-                    ElseIf enCurrentActionMode = enActionMode.UpdateToSharePoint Then
+                    ElseIf enCurrentActionMode = enActionMode.UpdateItem Then
                         Dim strProgressDisc As String
 
                         strProgressDisc = "Preparing to update ticket #" & intTicketID & ". Please Wait..."
@@ -459,7 +459,7 @@ L0:
                         ' category.
                         strOutput = DecodeValue(objReqItems(12))
                         UpdateExistingIssueItem(intTicketID, RootFolderStoreID, strCurrentCommand, ThreadEntry, strAutomatedNotificationSnippetEntry, True, False, strOutput)
-                    ElseIf enCurrentActionMode = enActionMode.OpenTicketInOutlook Then
+                    ElseIf enCurrentActionMode = enActionMode.EditTicket Then
                         On Error GoTo L6
                         Dim varEntry As Object = Nothing
                         Dim vTicketDoesNotExist As Boolean = False
@@ -497,7 +497,7 @@ L0:
                                 End If
                             End If
                         End If
-                    ElseIf enCurrentActionMode = enActionMode.CreateNewPublishedItemWithKBAttachment Then
+                    ElseIf enCurrentActionMode = enActionMode.NewKB Then
                         RootFolderStoreID = objReqItems(3)
                         strItem = objReqItems(4)
 
@@ -511,7 +511,7 @@ L0:
                         Else
                             subSendMessage(mLanguages.LANG_WARNING_CONFIGURE_KB_SHAREPOINT_LIST)
                         End If
-                    ElseIf enCurrentActionMode = enActionMode.MarkTicketAsCompleted Then
+                    ElseIf enCurrentActionMode = enActionMode.ResolvedItem Then
 
                         ' The arguments are positional: field 3 becomes the callee's
                         ' blnDirectResolvedMode, field 4 blnSendAlert and field 5 blnInstant.
@@ -536,7 +536,7 @@ L0:
                             showProgressDialog(strProgressDisc)
                             MarkSharePointTicketAsRejected(intTicketID, True, blnRejectedMode, blnDirectResolvedMode, blnSendAlertOnTicketCompletionToSupervisors)
                         End If
-                    ElseIf enCurrentActionMode = enActionMode.PublishAllItemsFromOutlookFolder Then
+                    ElseIf enCurrentActionMode = enActionMode.WholeFolder Then
 
                         ' Field 9 is passed as intSkipProcessedItem. A non-zero value skips items
                         ' that already carry a ticket ID.
@@ -579,7 +579,7 @@ L6:
 
         Dim objSelectTicket As New frmSearch
 
-        objSelectTicket.SearchMode = enSearchMode.Reports
+        objSelectTicket.SearchMode = enSearchMode.SummaryReport
         objSelectTicket.TopMost = True
 
         If objSelectTicket.ShowDialog() = DialogResult.OK Then
@@ -638,7 +638,7 @@ L0:
 
         Dim objSelectTicket As New frmSearch
 
-        objSelectTicket.SearchMode = enSearchMode.AddEmailToTicket
+        objSelectTicket.SearchMode = enSearchMode.AddToTicket
         objSelectTicket.TopMost = True
 
         If objSelectTicket.ShowDialog() = DialogResult.OK Then
@@ -902,7 +902,7 @@ L0:
                                 objProgressForm.lblProgress.Text = "Checking for un-processed item " & intCount & " of " & varItemCount
                             End If
 
-                            If ToSharePointFromMailItem(ouiItem, enActionMode.CreateTicket, "", "", "", "", "", False, intSkipProcessedItem, strInnerStoreID, strItem) Then
+                            If ToSharePointFromMailItem(ouiItem, enActionMode.NewTicketFromEmail, "", "", "", "", "", False, intSkipProcessedItem, strInnerStoreID, strItem) Then
                                 objProgressForm.lblProgress.Text = "Publishing Tickets " & intCount & " of " & varItemCount
                             End If
                         End If
@@ -1108,7 +1108,7 @@ L0:
                     dtResponseDate = GetResponseDateAsPerPersonalChoice()
                     .ResponseDate = dtResponseDate
                 End If
-                If ActionMode = mVariables.enActionMode.CreateTicket Then
+                If ActionMode = mVariables.enActionMode.NewTicketFromEmail Then
                     ' Creating a ticket always suppresses opening it in the browser, whatever the
                     ' caller passed.
                     blnOpenInBrowser = False
@@ -1182,7 +1182,7 @@ L0:
             Else
                 Dim blnDirectMode As Boolean
 
-                If ActionMode = mVariables.enActionMode.CreateTicket Then
+                If ActionMode = mVariables.enActionMode.NewTicketFromEmail Then
                     blnDirectMode = False
                 Else
                     blnDirectMode = True

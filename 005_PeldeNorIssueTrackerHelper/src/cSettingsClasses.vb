@@ -12,6 +12,32 @@ Public Class cContact
     Public HomeTelephoneNumber As String = ""
     Public CompanyMainTelephoneNumber As String = ""
     Public Business2TelephoneNumber As String = ""
+
+    ''' <summary>The number to call the person on: the business, then the primary, then the mobile number.</summary>
+    Public ReadOnly Property ContactNumber As String
+        Get
+            If BusinessTelephoneNumber <> "" Then Return BusinessTelephoneNumber
+            If PrimaryTelephoneNumber <> "" Then Return PrimaryTelephoneNumber
+            Return MobileTelephoneNumber
+        End Get
+    End Property
+
+    ''' <summary>The value of the contact field named (the custom-field grid's "Contact_" rows); "" for an unknown name.</summary>
+    Public Function GetContactFieldValue(ByVal strFieldName As String) As String
+        Dim objField As System.Reflection.FieldInfo = GetType(cContact).GetField(strFieldName, System.Reflection.BindingFlags.Public Or System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.IgnoreCase)
+        If objField IsNot Nothing Then Return CStr(objField.GetValue(Me) & "")
+        If LCase(strFieldName) = "contactnumber" Then Return ContactNumber
+        Return ""
+    End Function
+
+    ''' <summary>The person as a technician of a ticket (name, address, mobile).</summary>
+    Public Function ToTechnician() As cTechnician
+        Dim objTechnician As New cTechnician
+        objTechnician.Name = FullName
+        objTechnician.Email = Email
+        objTechnician.Mobile = MobileTelephoneNumber
+        Return objTechnician
+    End Function
 End Class
 
 ''' <summary>

@@ -32,6 +32,11 @@ ErrorHandler:
     End Function
 
     ''' <summary>The items joined with strSeparator, encoded with EncodeValue when blnEncode.</summary>
+    ''' <summary>The keys joined with the separator (no encoding), e.g. "Ann/Bob".</summary>
+    Public Function ToString2(Optional ByVal strSeparator As String = ";") As String
+        Return String.Join(strSeparator, dicList.Keys)
+    End Function
+
     Public Function ToText(Optional ByVal strSeparator As String = ":", Optional ByVal blnEncode As Boolean = True) As String
         If blnEncode Then Return ToStringText(strSeparator)
         Return Join(dicList.Keys.ToArray, strSeparator)

@@ -165,4 +165,54 @@ ErrorHandler:
         Return rx.Replace(strHTMLBody, "$1" & strBaseURL.Replace("$", "$$"))
     End Function
 
+    ''' <summary>The folder of the running programs (where the sibling exes are).</summary>
+    Public Function GetAppFolderPath() As String
+        Return System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location)
+    End Function
+
+    ''' <summary>
+    ''' Starts a program of the family (exe name without ".exe", in the app folder) with its
+    ''' "|"-separated command line; under Mono the exe runs through mono. False when it is absent.
+    ''' </summary>
+    Public Function subExecute(ByVal strExeName As String, Optional ByVal strParameters As String = "") As Boolean
+10:     On Error GoTo L0
+20:     Dim strPath As String = System.IO.Path.Combine(GetAppFolderPath(), strExeName & ".exe")
+30:     If Not System.IO.File.Exists(strPath) Then Return False
+40:     Dim psi As New ProcessStartInfo(strPath, strParameters)
+50:     psi.UseShellExecute = False
+60:     If Type.GetType("Mono.Runtime") IsNot Nothing Then
+70:         psi.Arguments = """" & strPath & """ " & strParameters
+80:         psi.FileName = "mono"
+90:     End If
+100:    Return Process.Start(psi) IsNot Nothing
+L0:
+110:    Call subGlobalErrorHandler(Err, Erl(), "FileHandling.subExecute", strExeName)
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' Ends the running processes of the given program name (no ".exe"); under Mono a program runs
+    ''' as "mono", and the family's own is known by the exe of the app folder on its command line.
+    ''' </summary>
+    Public Sub KillAllProcesses(ByVal strProcessName As String)
+        On Error Resume Next
+        For Each p As Process In Process.GetProcessesByName(strProcessName)
+            If p.Id <> Process.GetCurrentProcess.Id Then p.Kill()
+        Next
+        If Type.GetType("Mono.Runtime") Is Nothing Then Exit Sub
+        For Each p As Process In Process.GetProcesses()
+            If p.Id <> Process.GetCurrentProcess.Id AndAlso p.ProcessName.StartsWith("mono") Then
+                Dim strCmd As String = System.IO.File.ReadAllText("/proc/" & p.Id & "/cmdline")
+                If InStr(strCmd, System.IO.Path.Combine(GetAppFolderPath(), strProcessName & ".exe") & ChrW(0), CompareMethod.Text) > 0 Then p.Kill()
+            End If
+        Next
+    End Sub
+
+    ''' <summary>Black or white, whichever reads better on the background colour.</summary>
+    Public Function IdealTextColor(ByVal bg As Color) As Color
+        Dim intLuminance As Integer = CInt(bg.R * 0.299 + bg.G * 0.587 + bg.B * 0.114)
+        If 255 - intLuminance < 105 Then Return Color.Black
+        Return Color.White
+    End Function
+
 End Module

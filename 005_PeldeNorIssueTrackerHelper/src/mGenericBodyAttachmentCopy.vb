@@ -25,6 +25,10 @@ Public Module mGenericBodyAttachmentCopy
         ''' that were added.
         ''' </summary>
         copyNone
+        ' The add-in's names: a ticket's body copied into a new KB article, and a mail's body into a
+        ' new ticket, both above the destination's (empty) body.
+        GROUP_BODY_COPY_COPY1 = copyBOF
+        eRemoveImages = copyBOF
     End Enum
     '
     Public Function CopyHTMLCIDImagesFromItemToItem(ByRef ouiSource As Object, ByRef ouiDestination As Object, Optional ByVal blnAttachAll As Boolean = True, Optional intHTMLBodyCopy As typHTMLBodyCopy = typHTMLBodyCopy.copyBOF, Optional strReplacePlaceHolder As String = "", Optional ByVal blnExplicitSave As Boolean = False, Optional ByVal strSubPartBody As String = "", Optional ByRef strNewAttachmentsAdded As String = "", Optional ByRef blnHasAttachments As Boolean = True) As String

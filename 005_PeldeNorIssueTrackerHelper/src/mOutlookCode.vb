@@ -1302,6 +1302,14 @@ L1:
         Call subGlobalErrorHandler(Err, Erl, "OutlookCode.GetTITDraftFolder", "")
     End Function
 
+    ''' <summary>Puts the given inspector's post in edit mode (the ribbon command EditMessage).</summary>
+    Public Sub EditPostItem(ByVal objInspector As Object)
+        On Error Resume Next
+        If objInspector Is Nothing Then Exit Sub
+        objInspector.CommandBars.ExecuteMso("EditMessage")
+        Err.Clear()
+    End Sub
+
     Public Sub EditPostItem()
         Dim objCmdBarControl As Object = Nothing
         On Error Resume Next 'ERROR IS THROWN WHEN THE OBJECT IS NO ACTIVE INSPECTOR OR EXPLORER
@@ -1799,5 +1807,41 @@ L0:
         Call subGlobalErrorHandler(Err, Erl, "OutlookCode.IsValidOutlookFieldName", "")
     End Function
 
+    ''' <summary>
+    ''' Saves the mail as a .msg file in the temp folder for the client (004) to read with
+    ''' GetItemFromMsg; returns its path, "" when the item could not be saved.
+    ''' </summary>
+    Public Function GetMailMSGFile(ByVal ouiItem As Object) As String
+10:     On Error GoTo L1
+20:     If ouiItem Is Nothing Then Return ""
+30:     Dim strMsgPath As String = System.IO.Path.Combine(fncGetTempPath(), GenerateRandomString(7) & ".msg")
+40:     ouiItem.SaveAs(strMsgPath, Outlook.OlSaveAsType.olMSG)
+50:     If System.IO.File.Exists(strMsgPath) Then Return strMsgPath
+60:     Return ""
+L1:
+70:     Call subGlobalErrorHandler(Err, Erl(), "OutlookCode.GetMailMSGFile", "")
+        Return ""
+    End Function
+
+    ''' <summary>The mail found by its entry and store IDs, saved as a .msg file (GetMailMSGFile).</summary>
+    Public Function GetMailMSGFile(ByVal strEntryID As String, ByVal strStoreID As String) As String
+10:     On Error GoTo L1
+20:     If strEntryID = "" Then Return ""
+30:     Return GetMailMSGFile(ounCurrNameSpace.GetItemFromID(strEntryID, strStoreID))
+L1:
+40:     Call subGlobalErrorHandler(Err, Erl(), "OutlookCode.GetMailMSGFile", strEntryID)
+        Return ""
+    End Function
+
+    ''' <summary>The ticket or KB post saved (and written) as a .msg file for the client.</summary>
+    Public Function GetTicketMSGFile(ByVal ouiPostItem As Object) As String
+10:     On Error GoTo L1
+20:     If ouiPostItem Is Nothing Then Return ""
+30:     ouiPostItem.Save()
+40:     Return GetMailMSGFile(ouiPostItem)
+L1:
+50:     Call subGlobalErrorHandler(Err, Erl(), "OutlookCode.GetTicketMSGFile", "")
+        Return ""
+    End Function
 
 End Module

@@ -216,5 +216,50 @@ L1:
 
     End Function
 
+    ''' <summary>
+    ''' Shows the address book and turns the picks into contacts: with blnSingleContact one cContact
+    ''' for the first pick, else a cContacts keyed by FullName (a distribution list adds its members).
+    ''' Nothing when nothing was picked.
+    ''' </summary>
+    Public Function GetUsersFromGAL_RDO(Optional ByVal blnSingleContact As Boolean = True) As Object
+        Dim objItems As Object = Nothing
+        Dim objEntry As Object = Nothing
+        Dim objContacts As cContacts = Nothing
+        Dim lngCounter As Integer
+
+        On Error GoTo L3
+        StartRdoSession()
+        On Error Resume Next
+        objItems = objRdoSession.AddressBook.ShowAddressBook(, "Pick Users", blnSingleContact, True, 1, "Add", "", "")
+        Err.Clear()
+        On Error GoTo L3
+        If objItems Is Nothing Then Return Nothing
+        If objItems.Count = 0 Then Return Nothing
+        If blnSingleContact Then Return GetContactInfoFromRDOAddressEntry(objItems.Item(1).AddressEntry)
+
+        objContacts = New cContacts
+        For lngCounter = 1 To objItems.Count
+            objEntry = objItems.Item(lngCounter).AddressEntry
+            If objEntry IsNot Nothing Then
+                If CStr(objEntry.Type & "") = "MAPIPDL" Then
+                    For Each objMember As Object In objEntry.Members
+                        AddContactToList(objContacts, GetContactInfoFromRDOAddressEntry(objMember))
+                    Next
+                Else
+                    AddContactToList(objContacts, GetContactInfoFromRDOAddressEntry(objEntry))
+                End If
+            End If
+        Next
+        Return objContacts
+        Exit Function
+L3:
+        Call subGlobalErrorHandler(Err, Erl(), "PickContactsFromGAL.GetUsersFromGAL_RDO", "")
+        Return Nothing
+    End Function
+
+    Private Sub AddContactToList(ByVal objContacts As cContacts, ByVal objContact As cContact)
+        If objContact Is Nothing OrElse objContact.FullName = "" Then Exit Sub
+        If Not objContacts.dicList.ContainsKey(objContact.FullName) Then objContacts.dicList.Add(objContact.FullName, objContact)
+    End Sub
 
 End Module

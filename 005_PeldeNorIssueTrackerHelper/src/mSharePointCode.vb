@@ -14,6 +14,8 @@ Public Module mSharePoint
         ListTickets = 3
         Search = 4
         DeleteTicket = 5
+        ' The team's SharePoint contacts list (callers imported into a ticket).
+        ImportContactMode = 8
         Ticket = TicketMode
         KB = KBMode
     End Enum
@@ -214,6 +216,9 @@ ErrorHandler:
             Case OperationMode.KBMode
                 If objTeamSettings Is Nothing Then Return False
                 strSite = objTeamSettings.KBListSiteURL : strList = objTeamSettings.KBListName : strGUID = objTeamSettings.KBListGUID
+            Case OperationMode.ImportContactMode
+                If objTeamSettings Is Nothing Then Return False
+                strSite = objTeamSettings.SharePointContactsListSiteURL : strList = objTeamSettings.SharePointContactsListName : strGUID = objTeamSettings.SharePoinContactsListGUID
             Case OperationMode.DueDateMode
                 If objTeamSettings Is Nothing Then Return False
                 strSite = objTeamSettings.DueDateSharePointCalendarListSiteURL : strList = objTeamSettings.DueDateSharePointCalendarListName : strGUID = objTeamSettings.DueDateSharePointCalendarListGUID

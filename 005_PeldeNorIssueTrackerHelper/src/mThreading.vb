@@ -8,6 +8,11 @@ Public Module mThreading
 		Mark_Resolved
 		Reopen
 		Rejected
+		' The add-in's names: no entry (an update without a new thread entry), and a mail tracked in
+		' Sent Items, which the thread shows as a reply sent (with or without the client's reply marker).
+		None = -1
+		SharePointEmailSent = Reply_Sent
+		SharePointEmailSentWithResponse = Reply_Sent
 	End Enum
 	Public Enum enResolvedTicketType
 		None = -2

@@ -495,6 +495,20 @@ End Module
         KBId = 39
         '
         LANG = 40
+        ' The names the add-in's views (066 mViews) use for the same view columns.
+        FormView_ID = MailsId
+        FormView_List = MailsList
+        FormView_Site = MailsSite
+        FormView_Site_List = MailsSiteList
+        FormViewAssignedTo = TicketAssignedTo
+        FormViewTicketCategoriesTypes = TicketCategoriesTypes
+        FormViewTicketCompanies = TicketCompanies
+        FormViewTicketSla = TicketSLAs
+        FormViewTicketSharePointLists = TicketSharePointLists
+        FormViewTicketID = TicketID
+        FormViewTicketStatus = TicketStatus
+        FormViewKBAuthors = KBAuthors
+        FormViewKBId = KBId
         ' The names the admin program (037) uses for the same notifications.
         NotifyTechnicianOnDueDateLapsed = 10
         NotifySupervisorsOnSLABreachDueTime = 11
