@@ -165,4 +165,26 @@ L1:
         Err.Clear()
     End Sub
 
+    ''' <summary>
+    ''' Creates below strDestinationFolder one folder for each part of strFolderPath, without the
+    ''' item counts the tree shows and with characters a file name cannot hold replaced, and
+    ''' returns the deepest: "me@x.com\Inbox (2)\Projects (1)" under "D:\out" gives
+    ''' "D:\out\me@x.com\Inbox\Projects".
+    ''' </summary>
+    Public Function CreateFolderForMailboxFolder(ByVal strFolderPath As String, ByVal strDestinationFolder As String) As String
+10:     On Error GoTo L0
+20:     Dim strResult As String = fncClearEndSlash(strDestinationFolder)
+30:     For Each strPart As String In Split(Replace(strFolderPath, "/", "\"), "\")
+40:         strPart = System.Text.RegularExpressions.Regex.Replace(strPart, "\s\(\d+\)$", "")
+50:         For Each c As Char In Path.GetInvalidFileNameChars()
+60:             strPart = Replace(strPart, c, "_")
+70:         Next
+80:         If Trim(strPart) <> "" Then strResult = Path.Combine(strResult, Trim(strPart))
+90:     Next
+100:    If Not Directory.Exists(strResult) Then Directory.CreateDirectory(strResult)
+110:    Return strResult
+L0:
+120:    subGlobalErrorHandler(Err.Description, Err.Number, Erl, "mFileHandling.CreateFolderForMailboxFolder")
+    End Function
+
 End Module

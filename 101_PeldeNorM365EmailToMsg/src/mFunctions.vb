@@ -109,6 +109,18 @@ L0:
         If Not (Char.IsDigit(KeyAscii) Or KeyAscii = ControlChars.Back) Then KeyAscii = Nothing
     End Sub
 
+    ''' <summary>Copies every node (name, text, image, check, tag) of one tree into another.</summary>
+    Public Sub CopyTreeNodes(tvSource As TreeView, tvTarget As TreeView)
+10:     On Error GoTo L0
+20:     tvTarget.Nodes.Clear()
+30:     For Each objNode As TreeNode In tvSource.Nodes
+40:         tvTarget.Nodes.Add(CType(objNode.Clone(), TreeNode))
+50:     Next
+60:     Exit Sub
+L0:
+70:     subGlobalErrorHandler(Err.Description, Err.Number, Erl(), "mFunctions.CopyTreeNodes")
+    End Sub
+
 End Module
 
 ''' <summary>Value helpers used by the forms.</summary>

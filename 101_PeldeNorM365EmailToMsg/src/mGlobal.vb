@@ -6,6 +6,26 @@
 Public Module mGlobal
 
     Public Const COMPANY_NAME As String = "PeldeNor"
+    Public Const TOOLBARNAME As String = "M365 Email to MSG Converter"
+    Public Const APP_TITLE As String = COMPANY_NAME & " " & TOOLBARNAME
+
+    ''' <summary>
+    ''' What fProgress runs: the checked folders of all mailboxes, the chosen folder, or the checked
+    ''' e-mails, each to .msg files.
+    ''' </summary>
+    Public Enum eBatchMode
+        eBatchAccountToMsg = 1
+        eBatchFolderToMsg = 2
+        eBatchEmailsToMsg = 3
+    End Enum
+
+    Public WorkMode As eBatchMode
+    ''' <summary>Destination folder of an export.</summary>
+    Public strPdfDestinationFolder As String = ""
+    ''' <summary>Folder id of the folder chosen in the tree, e.g. "Inbox/Projects".</summary>
+    Public ChosenFolderId As String = ""
+    ''' <summary>Display path of the chosen folder, e.g. "Inbox\Projects".</summary>
+    Public ChosenFolderPath As String = ""
 
     Public objGlobalSettings As cSettings
     Public objUISettings As cUISettings
