@@ -34,6 +34,8 @@ Public Module mEnums
         ManagerSettings = 1
         asSharePointSettings = 1
         DataSettings = 1
+        ' the client add-in's (064) name for the data source settings
+        AdminSettings = 1
         Projects = 2
         asProjectList = 2
         Members = 3
@@ -87,6 +89,11 @@ Public Module mEnums
         AutoUpgradeCheck = 33
         Synch_Upgrade = 34
         ReportOverdue = 35
+        ' the client add-in's (064) start-up calls: silent sync, overdue report, and the third start-up
+        ' call, which 034 answers with the silent upgrade check (as 010 maps its twin giAdminUploadEntries)
+        AuditChangesToDb = 32
+        ExecuteTimeSheetReportDatabaseScript = 35
+        ExecuteOLAPDataRefreshConsoleApp = 33
         SearchReportedItems = 36
         SearchReportableItems = 37
         myProjects = 38

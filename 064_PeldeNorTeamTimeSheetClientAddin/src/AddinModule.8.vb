@@ -306,14 +306,13 @@ errHandler:
 80:     subGlobalErrorHandler(Err, Erl(), "Addin.GetSelectedViewImage", "")
     End Function
     ''' <summary>
-    ''' Compares by reference with Is, so only the very layout object stored in
-    ''' SelectedLayOutIDCalendar is marked, not an equal one. While that field is Nothing, passing
-    ''' Nothing also returns the check mark. The three functions below follow the same rule.
+    ''' Compares the layout values, so only the layout stored in SelectedLayOutIDCalendar is
+    ''' marked. The three functions below follow the same rule.
     ''' </summary>
     Public Function GetSelectedFormLayOutImageCalendar(ByVal LayOut As AddinExpress.OL.ADXOlExplorerLayout) As String
 10:     On Error GoTo errHandler
 
-20:     If LayOut Is Me.SelectedLayOutIDCalendar Then
+20:     If LayOut = Me.SelectedLayOutIDCalendar Then
 30:         GetSelectedFormLayOutImageCalendar = "AcceptTask"
 40:     Else
 50:         GetSelectedFormLayOutImageCalendar = ""
@@ -326,7 +325,7 @@ errHandler:
     Public Function GetSelectedFormLayOutImageTask(ByVal LayOut As AddinExpress.OL.ADXOlExplorerLayout) As String
 10:     On Error GoTo errHandler
 
-20:     If LayOut Is Me.SelectedLayOutIDTask Then
+20:     If LayOut = Me.SelectedLayOutIDTask Then
 30:         GetSelectedFormLayOutImageTask = "AcceptTask"
 40:     Else
 50:         GetSelectedFormLayOutImageTask = ""
@@ -339,7 +338,7 @@ errHandler:
     Public Function GetSelectedFormLayOutImageInspectorAppointment(ByVal LayOut As AddinExpress.OL.ADXOlInspectorLayout) As String
 10:     On Error GoTo errHandler
 
-20:     If LayOut Is Me.SelectedLayOutIDInspectorAppointment Then
+20:     If LayOut = Me.SelectedLayOutIDInspectorAppointment Then
 30:         GetSelectedFormLayOutImageInspectorAppointment = "AcceptTask"
 40:     Else
 50:         GetSelectedFormLayOutImageInspectorAppointment = ""
@@ -352,7 +351,7 @@ errHandler:
     Public Function GetSelectedFormLayOutImageInspectorTask(ByVal LayOut As AddinExpress.OL.ADXOlInspectorLayout) As String
 10:     On Error GoTo errHandler
 
-20:     If LayOut Is Me.SelectedLayOutIDInspectorTask Then
+20:     If LayOut = Me.SelectedLayOutIDInspectorTask Then
 30:         GetSelectedFormLayOutImageInspectorTask = "AcceptTask"
 40:     Else
 50:         GetSelectedFormLayOutImageInspectorTask = ""

@@ -126,6 +126,65 @@ L0:
     End Sub
 
     ''' <summary>
+    ''' A line from the client process over the pipe (PipeServer, subSendMessage): 0 re-reads the
+    ''' settings and project colours, 1 opens the data source settings, 2 and 4 refresh the ribbons;
+    ''' "PUBLISH|file|" and "WITHDRAW|file|" tag or untag the Outlook item named in the hand-off file;
+    ''' any other text is shown as a popup.
+    ''' </summary>
+    Public Sub InterProcessMessages(ByVal iMsg As String)
+10:     On Error GoTo L0
+
+20:     If IsNumeric(iMsg) Then
+30:         Select Case CInt(iMsg)
+                Case eMessageTypes.mtReloadSettings
+40:                 mGlobalVariables.objMySettings.ReadSettings()
+50:                 Call LoadProjectColorCodesToOutlook()
+60:                 If Not objAddinInstance Is Nothing Then objAddinInstance.UpdateRibbons()
+70:             Case eMessageTypes.mtOpenSettings
+80:                 Call subLoadSection(AdminSettings)
+90:             Case eMessageTypes.mtUpdateRibbons, eMessageTypes.mtMandatoryFieldChecking
+100:                If Not objAddinInstance Is Nothing Then objAddinInstance.UpdateRibbons()
+110:        End Select
+120:    ElseIf Left(iMsg, 8) = "PUBLISH|" Then
+130:        Call UpdatePublishedItem(iMsg)
+140:        If Not objAddinInstance Is Nothing Then objAddinInstance.UpdateRibbons()
+150:    ElseIf Left(iMsg, 9) = "WITHDRAW|" Then
+160:        Call WithdrawPublishedItem(iMsg)
+170:        If Not objAddinInstance Is Nothing Then objAddinInstance.UpdateRibbons()
+180:    Else
+190:        Call PopupMessage(iMsg)
+200:    End If
+
+210:    Exit Sub
+
+L0:
+220:    Call subGlobalErrorHandler(Err, Erl, "Main.InterProcessMessages", "")
+        Exit Sub
+    End Sub
+
+    ''' <summary>
+    ''' True when the TTS manager add-in (063) is set to load with Outlook (LoadBehavior 3 under the
+    ''' Outlook add-ins key, machine or user, 32- or 64-bit view); the manager then sets up the
+    ''' data source, so the client does not open its settings at start.
+    ''' </summary>
+    Public Function IsManagerAddinRunningInOutlook() As Boolean
+10:     On Error GoTo L0
+
+20:     Dim strLoadBehaviour As String = ""
+30:     Dim strPath As String
+40:     For Each strPath In New String() {"Software\Microsoft\Office\Outlook\Addins\TeamTimeSheetManagerAddinSP.AddinModule", "Software\Wow6432Node\Microsoft\Office\Outlook\Addins\TeamTimeSheetManagerAddinSP.AddinModule"}
+50:         If strLoadBehaviour = "" Then strLoadBehaviour = Trim(ReadFromRegistry(Microsoft.Win32.RegistryHive.LocalMachine, strPath, "LoadBehavior", ""))
+60:         If strLoadBehaviour = "" Then strLoadBehaviour = Trim(ReadFromRegistry(Microsoft.Win32.RegistryHive.CurrentUser, strPath, "LoadBehavior", ""))
+70:     Next
+
+80:     Return strLoadBehaviour = "3"
+
+L0:
+90:     Call subGlobalErrorHandler(Err, Erl, "Main.IsManagerAddinRunningInOutlook", "")
+        Return False
+    End Function
+
+    ''' <summary>
     ''' Does nothing until subMain has created fPopupMessage.
     ''' </summary>
     Public Sub PopupMessage(ByVal strMsg As String, Optional ByVal strTitle As String = "Team TimeSheet for Outlook & SharePoint")
@@ -237,7 +296,7 @@ L0:
 
 320:            End If
 
-330:            Call My.Computer.FileSystem.DeleteFile(strFileName, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
+330:            Call System.IO.File.Delete(strFileName) ' deleted permanently (My.Computer.FileSystem.DeleteFile with UI options fails under Mono)
 340:        End If
 350:    End If
 
@@ -321,7 +380,7 @@ L0:
 
 430:            End If
 
-440:            Call My.Computer.FileSystem.DeleteFile(strFileName, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
+440:            Call System.IO.File.Delete(strFileName) ' deleted permanently (My.Computer.FileSystem.DeleteFile with UI options fails under Mono)
 450:        End If
 460:    End If
 
@@ -421,7 +480,7 @@ L0:
 10:     On Error GoTo L0
 
 20:     Dim strFilePath As String = GetAppFolderPath()
-30:     strFilePath = mCommonCodes.fncClearEndSlash(strFilePath) & "\TeamTimeSheetClientSP.pdf"
+30:     strFilePath = System.IO.Path.Combine(strFilePath, "TeamTimeSheetClientSP.pdf")
 
 40:     If My.Computer.FileSystem.FileExists(strFilePath) Then
 50:         mFileHandling.ExecuteShell(strFilePath)
@@ -457,7 +516,7 @@ L0:
         ' A missing executable or a failed start is silently ignored. L0 only covers the path
         ' lookup.
         On Error Resume Next
-30:     Dim strApplicationName As String = mCommonCodes.fncClearEndSlash(strFilePath) & "\" & strApp & ".exe"
+30:     Dim strApplicationName As String = System.IO.Path.Combine(strFilePath, strApp & ".exe")
 40:     Call Process.Start(strApplicationName, strCommand)
         Err.Clear()
 
@@ -472,11 +531,8 @@ L0:
         ' Error trap
 10:     On Error GoTo L0
 
-20:     Dim strFilePath As String = System.Reflection.Assembly.GetExecutingAssembly.CodeBase
-30:     strFilePath = Replace(strFilePath, "file:///", "")
-40:     strFilePath = Replace(strFilePath, "/", "\")
-
-50:     strFilePath = mFileHandling.fncGetFolderPath(strFilePath)
+        ' The folder of the add-in's assembly, in the form of the platform's paths.
+20:     Dim strFilePath As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location)
 
 60:     GetAppFolderPath = strFilePath
 

@@ -373,10 +373,16 @@ Namespace Microsoft.Office.Interop.Outlook
             End Set
         End Property
 
-        Public ReadOnly Property CurrentView As Object
+        ''' <summary>The folder's current view; set with a view name to apply that view.</summary>
+        Public Property CurrentView As Object
             Get
                 Return m_Folder.CurrentView
             End Get
+            Set(value As Object)
+                Dim objView As View = TryCast(value, View)
+                If objView Is Nothing Then objView = m_Folder.Views.Item(CStr(value))
+                If objView IsNot Nothing Then objView.Apply()
+            End Set
         End Property
 
         Public ReadOnly Property Selection As Selection
