@@ -465,13 +465,14 @@ errHandler:
 
         ' Default templates are loaded at construction so they exist before any registry read.
         ReplyTemplates = New cReplyTemplates
-        subLoadDefaultReplyTemplates(ReplyTemplates)
 
-        ' Index order matters: 0 is the attachment reply, 1 the inline reply.
+        ' Index order matters: 0 is the attachment reply, 1 the inline reply. The display names
+        ' are set before the defaults load, which look their stored names up by them.
         ReDim REPLY_MESSAGETEMPLATE_DISPLAY(1)
 
         REPLY_MESSAGETEMPLATE_DISPLAY(0) = LANG_TEMPLATE_REPLY_EMAIL_KB_ATTACHMENT
         REPLY_MESSAGETEMPLATE_DISPLAY(1) = LANG_TEMPLATE_REPLY_EMAIL_KB_INLINE
+        subLoadDefaultReplyTemplates(ReplyTemplates)
 
 
         'Message templates

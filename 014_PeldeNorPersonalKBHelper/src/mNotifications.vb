@@ -23,4 +23,11 @@ Error_Handler:
 70:     Call subGlobalErrorHandler(Err, Erl, "Notifications.subLoadDefaultTemplates", "")
     End Sub
 
+    ''' <summary>
+    ''' The default text of one of this product's templates (the suite's resource text, 005).
+    ''' </summary>
+    Public Function ExtractResourceTextContent(ByVal Notification As enNotification) As String
+        Return PeldeNor.IssueTrackerHelper.mNotifications.ExtractResourceTextContent(CType(CInt(Notification), PeldeNor.IssueTrackerHelper.enNotification))
+    End Function
+
 End Module

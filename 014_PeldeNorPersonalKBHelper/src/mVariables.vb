@@ -78,6 +78,26 @@ Public Module mVariables
         SupportSubscription
         ReplyWithKB
         EnsureIDs
+        ' The add-in (052) names the same sections in its ribbon, menus and dialogs by these
+        ' names: each stands for the section above whose settings it opens or saves.
+        COMMON_LISTS = ConfiguredFolders
+        adminConfigureLists = ConfiguredFolders
+        LIST_MANAGER = ProblemsList
+        adminProblems = ProblemsList
+        ProblemList = ProblemsList
+        TEMPLATES = EmailTemplates
+        adminTemplates = EmailTemplates
+        GeneralSettings = EmailTemplates
+        REPLY_TEMPLATES = ReplyTemplates
+        adminReplyTemplates = ReplyTemplates
+        CUSTOM_FIELDS = CustomFields
+        adminFields = CustomFields
+        CustomFieldsCustomLists = CustomFields
+        adminOptions = Settings
+        objAdminSettingsUI = Settings
+        ENSURE_IDS = EnsureIDs
+        adminEnsureIDs = EnsureIDs
+        NEW_KB_FOLDER = NewKBFromEmail
     End Enum
 
     Enum enMessagingMode

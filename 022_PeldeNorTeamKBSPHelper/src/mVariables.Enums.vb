@@ -17,6 +17,9 @@ Partial Module mVariables
       SupportSubscription = 11
       SearchKBs = 12
       ReplyWithKB = 13
+      ' the add-in's (027) names for the KB.Mode of a KB draft made from a mail and of an empty one
+      EmailMode = NewKBFromEmail
+      NewMode = NewKBEmpty
    End Enum
 
    Public Enum enSettingsType
@@ -44,6 +47,11 @@ Partial Module mVariables
       DisplayKB = 3
       DisplayMail = 4
       ClickSendReceiveNowButton = 6
+      ' the add-in's (027 mPipes) names for the same messages
+      enQueueMessageInKBInBox = SendEmail
+      enDisplayOutLookItem = DisplayKB
+      enDisplayDraftMailItem = DisplayMail
+      enRefreshMasterCategories = ClickSendReceiveNowButton
    End Enum
 
    ''' <summary>

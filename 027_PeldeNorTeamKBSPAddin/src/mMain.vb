@@ -787,7 +787,7 @@ L0:
             ' unsaved changes are discarded.
             For Each oInspector In oua.Inspectors
                 If oInspector.CurrentItem.EntryID = strItemEntryID Then
-                    oInspector.Close(Outlook.OlInspectorClose.olDiscard)
+                    CType(oInspector, Outlook._Inspector).Close(Outlook.OlInspectorClose.olDiscard)
                     Exit For
                 End If
             Next

@@ -73,7 +73,7 @@ Module mUpgrade
 580:                On Error GoTo L3
 
                     'New version is available
-590:                lngBuild = fileVersionLong()
+590:                lngBuild = PeldeNor.IssueTrackerHelper.modErrorHandling.fileVersionLong()
 600:                If lngNewBuildVersion > lngBuild Then
 610:                    blnUpgradeAvailable = True
 630:                    If strDiffMSIFile = "" Then
@@ -109,7 +109,7 @@ Module mUpgrade
 880:                    Call Err.Clear()
 890:                    On Error GoTo L3
 
-900:                    lngBuild = fileVersionLong()
+900:                    lngBuild = PeldeNor.IssueTrackerHelper.modErrorHandling.fileVersionLong()
 910:                    On Error GoTo L3
 920:                    If lngNewBuildVersion <> 0 Then
 930:                        blnCheckUpgradeEnabled = True
@@ -121,7 +121,7 @@ Module mUpgrade
 990:                                msgResult = MsgBox(Replace(Replace(Replace(CONST_NEW_VERSION_AVAILABLE, "[DATE]", "Build: " & strAppVersion & " " & CONST_DATE & ": " & strReleaseDate), "[LF]", vbNewLine & vbNewLine), "[APP]", " Agent"), vbQuestion + vbYesNo, "Team Knowledgebase Add-in")
                                 End If
 1010:                           If msgResult = MsgBoxResult.Yes Then
-1020:                               subExecuteMSI(strMSIPath, "")
+1020:                               PeldeNor.TeamTimeSheetCommon.mFileHandling.subExecuteMSI(strMSIPath, "")
                                 End If
                             End If
                         End If
@@ -140,7 +140,7 @@ Module mUpgrade
 1170:           Exit Sub
             End If
 1190:       If blnUpgradeAvailable = False Then
-1200:           PopupMessage(Replace(CONST_NO_NEW_VERSION_AVAILABLE, "[BUILD]", fncAppVersion), "Team Knowledgebase")
+1200:           PopupMessage(Replace(CONST_NO_NEW_VERSION_AVAILABLE, "[BUILD]", PeldeNor.IssueTrackerHelper.modErrorHandling.fncAppVersion), "Team Knowledgebase")
                 Exit Sub
             End If
         End If

@@ -241,6 +241,8 @@ Public Class cTeamSettings
     ''' Stored under the registry key "intHideProgressBar".
     ''' </summary>
     Public HideProgressBar As Integer
+    ''' <summary>Stored under the registry key "intHidePopupMessage"; non-zero: no pop-up notices (team KB add-in).</summary>
+    Public HidePopupMessage As Integer
     Public intAssignSelf As Integer
     Public strDefaultProblemStatus As String
     Public strDefaultProblemCategory As String
@@ -768,6 +770,7 @@ L0:
 1130:   OpenPublishedItemInWebBrowser = CInt(ReadSettingFromRegistry("", "OpenPublishedItemInWebBrowser", "0"))
 
 1140:   HideProgressBar = CInt(ReadSettingFromRegistry("", "intHideProgressBar", "0"))
+        HidePopupMessage = CInt(ReadSettingFromRegistry("", "intHidePopupMessage", "0"))
 
 1150:   intMoveProcessedEmailsTo = CInt(ReadSettingFromRegistry("", "intMoveProcessedEmailsTo", "0"))
 1160:   strMoveProcessedEmailsToFolder = ReadSettingFromRegistry("", "strMoveProcessedEmailsToFolder", "")
@@ -890,6 +893,7 @@ L0:
 10:     On Error Resume Next
 20:     WriteSettingToRegistry("", "intPublishUnprocessedItemsAtStartup", CStr(intPublishUnprocessedItemsAtStartup))
 30:     WriteSettingToRegistry("", "intHideProgressBar", CStr(HideProgressBar))
+        WriteSettingToRegistry("", "intHidePopupMessage", CStr(HidePopupMessage))
 40:     WriteSettingToRegistry("", "OpenPublishedItemInWebBrowser", CStr(OpenPublishedItemInWebBrowser))
 50:     WriteSettingToRegistry("", "intShowDurationInReportIn", CStr(intShowDurationInReportIn))
 60:     WriteSettingToRegistry("", "intUseDedicatedRibbonTabExplorer", CStr(intUseDedicatedRibbonTabExplorer))

@@ -539,7 +539,7 @@ L0:
         If oua.Inspectors.Count > 0 Then
             For Each objItem In oua.Inspectors
                 If objItem.CurrentItem.EntryID = strItemEntryID Then
-                    objItem.Close(Outlook.OlInspectorClose.olDiscard)
+                    CType(objItem, Outlook._Inspector).Close(Outlook.OlInspectorClose.olDiscard)
 
                     Exit For
                 End If

@@ -665,33 +665,33 @@ Partial Public Class AddinModule
         'BEGIN: TOOLBAR EXPLORER
 10:     On Error GoTo L0
 
-260:    dnAdminSettingsE.Caption = mLanguages.LANG_TEAM_SETTINGS
-280:    dnPublishToE.Caption = mLanguages.LANG_RAISE_TICKET_IN
-290:    dnPublishToC.Caption = mLanguages.LANG_RAISE_TICKET_IN
-300:    dnPublishToC.SuperTip = mLanguages.LANG_RAISE_TO_TT
-310:    dnPublishToE.SuperTip = mLanguages.LANG_RAISE_TO_TT
+260:    dnAdminSettingsE.Caption = LANG_TEAM_SETTINGS
+280:    dnPublishToE.Caption = LANG_RAISE_TICKET_IN
+290:    dnPublishToC.Caption = LANG_RAISE_TICKET_IN
+300:    dnPublishToC.SuperTip = LANG_RAISE_TO_TT
+310:    dnPublishToE.SuperTip = LANG_RAISE_TO_TT
 
-330:    cmdAdminProblemsListE.Caption = mLanguages.LANG_PROBLEMS_LIST
-340:    cmdVideoTourE.Caption = mLanguages.LANG_VIDEO_TOUR
-360:    cmdAdminCustomFieldsE.Caption = mLanguages.LANG_CUSTOM_FIELDS
-370:    cmdAdminTemplatesManagerE.Caption = mLanguages.LANG_TEMPLATES_MANAGER
-380:    cmdAdminConfigureSettingsE.Caption = mLanguages.LANG_ADVANCED_OPTIONS
+330:    cmdAdminProblemsListE.Caption = LANG_PROBLEMS_LIST
+340:    cmdVideoTourE.Caption = LANG_VIDEO_TOUR
+360:    cmdAdminCustomFieldsE.Caption = LANG_CUSTOM_FIELDS
+370:    cmdAdminTemplatesManagerE.Caption = LANG_TEMPLATES_MANAGER
+380:    cmdAdminConfigureSettingsE.Caption = LANG_ADVANCED_OPTIONS
 
-420:    cmdTemplatesE.Caption = mLanguages.LANG_REPLY_TEMPLATES
+420:    cmdTemplatesE.Caption = LANG_REPLY_TEMPLATES
 
-440:    dnPublishToE.Caption = mLanguages.LANG_RAISE_TICKET_IN
-450:    dnPublishToC.Caption = mLanguages.LANG_RAISE_TICKET_IN
-460:    cmdReplyWithKBC.Caption = mLanguages.LANG_REPLY_WITH_KB
+440:    dnPublishToE.Caption = LANG_RAISE_TICKET_IN
+450:    dnPublishToC.Caption = LANG_RAISE_TICKET_IN
+460:    cmdReplyWithKBC.Caption = LANG_REPLY_WITH_KB
 
-490:    dnHelpPopup.Caption = mLanguages.LANG_HELP
-500:    cmdHelpTopicsE.Caption = mLanguages.LANG_HELP_TOPICS
-510:    cmdRegisterE.Caption = mLanguages.LANG_LICENSE_INFORMATION
-520:    cmdVideoTourE.Caption = mLanguages.LANG_VIDEO_TOUR
-530:    cmdProductPageE.Caption = mLanguages.LANG_VISIT_PAGE
-540:    cmdAboutE.Caption = mLanguages.LANG_ABOUT
-550:    cmdCheckUpdate.Caption = mLanguages.LANG_CHECK_UPDATE
-560:    cmdSupportSubscriptionE.Caption = mLanguages.LANG_CHECK_SUPPORT_SUBSCRIPTION
-570:    cmdKBSiteE.Caption = mLanguages.LANG_KNOWLEDGE_BASE
+490:    dnHelpPopup.Caption = LANG_HELP
+500:    cmdHelpTopicsE.Caption = LANG_HELP_TOPICS
+510:    cmdRegisterE.Caption = LANG_LICENSE_INFORMATION
+520:    cmdVideoTourE.Caption = LANG_VIDEO_TOUR
+530:    cmdProductPageE.Caption = LANG_VISIT_PAGE
+540:    cmdAboutE.Caption = LANG_ABOUT
+550:    cmdCheckUpdate.Caption = LANG_CHECK_UPDATE
+560:    cmdSupportSubscriptionE.Caption = LANG_CHECK_SUPPORT_SUBSCRIPTION
+570:    cmdKBSiteE.Caption = LANG_KNOWLEDGE_BASE
         'END: TOOLBAR EXPLORER
 590:    Exit Sub
 L0:
@@ -868,10 +868,10 @@ L0:
 160:                    RibbonInspectorTabGroup.InsertBeforeIdMso = ""
 170:                End If
 180:            End If
-190:            dnPublishToI.Caption = mLanguages.LANG_RAISE_TICKET_IN
-200:            dnPublishToI.SuperTip = mLanguages.LANG_RAISE_TO_TT
+190:            dnPublishToI.Caption = LANG_RAISE_TICKET_IN
+200:            dnPublishToI.SuperTip = LANG_RAISE_TO_TT
 
-220:            cmdReplyWithKBI.Caption = mLanguages.LANG_REPLY_WITH_KB
+220:            cmdReplyWithKBI.Caption = LANG_REPLY_WITH_KB
 
 230:
 240:        End If

@@ -140,7 +140,7 @@ ErrorHandler:
 50:     Else 'existing KB
 
             'ask for confirmation
-60:         Dim answer As MsgBoxResult = MsgBox(Replace(Replace(mLanguages.LANG_CONFIRMATION_DELETE_KB_FORM, "[ID]", CStr(ArticleID)), "[LIST]", objSelectedConfigureList.ListName & " (" & objSelectedConfigureList.ListSiteURL & ")"), MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Personal Knowledgebase Add-in")
+60:         Dim answer As MsgBoxResult = MsgBox(Replace(Replace(LANG_CONFIRMATION_DELETE_KB_FORM, "[ID]", CStr(ArticleID)), "[LIST]", objSelectedConfigureList.ListName & " (" & objSelectedConfigureList.ListSiteURL & ")"), MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Personal Knowledgebase Add-in")
 
 70:         If answer = MsgBoxResult.Yes Then
 80:             DeleteKBFromSharePointList(ArticleID, strConfiguredListKey)
@@ -179,9 +179,9 @@ ErrorHandler:
 
 140:    If blnDraft = False Then
 150:        If strSubjectToStore <> "" Then
-160:            PopupMessage(Replace(Replace(mLanguages.LANG_KB_DRAFT_SAVED_INFO, "[SUBJECT]", strSubjectToStore), "[PATH]", strFolder), "Personal Knowledgebase Add-in")
+160:            PopupMessage(Replace(Replace(LANG_KB_DRAFT_SAVED_INFO, "[SUBJECT]", strSubjectToStore), "[PATH]", strFolder), "Personal Knowledgebase Add-in")
 170:        Else
-180:            PopupMessage(Replace(mLanguages.LANG_KB_DRAFT_SAVED_INFO2, "[PATH]", strFolder), "Personal Knowledgebase Add-in")
+180:            PopupMessage(Replace(LANG_KB_DRAFT_SAVED_INFO2, "[PATH]", strFolder), "Personal Knowledgebase Add-in")
 190:        End If
 200:    End If
 210:    ouiFolder = Nothing
@@ -425,9 +425,9 @@ ErrorHandler:
 290:    txtSite.Text = strConfiguredListKey
 
 300:    If KBMode = mVariables.eAdminSections.asecKBEdit Then
-310:        cbPublishKB.Text = mLanguages.LANG_UPDATE_ISSUE
+310:        cbPublishKB.Text = LANG_UPDATE_ISSUE
 320:    Else
-330:        cbPublishKB.Text = mLanguages.LANG_RAISE_ISSUE
+330:        cbPublishKB.Text = LANG_RAISE_ISSUE
 340:    End If
 
 350:    Dim strLogoURL As String = ""
@@ -473,36 +473,36 @@ ErrorHandler:
 660:    If ArticleID > 0 Then
 670:        txtID.Text = CStr(ArticleID)
 
-680:        tbKBNumber.Text = mLanguages.LANG_KB_ARTICLE & " #" & CStr(ArticleID)
+680:        tbKBNumber.Text = LANG_KB_ARTICLE & " #" & CStr(ArticleID)
 690:        tbKBNumber.Tag = ArticleID
 
-700:        cbPublishKB.Text = mLanguages.LANG_UPDATE & " KB"
-710:        tt.SetToolTip(cbPublishKB, mLanguages.LANG_UPDATE_KB_TT)
+700:        cbPublishKB.Text = LANG_UPDATE & " KB"
+710:        tt.SetToolTip(cbPublishKB, LANG_UPDATE_KB_TT)
 720:    Else
             'new kb
 
 730:        tbDateCreated.Text = ""
 740:        tbLastModified.Text = ""
 
-750:        tbKBNumber.Text = mLanguages.LANG_NEW_KB
-760:        tt.SetToolTip(cbPublishKB, mLanguages.LANG_RAISE_KB_TT)
-770:        cbPublishKB.Text = mLanguages.LANG_PUBLISH & " KB"
+750:        tbKBNumber.Text = LANG_NEW_KB
+760:        tt.SetToolTip(cbPublishKB, LANG_RAISE_KB_TT)
+770:        cbPublishKB.Text = LANG_PUBLISH & " KB"
 780:    End If
 
-790:    lblProblemCategory.Text = mLanguages.LANG_CATEGORY
-800:    lblProblemType.Text = mLanguages.LANG_TYPE
+790:    lblProblemCategory.Text = LANG_CATEGORY
+800:    lblProblemType.Text = LANG_TYPE
 
-810:    lblDateCreated.Text = mLanguages.LANG_CREATED
-820:    lblModified.Text = mLanguages.LANG_MODIFIED
-830:    lblAuthor.Text = mLanguages.LANG_AUTHOR
-840:    lblLastModifiedBy.Text = mLanguages.LANG_MODIFIED_BY
+810:    lblDateCreated.Text = LANG_CREATED
+820:    lblModified.Text = LANG_MODIFIED
+830:    lblAuthor.Text = LANG_AUTHOR
+840:    lblLastModifiedBy.Text = LANG_MODIFIED_BY
 
-850:    cbEditSolution.Text = mLanguages.LANG_EDIT_SOLUTION
+850:    cbEditSolution.Text = LANG_EDIT_SOLUTION
 
-860:    cbSaveDraft.Text = mLanguages.LANG_SAVE_DRAFT
+860:    cbSaveDraft.Text = LANG_SAVE_DRAFT
 
-870:    cbDeleteKB.Text = mLanguages.LANG_DELETE & " KB"
-880:    cbExit.Text = mLanguages.LANG_EXIT
+870:    cbDeleteKB.Text = LANG_DELETE & " KB"
+880:    cbExit.Text = LANG_EXIT
 890:    If objUISettings.KBForm_Layout <> 0 Then
 900:        cbRight.Checked = True
 910:    Else
@@ -511,19 +511,19 @@ ErrorHandler:
 
 940:    With tt
 
-950:        .SetToolTip(lblProblemCategory, mLanguages.LANG_CATEGORY_TT)
-960:        .SetToolTip(cboCategory, mLanguages.LANG_CATEGORY_TT)
-970:        .SetToolTip(lblProblemType, Replace(mLanguages.LANG_TYPE_TT, "[CATEGORY]", cboCategory.Text))
-980:        .SetToolTip(cboType, Replace(mLanguages.LANG_TYPE_TT, "[CATEGORY]", cboCategory.Text))
+950:        .SetToolTip(lblProblemCategory, LANG_CATEGORY_TT)
+960:        .SetToolTip(cboCategory, LANG_CATEGORY_TT)
+970:        .SetToolTip(lblProblemType, Replace(LANG_TYPE_TT, "[CATEGORY]", cboCategory.Text))
+980:        .SetToolTip(cboType, Replace(LANG_TYPE_TT, "[CATEGORY]", cboCategory.Text))
 
-990:        .SetToolTip(cbEditSolution, mLanguages.LANG_EDIT_SOLUTION_TT)
-1000:       .SetToolTip(cbSaveDraft, mLanguages.LANG_SAVE_DRAFT_TT)
-1010:       .SetToolTip(cbDeleteKB, mLanguages.LANG_DELETE_KB_TT)
-1020:       .SetToolTip(cbExit, mLanguages.LANG_EXIT_TT)
+990:        .SetToolTip(cbEditSolution, LANG_EDIT_SOLUTION_TT)
+1000:       .SetToolTip(cbSaveDraft, LANG_SAVE_DRAFT_TT)
+1010:       .SetToolTip(cbDeleteKB, LANG_DELETE_KB_TT)
+1020:       .SetToolTip(cbExit, LANG_EXIT_TT)
 
-1030:       .SetToolTip(cbRight, mLanguages.LANG_PLACE_FORM_RIGHT_SIDE)
-1040:       .SetToolTip(cbLeft, mLanguages.LANG_PLACE_FORM_LEFT_SIDE)
-1050:       .SetToolTip(tbKBNumber, mLanguages.LANG_KB_NUMBER_TT)
+1030:       .SetToolTip(cbRight, LANG_PLACE_FORM_RIGHT_SIDE)
+1040:       .SetToolTip(cbLeft, LANG_PLACE_FORM_LEFT_SIDE)
+1050:       .SetToolTip(tbKBNumber, LANG_KB_NUMBER_TT)
 
 1060:   End With
 
@@ -694,10 +694,10 @@ ErrorHandler:
 210:        End With
 
             ' Shown when no list key is set.
-            lblNoCustomFields.Text = mLanguages.LANG_TICKET_SELECT_LIST
-220:        lbCF.Text = mLanguages.LANG_ADD & ": " & mLanguages.LANG_CUSTOM_FIELDS
+            lblNoCustomFields.Text = LANG_TICKET_SELECT_LIST
+220:        lbCF.Text = LANG_ADD & ": " & LANG_CUSTOM_FIELDS
 
-250:        lbMapFields.Text = mLanguages.LANG_EDIT & ": " & mLanguages.LANG_FIELDS_MAPPING
+250:        lbMapFields.Text = LANG_EDIT & ": " & LANG_FIELDS_MAPPING
 
 260:        lbCF.Visible = True
 
@@ -729,8 +729,8 @@ ErrorHandler:
 480:        .GrayAreaBackColor = System.Drawing.SystemColors.ButtonFace
 490:        .ColumnCount = 2
 500:        .RowCount = 2000
-510:        .ColumnHeader.Cells(0, 0).Text = mLanguages.LANG_CUSTOM_FIELDS
-520:        .ColumnHeader.Cells(0, 1).Text = mLanguages.LANG_VALUE
+510:        .ColumnHeader.Cells(0, 0).Text = LANG_CUSTOM_FIELDS
+520:        .ColumnHeader.Cells(0, 1).Text = LANG_VALUE
 
 550:        .ColumnHeader.Cells(0, 0).BackColor = System.Drawing.SystemColors.ButtonFace
 560:        .ColumnHeader.Cells(0, 1).BackColor = System.Drawing.SystemColors.ButtonFace
@@ -763,7 +763,7 @@ ErrorHandler:
 800:                Dim objTemplate = New FarPoint.Win.Spread.CellType.ComboBoxCellType
 810:                .Cells(lngrow, 1).CellType = objTemplate
 820:                Dim objListbox = New ListBox
-830:                objCustList.ToListbox(objListbox)
+830:                objCustList.objValues.ToListbox(objListbox)
 840:                objListbox.BackColor = Color.Beige
 850:                objListbox.BorderStyle = BorderStyle.Fixed3D
 
@@ -832,10 +832,10 @@ ErrorHandler:
 1920:           .ColumnHeader.Visible = False
 1930:           .RowHeader.Visible = False
 
-1940:           lblNoCustomFields.Text = Replace(mLanguages.LANG_NO_CUSTOM_FIELDS_DEFINED, "[LIST_NAME]", objConfiguredList.ListName)
-1950:           lbCF.Text = mLanguages.LANG_ADD & ": " & mLanguages.LANG_CUSTOM_FIELDS
+1940:           lblNoCustomFields.Text = Replace(LANG_NO_CUSTOM_FIELDS_DEFINED, "[LIST_NAME]", objConfiguredList.ListName)
+1950:           lbCF.Text = LANG_ADD & ": " & LANG_CUSTOM_FIELDS
 
-1980:           lbMapFields.Text = mLanguages.LANG_EDIT & ": " & mLanguages.LANG_FIELDS_MAPPING
+1980:           lbMapFields.Text = LANG_EDIT & ": " & LANG_FIELDS_MAPPING
 
 1990:           lbCF.Visible = True
 2020:           lbMapFields.Visible = True
@@ -1045,7 +1045,7 @@ ErrorHandler:
 80:         strField = lblNoCustomFields.Tag
 90:         LaunchMappingForUnamppedField(strField)
 100:    Else
-110:        PopupMessage(mLanguages.LANG_MAPPING & ":" & Replace(mLanguages.LANG_NO_CUSTOM_FIELDS_DEFINED, "[LIST_NAME]", objConfiguredList.ListName), "Personal Knowledgebase Add-in")
+110:        PopupMessage(LANG_MAPPING & ":" & Replace(LANG_NO_CUSTOM_FIELDS_DEFINED, "[LIST_NAME]", objConfiguredList.ListName), "Personal Knowledgebase Add-in")
 120:    End If
 
 130:    Exit Sub

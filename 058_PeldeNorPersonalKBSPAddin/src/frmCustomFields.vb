@@ -1,8 +1,8 @@
 Public Class frmCustomFields
     Inherits System.Windows.Forms.Form
 
-    Private objTempCustomLists As PersonalKBSPHelper.cCustomLists = Nothing
-    Private objCurrentList As PersonalKBSPHelper.cCustomList = Nothing
+    Private objTempCustomLists As cCustomLists = Nothing
+    Private objCurrentList As cCustomList = Nothing
 
     Private Sub subResize(ByVal blnGridMode As Boolean)
         On Error GoTo ErrorHandler
@@ -24,7 +24,7 @@ Public Class frmCustomFields
 
         Exit Sub
 ErrorHandler:
-        Call PersonalKBSPHelper.modErrorHandling.subGlobalErrorHandler(Err, Erl, "fCustomLists.subResize", "")
+        Call modErrorHandling.subGlobalErrorHandler(Err, Erl, "fCustomLists.subResize", "")
     End Sub
     Private Sub ResetGrids()
         On Error GoTo ErrorHandler
@@ -43,7 +43,7 @@ ErrorHandler:
         End With
         Exit Sub
 ErrorHandler:
-        Call PersonalKBSPHelper.modErrorHandling.subGlobalErrorHandler(Err, Erl, "ResetGrids", "")
+        Call modErrorHandling.subGlobalErrorHandler(Err, Erl, "ResetGrids", "")
     End Sub
     Private Sub DeleteRows(ByVal fpsTemp As FarPoint.Win.Spread.FpSpread, ByVal KeyCode As Integer)
         On Error GoTo ErrorHandler
@@ -60,7 +60,7 @@ ErrorHandler:
 
         Exit Sub
 ErrorHandler:
-        Call PersonalKBSPHelper.modErrorHandling.subGlobalErrorHandler(Err, Erl, "fCustomLists.DeleteRows", "")
+        Call modErrorHandling.subGlobalErrorHandler(Err, Erl, "fCustomLists.DeleteRows", "")
     End Sub
     Public Sub subResizeSpreadSheets(ByVal fpsTemp As FarPoint.Win.Spread.FpSpread)
         Dim i As Integer
@@ -144,7 +144,7 @@ ErrorHandler:
         Exit Sub
 ErrorHandler:
         TopMost = False
-        Call PersonalKBSPHelper.modErrorHandling.subGlobalErrorHandler(Err, Erl, "Form.CustomFields.SetCaptions", "")
+        Call modErrorHandling.subGlobalErrorHandler(Err, Erl, "Form.CustomFields.SetCaptions", "")
     End Sub
     ''' <summary>
     ''' Returns True only after the fields and lists are stored in the team settings and written to
@@ -164,17 +164,17 @@ ErrorHandler:
         Err.Clear()
 
         Dim i As Integer
-        Dim objCustomList As PersonalKBSPHelper.cCustomList
+        Dim objCustomList As cCustomList
 
         For i = 0 To fps.ActiveSheet.NonEmptyRowCount - 1
             sName = fps.ActiveSheet.GetText(i, 0)
-            If Not PersonalKBSPHelper.mOutlookCode.IsValidOutlookFieldName(sName) Then
+            If Not mOutlookCode.IsValidOutlookFieldName(sName) Then
                 PersonalKBSPHelper.mPipes.PopupMessage("The custom field name '" & sName & "' cannot contain the [, ], _, ., !, ` or # characters", "Personal Knowledgebase Add-in")
                 bolIsValid = False
                 ' On any failed check the function leaves before SaveGlobalSettings is assigned,
                 ' so it returns False and nothing is stored.
                 Exit Function
-            ElseIf PersonalKBSPHelper.mOutlookCode.OutlookPredefinedFieldsDic.ContainsKey(LCase(sName)) Then
+            ElseIf mAddinOutlookCode.OutlookPredefinedFieldsDic.ContainsKey(LCase(sName)) Then
                 PersonalKBSPHelper.mPipes.PopupMessage("The custom field name '" & sName & "' is a reserved Outlook fieldname and can't be used. Please choose another name.", "Personal Knowledgebase Add-in")
                 bolIsValid = False
                 Exit Function
@@ -186,11 +186,11 @@ ErrorHandler:
         SavePreviousListFromFPS()
 
         For Each objCustomList In objTempCustomLists.DicList.Values
-            If Not PersonalKBSPHelper.mOutlookCode.IsValidOutlookFieldName(objCustomList.Name) Then
+            If Not mOutlookCode.IsValidOutlookFieldName(objCustomList.Name) Then
                 PersonalKBSPHelper.mPipes.PopupMessage("The custom List name '" & objCustomList.Name & "' cannot contain the [, ], _, ., !, ` or # characters", "Personal Knowledgebase Add-in")
                 bolIsValid = False
                 Exit Function
-            ElseIf PersonalKBSPHelper.mOutlookCode.OutlookPredefinedFieldsDic.ContainsKey(LCase(objCustomList.Name)) Then
+            ElseIf mAddinOutlookCode.OutlookPredefinedFieldsDic.ContainsKey(LCase(objCustomList.Name)) Then
                 PersonalKBSPHelper.mPipes.PopupMessage("The custom List name '" & objCustomList.Name & "' is a reserved Outlook fieldname and can't be used. Please choose another name.", "Personal Knowledgebase Add-in")
                 bolIsValid = False
                 Exit Function
@@ -222,7 +222,7 @@ ErrorHandler:
 
         Exit Function
 ErrorHandler:
-        Call PersonalKBSPHelper.modErrorHandling.subGlobalErrorHandler(Err, Erl, "ucMyFields.SaveGlobalSettings", "")
+        Call modErrorHandling.subGlobalErrorHandler(Err, Erl, "ucMyFields.SaveGlobalSettings", "")
     End Function
     ''' <summary>
     ''' Setup errors are ignored, so the form still opens.
@@ -242,7 +242,7 @@ ErrorHandler:
         If listName <> "" Then
             On Error Resume Next
             ' A failed lookup is swallowed. List then stays Nothing and nothing is copied back.
-            Dim List As PersonalKBSPHelper.cCustomList = objTempCustomLists.DicList(listName)
+            Dim List As cCustomList = objTempCustomLists.DicList(listName)
             Err.Clear()
             If Not List Is Nothing Then
 
@@ -259,7 +259,7 @@ ErrorHandler:
 
         Exit Sub
 ErrorHandler:
-        Call PersonalKBSPHelper.modErrorHandling.subGlobalErrorHandler(Err, Erl, "fCustomLists.SavePreviousListFromFPS", "")
+        Call modErrorHandling.subGlobalErrorHandler(Err, Erl, "fCustomLists.SavePreviousListFromFPS", "")
     End Sub
     Private Sub lbLists_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lbLists.SelectedIndexChanged
         On Error GoTo ErrorHandler
@@ -296,7 +296,7 @@ ErrorHandler:
 
         Exit Sub
 ErrorHandler:
-        Call PersonalKBSPHelper.modErrorHandling.subGlobalErrorHandler(Err, Erl, "fCustomLists.lbLists_SelectedIndexChanged", "")
+        Call modErrorHandling.subGlobalErrorHandler(Err, Erl, "fCustomLists.lbLists_SelectedIndexChanged", "")
     End Sub
     Private Sub cmdRenameList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdRenameList.Click
         On Error GoTo ErrorHandler
@@ -315,7 +315,7 @@ ErrorHandler:
         If Not objCurrentList Is Nothing Then
             ' InputBox returns an empty string on Cancel, so an empty name leaves the list
             ' unchanged.
-            sNewName = InputBox(Replace(Replace(PersonalKBSPHelper.mLanguages.LANG_CUSTOM_LIST_RENAME, "[LIST_NAME]", sSelItm), "[NEXT_LINE]", vbNewLine & vbNewLine), "Personal Knowledgebase Add-in")
+            sNewName = InputBox(Replace(Replace(LANG_CUSTOM_LIST_RENAME, "[LIST_NAME]", sSelItm), "[NEXT_LINE]", vbNewLine & vbNewLine), "Personal Knowledgebase Add-in")
             If sNewName <> "" Then
                 objCurrentList.Name = sNewName
                 objCurrentList.objValues.ListName = sNewName
@@ -347,7 +347,7 @@ ErrorHandler:
 
         Exit Sub
 ErrorHandler:
-        Call PersonalKBSPHelper.modErrorHandling.subGlobalErrorHandler(Err, Erl, "fCustomLists.cmdRenameList_Click", "")
+        Call modErrorHandling.subGlobalErrorHandler(Err, Erl, "fCustomLists.cmdRenameList_Click", "")
     End Sub
     Private Sub cmdDeleteList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdDeleteList.Click
         On Error GoTo ErrorHandler
@@ -361,7 +361,7 @@ ErrorHandler:
         Err.Clear()
         On Error GoTo ErrorHandler
         If Not objCurrentList Is Nothing Then
-            If MsgBox(Replace(PersonalKBSPHelper.mLanguages.LANG_CUSTOM_LIST_REMOVE_CONFIRMATION, "[LIST_NAME]", sSelItm), vbQuestion + vbYesNo, "Personal Knowledgebase Add-in") = vbYes Then
+            If MsgBox(Replace(LANG_CUSTOM_LIST_REMOVE_CONFIRMATION, "[LIST_NAME]", sSelItm), vbQuestion + vbYesNo, "Personal Knowledgebase Add-in") = vbYes Then
                 objTempCustomLists.DicList.Remove(sSelItm)
                 ' Tag is cleared first, so the SelectedIndexChanged raised by the reset below does
                 ' not write the grid into the deleted list.
@@ -374,7 +374,7 @@ ErrorHandler:
 
         Exit Sub
 ErrorHandler:
-        Call PersonalKBSPHelper.modErrorHandling.subGlobalErrorHandler(Err, Erl, "fCustomLists.cmdDeleteList_Click", "")
+        Call modErrorHandling.subGlobalErrorHandler(Err, Erl, "fCustomLists.cmdDeleteList_Click", "")
     End Sub
     Private Sub fps_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles fps.KeyUp
         On Error Resume Next
@@ -403,14 +403,14 @@ NewList:
         cmdRenameList.Visible = False
         fpsList.Visible = True
 
-        sNewName = InputBox(PersonalKBSPHelper.mLanguages.LANG_ENTER_NAME_CUSTOM_LIST, PersonalKBSPHelper.mLanguages.LANG_NEW_CUSTOM_LIST)
+        sNewName = InputBox(LANG_ENTER_NAME_CUSTOM_LIST, LANG_NEW_CUSTOM_LIST)
 
         ' Blank or cancelled input adds nothing.
         If sNewName = "" Then
             ' do nothing
         ElseIf objTempCustomLists.DicList.ContainsKey(sNewName) Then
             Dim iMsg As MsgBoxResult
-            iMsg = MsgBox(Replace(Replace(PersonalKBSPHelper.mLanguages.LANG_LIST_NAME_ALREADY_EXIST_TRY_AGAIN, "[LIST_NAME]", sNewName), "[NEXT_LINE]", vbNewLine & vbNewLine), vbInformation + vbOKCancel, "Personal Knowledgebase Add-in")
+            iMsg = MsgBox(Replace(Replace(LANG_LIST_NAME_ALREADY_EXIST_TRY_AGAIN, "[LIST_NAME]", sNewName), "[NEXT_LINE]", vbNewLine & vbNewLine), vbInformation + vbOKCancel, "Personal Knowledgebase Add-in")
             If iMsg = MsgBoxResult.Ok Then
                 sNewName = ""
                 GoTo NewList
@@ -422,7 +422,7 @@ NewList:
             ' Setting SelectedItem raises SelectedIndexChanged before the new list is in DicList,
             ' so the grid is set up again below.
             lbLists.SelectedItem = sNewName
-            objCurrentList = New PersonalKBSPHelper.cCustomList
+            objCurrentList = New cCustomList
             objCurrentList.Name = sNewName
 
             objCurrentList.objValues.ListName = sNewName
@@ -442,7 +442,7 @@ NewList:
 
         Exit Sub
 ErrorHandler:
-        Call PersonalKBSPHelper.modErrorHandling.subGlobalErrorHandler(Err, Erl, "fCustomLists.cmdNewList_Click", "")
+        Call modErrorHandling.subGlobalErrorHandler(Err, Erl, "fCustomLists.cmdNewList_Click", "")
     End Sub
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
         ' The form is hidden only when the save passes, so invalid names keep the dialog open.

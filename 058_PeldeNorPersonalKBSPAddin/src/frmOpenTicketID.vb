@@ -12,10 +12,10 @@ Public Class frmOpenTicketID
     Private Sub frmOpenTicketID_Load(sender As Object, e As EventArgs) Handles Me.Load
         On Error GoTo errorHandler
 
-        lblEnterTicketID.Text = mLanguages.LANG_ENTER_TICKET_NUMBER_TO_EDIT
-        lblTicketID.Text = mLanguages.LANG_KB_ID
-        cmdCancel.Text = mLanguages.LANG_CANCEL
-        Me.Text = mLanguages.LANG_ENTER_TICKET_NUMBER_TO_EDIT
+        lblEnterTicketID.Text = LANG_ENTER_TICKET_NUMBER_TO_EDIT
+        lblTicketID.Text = LANG_KB_ID
+        cmdCancel.Text = LANG_CANCEL
+        Me.Text = LANG_ENTER_TICKET_NUMBER_TO_EDIT
 
         ' This replaces the shared settings object. Its saved site is used to preselect the list
         ' below.
@@ -79,7 +79,7 @@ errorHandler:
         End If
 
         If mVariables.objTeamSettings.objConfiguredListsMail.DicList.Count = 0 Then
-            mPipes.PopupMessage(mLanguages.LANG_NO_SHAREPOINT_LISTS_CONFIGURED_YET_FOR_ADMIN, "Personal Knowledgebase Add-in")
+            mPipes.PopupMessage(LANG_NO_SHAREPOINT_LISTS_CONFIGURED_YET_FOR_ADMIN, "Personal Knowledgebase Add-in")
             Exit Sub
         End If
 
@@ -100,9 +100,9 @@ errorHandler:
                 ' Field order differs between the two commands. For command 5 the list key comes
                 ' before the id, e.g. "5|params|key|42|1|||". For command 4 the id comes before
                 ' the key.
-                pipeCommand = CStr(5) & "|" & strCommandParameters & "|" & mFileHandling.EncodeValue(sel_list) & "|" & id & "|" & intView & "|||"
+                pipeCommand = CStr(5) & "|" & strCommandParameters & "|" & EncodeValue(sel_list) & "|" & id & "|" & intView & "|||"
             Else
-                pipeCommand = CStr(4) & "|" & mFileHandling.EncodeValue(OutlookCurrentUserName) & "|" & mFileHandling.EncodeValue(OutlookCurrentUserEmail) & "|" & id & "|" & mFileHandling.EncodeValue(sel_list) & "|" & mFileHandling.EncodeValue(objSelectedConfigureList.ListName) & "|" & mFileHandling.EncodeValue(objSelectedConfigureList.ListSiteURL) & "|"
+                pipeCommand = CStr(4) & "|" & EncodeValue(OutlookCurrentUserName) & "|" & EncodeValue(OutlookCurrentUserEmail) & "|" & id & "|" & EncodeValue(sel_list) & "|" & EncodeValue(objSelectedConfigureList.ListName) & "|" & EncodeValue(objSelectedConfigureList.ListSiteURL) & "|"
             End If
             ' Every space, including those inside encoded values, goes to the client as '*'.
             mFileHandling.subExecute("PeldeNor.PersonalKBSPClient", Replace(pipeCommand, " ", "*"))
@@ -128,7 +128,7 @@ errorHandler:
 
     Private Sub tbID_KeyPress(sender As Object, e As System.Windows.Forms.KeyPressEventArgs) Handles tbID.KeyPress
 
-        mCommonCodes.AllowOnlyNumericInTextBox(e.KeyChar)
+        AllowOnlyNumericInTextBox(e.KeyChar)
 
     End Sub
 

@@ -27,17 +27,17 @@ Public Class frmReplyTemplates
     ''' </summary>
     Public Sub subSetCaptions()
 10:     On Error Resume Next
-20:     Me.Text = mLanguages.LANG_REPLY_TEMPLATES
-30:     Me.cmdSave.Text = mLanguages.LANG_SAVE
-40:     Me.cmdExit.Text = mLanguages.LANG_EXIT
-50:     Me.cmdReset.Text = mLanguages.LANG_RESET_ORIGINAL
-60:     Me.lblSelectTemplate.Text = mLanguages.LANG_lblSelectTemplate
-70:     Me.lblTags.Text = mLanguages.LANG_AVAILABLE_VARIABLES
+20:     Me.Text = LANG_REPLY_TEMPLATES
+30:     Me.cmdSave.Text = LANG_SAVE
+40:     Me.cmdExit.Text = LANG_EXIT
+50:     Me.cmdReset.Text = LANG_RESET_ORIGINAL
+60:     Me.lblSelectTemplate.Text = LANG_lblSelectTemplate
+70:     Me.lblTags.Text = LANG_AVAILABLE_VARIABLES
 80:     With Me.fpsTags.ActiveSheet
 90:         .ColumnCount = 1
 100:        .OperationMode = FarPoint.Win.Spread.OperationMode.Normal
 110:        .RowHeaderVisible = False
-120:        .ColumnHeader.Cells(0, 0).Text = mLanguages.LANG_PLACEHOLDER_VARIABLES
+120:        .ColumnHeader.Cells(0, 0).Text = LANG_PLACEHOLDER_VARIABLES
 130:        .Columns(0).Width = Me.fpsTags.Width - 25
 140:
         End With

@@ -124,9 +124,9 @@ L0:
 
 50:         If s = "" Then
 
-60:             s = mCommonCodes.GetCustomField_PlaceHolderName(objCustomField.Name)
+60:             s = GetCustomField_PlaceHolderName(objCustomField.Name)
 70:         Else
-80:             s &= ";" & mCommonCodes.GetCustomField_PlaceHolderName(objCustomField.Name)
+80:             s &= ";" & GetCustomField_PlaceHolderName(objCustomField.Name)
 90:         End If
 
 100:    Next
@@ -135,9 +135,9 @@ L0:
 
 130:        If s = "" Then
 
-140:            s = mCommonCodes.GetCustomField_PlaceHolderName(objCustomList.Name)
+140:            s = GetCustomField_PlaceHolderName(objCustomList.Name)
 150:        Else
-160:            s &= ";" & mCommonCodes.GetCustomField_PlaceHolderName(objCustomList.Name)
+160:            s &= ";" & GetCustomField_PlaceHolderName(objCustomList.Name)
 170:        End If
 
 180:    Next

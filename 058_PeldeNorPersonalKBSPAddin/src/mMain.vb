@@ -481,7 +481,7 @@ L0:
         If oua.Inspectors.Count > 0 Then
 40:         For Each objInspector In oua.Inspectors
 50:             If objInspector.CurrentItem.EntryID = strItemEntryID Then
-60:                 objInspector.Close(OlInspectorClose.olDiscard)
+60:                 CType(objInspector, Outlook._Inspector).Close(OlInspectorClose.olDiscard)
 70:                 Exit For
                 End If
 90:

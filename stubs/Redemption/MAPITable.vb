@@ -74,6 +74,10 @@ Public Class MAPITableRecordset
     Public Sub MoveNext()
         m_Pos += 1
     End Sub
+    ''' <summary>Back to the first row (the personal KB's article picker reads from there).</summary>
+    Public Sub MoveFirst()
+        m_Pos = 0
+    End Sub
     ''' <summary>Ends the recordset: its rows are let go.</summary>
     Public Sub Close()
         m_Rows.Clear()

@@ -151,6 +151,14 @@ Namespace Redemption
             Return RDOMail.Wrap(i, Me)
         End Function
 
+        ''' <summary>The RDO object of an Outlook item or folder (the same local-store entry).</summary>
+        Public Function GetRDOObjectFromOutlookObject(OutlookObject As Object) As Object
+            EnsureLogon()
+            If TypeOf OutlookObject Is Outlook.OutlookItem Then Return RDOMail.Wrap(DirectCast(OutlookObject, Outlook.OutlookItem).StoreItem, Me)
+            If TypeOf OutlookObject Is Outlook.MAPIFolder Then Return New RDOFolder(DirectCast(OutlookObject, Outlook.MAPIFolder).StoreFolder, Me)
+            Throw New COMException("The object is not an Outlook item or folder", &H80070057)
+        End Function
+
         ''' <summary>"\\Store\Folder\Sub" to a folder; Nothing when there is none.</summary>
         Public Function GetFolderFromPath(Path As String) As RDOFolder
             EnsureLogon()

@@ -38,6 +38,13 @@ Namespace Redemption
             End Get
         End Property
 
+        ''' <summary>The Reply-To recipients: the local store keeps no Reply-To, so a stored mail has none.</summary>
+        Public ReadOnly Property ReplyRecipients As Outlook.Recipients
+            Get
+                Return New Outlook.Recipients(New ItemData(), Nothing)
+            End Get
+        End Property
+
         Public ReadOnly Property StoreID As String
             Get
                 If Data.Folder Is Nothing Then Return ""
@@ -281,11 +288,19 @@ Namespace Redemption
             End Get
         End Property
 
-        Public ReadOnly Property HTMLBody As String
+        Public Property HTMLBody As String
             Get
                 Return Target.HTMLBody
             End Get
+            Set(value As String)
+                Target.HTMLBody = value
+            End Set
         End Property
+
+        ''' <summary>Saves the Outlook item (as a body written through the safe item is kept).</summary>
+        Public Sub Save()
+            CallByName(m_Item, "Save", CallType.Method)
+        End Sub
 
         Public ReadOnly Property SenderName As String
             Get

@@ -1,0 +1,30 @@
+' The add-in's own resources (My.Resources): the images its settings form reads.
+Namespace My.Resources
+
+    <Global.Microsoft.VisualBasic.HideModuleName()>
+    Friend Module Resources
+
+        Private resourceMan As Global.System.Resources.ResourceManager
+
+        Friend ReadOnly Property ResourceManager() As Global.System.Resources.ResourceManager
+            Get
+                If resourceMan Is Nothing Then resourceMan = New Global.System.Resources.ResourceManager("PeldeNor.TeamKBSPAddin.Resources", GetType(Resources).Assembly)
+                Return resourceMan
+            End Get
+        End Property
+
+        Friend ReadOnly Property Save() As Global.System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("Save"), Global.System.Drawing.Bitmap)
+            End Get
+        End Property
+
+        Friend ReadOnly Property shutdown() As Global.System.Drawing.Bitmap
+            Get
+                Return CType(ResourceManager.GetObject("shutdown"), Global.System.Drawing.Bitmap)
+            End Get
+        End Property
+
+    End Module
+
+End Namespace

@@ -1,0 +1,69 @@
+''' <summary>
+''' The add-in's hidden start-up window (after the team KB add-in's, 013): its timers run the
+''' add-in's start (mMain.subMain) once Outlook has settled, and delete the reply drafts queued
+''' when their inspector closed unsent.
+''' </summary>
+Public Class fSilent
+    Inherits System.Windows.Forms.Form
+
+    Private components As System.ComponentModel.IContainer
+    Friend WithEvents timerStartup As System.Windows.Forms.Timer
+    Friend WithEvents timerUpdateCheck As System.Windows.Forms.Timer
+    Friend WithEvents timerDraftMonitor As System.Windows.Forms.Timer
+    Friend WithEvents lblInfo As System.Windows.Forms.Label
+
+    Public Sub New()
+        components = New System.ComponentModel.Container()
+        timerStartup = New System.Windows.Forms.Timer(components) With {.Interval = 4000}
+        timerUpdateCheck = New System.Windows.Forms.Timer(components) With {.Interval = 25000}
+        timerDraftMonitor = New System.Windows.Forms.Timer(components) With {.Interval = 4000}
+        lblInfo = New System.Windows.Forms.Label With {.Dock = DockStyle.Fill}
+        Me.Controls.Add(lblInfo)
+        Me.FormBorderStyle = FormBorderStyle.None
+        Me.ShowInTaskbar = False
+        Me.StartPosition = FormStartPosition.Manual
+        Me.Size = New Size(456, 112)
+        Me.Opacity = 0
+        'position at downright of screen
+        Me.SetDesktopLocation(My.Computer.Screen.WorkingArea.Width - Me.Width, My.Computer.Screen.WorkingArea.Height - Me.Height)
+    End Sub
+
+    Private Sub timerStartup_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles timerStartup.Tick
+        ' Disabled first so the tick runs once and a slow run is not re-entered.
+        timerStartup.Enabled = False
+        mMain.subMain()
+    End Sub
+
+    Private Sub timerUpdateCheck_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles timerUpdateCheck.Tick
+        timerUpdateCheck.Enabled = False
+        subCheckUpgrade(True)
+    End Sub
+
+    Private Sub timerDraftMonitor_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles timerDraftMonitor.Tick
+        timerDraftMonitor.Enabled = False
+        Call deletemailWithEntryID()
+    End Sub
+
+    ''' <summary>Deletes the queued reply drafts from the Drafts folder, then clears the queue.</summary>
+    Private Sub deletemailWithEntryID()
+        Dim mailI As Object = Nothing
+        Dim strStoreID As String
+10:     On Error GoTo L0
+20:     If dicDraftMailsToDelete.Count > 0 Then
+            ' One unreadable entry does not stop the loop; the queue is cleared in any case.
+            On Error Resume Next
+30:         strStoreID = ounCurrNameSpace.GetDefaultFolder(Outlook.OlDefaultFolders.olFolderDrafts).StoreID
+40:         If strStoreID <> "" Then
+50:             For Each strEntryID As String In dicDraftMailsToDelete.Keys
+60:                 mailI = ounCurrNameSpace.GetItemFromID(strEntryID, strStoreID)
+70:                 If mailI IsNot Nothing Then mailI.Delete()
+80:                 mailI = Nothing
+90:             Next
+100:            dicDraftMailsToDelete.Clear()
+110:        End If
+120:    End If
+        Exit Sub
+L0:
+130:    subGlobalErrorHandler(Err, Erl(), "fSilent.deletemailWithEntryID", "")
+    End Sub
+End Class
