@@ -60,8 +60,7 @@ Public Class CheckedComboBox
 
     Friend ReadOnly lstItems As New List(Of Object)
     Friend ReadOnly lstChecked As New List(Of Boolean)
-    Private ReadOnly lstPopup As New CheckedListBox With {.BorderStyle = BorderStyle.None, .IntegralHeight = False}
-    Private ReadOnly ddPopup As New ToolStripDropDown With {.Padding = Padding.Empty, .AutoSize = False}
+    Private ReadOnly lstPopup As New CheckedListBox With {.BorderStyle = BorderStyle.FixedSingle, .IntegralHeight = False, .Visible = False}
     Private blnSyncing As Boolean
 
     Public ReadOnly Property Items As CheckedItemList
@@ -70,9 +69,9 @@ Public Class CheckedComboBox
 
     Public Sub New()
         Items = New CheckedItemList(Me)
-        ddPopup.Items.Add(New ToolStripControlHost(lstPopup) With {.Margin = Padding.Empty, .Padding = Padding.Empty, .AutoSize = False})
         AddHandler lstPopup.ItemCheck, AddressOf Popup_ItemCheck
-        AddHandler ddPopup.Closed, Sub() OnListClosed()
+        AddHandler lstPopup.LostFocus, Sub() HidePopup()
+        AddHandler lstPopup.KeyDown, Sub(o, e) If e.KeyCode = Keys.Escape OrElse e.KeyCode = Keys.Enter Then HidePopup()
     End Sub
 
     Friend ReadOnly Property BaseItems As ComboBox.ObjectCollection
@@ -112,8 +111,12 @@ Public Class CheckedComboBox
         BeginInvoke(New MethodInvoker(AddressOf ShowPopup))
     End Sub
 
+    ''' <summary>The check list is laid over the form just under the box (a ToolStripDropDown host
+    ''' shows no items under Mono), and closes when it loses the focus or on Escape/Enter.</summary>
     Public Sub ShowPopup()
         DroppedDown = False
+        Dim frm As Form = FindForm()
+        If frm Is Nothing Then Exit Sub
         blnSyncing = True
         lstPopup.Items.Clear()
         lstPopup.CheckOnClick = CheckOnClick
@@ -121,11 +124,18 @@ Public Class CheckedComboBox
             lstPopup.Items.Add(lstItems(i), lstChecked(i))
         Next
         blnSyncing = False
-        Dim h As Integer = Math.Min(Math.Max(1, lstItems.Count), MaxDropDownItems) * lstPopup.ItemHeight + 4
-        lstPopup.Size = New Size(Width, h)
-        ddPopup.Size = New Size(Width, h)
-        ddPopup.Items(0).Size = lstPopup.Size
-        ddPopup.Show(Me, New Point(0, Height))
+        If lstPopup.Parent IsNot frm Then frm.Controls.Add(lstPopup)
+        lstPopup.Location = frm.PointToClient(PointToScreen(New Point(0, Height)))
+        lstPopup.Size = New Size(Width, Math.Min(Math.Max(1, lstItems.Count), MaxDropDownItems) * lstPopup.ItemHeight + 4)
+        lstPopup.Visible = True
+        lstPopup.BringToFront()
+        lstPopup.Focus()
+    End Sub
+
+    Private Sub HidePopup()
+        If Not lstPopup.Visible Then Exit Sub
+        lstPopup.Visible = False
+        OnListClosed()
     End Sub
 
     Private Sub Popup_ItemCheck(ByVal sender As Object, ByVal e As ItemCheckEventArgs)

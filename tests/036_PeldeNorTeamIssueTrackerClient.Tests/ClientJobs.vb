@@ -39,6 +39,32 @@ Public Class ClientJobs
         End Using
     End Sub
 
+    <Fact>
+    Public Sub SearchKeepsToTheCheckedListOfTwo()
+        Using site As New TestSite
+            Dim strKey As String = site.AddList("Changes", "CH", {"Swap the core switch"}, New List(Of Integer))
+            objTeamSettings = New cTeamSettings
+            objTeamSettings.ReadSettingsFromLocalCache()
+            Dim frm As New frmSearch
+            frm.Show()
+            Dim cbo As CheckComboBoxTest.CheckedComboBox = Ctl(Of CheckComboBoxTest.CheckedComboBox)(frm, "cmbSharePointLists")
+            Assert.Equal(2, cbo.Items.Count)
+            For i As Integer = 0 To cbo.Items.Count - 1
+                cbo.SetItemChecked(i, cbo.Items(i).ToString = strKey)
+            Next
+            Ctl(Of Button)(frm, "cmdSearch").PerformClick()
+            Dim tmr As Timer = Ctl(Of Timer)(frm, "TimerSearch")
+            Dim dtEnd As Date = Now.AddSeconds(30)
+            While tmr.Enabled And Now < dtEnd
+                Application.DoEvents()
+                Threading.Thread.Sleep(50)
+            End While
+            Dim lstSubjects As List(Of String) = Ctl(Of ListView)(frm, "lvResult").Items.Cast(Of ListViewItem).Select(Function(x) x.Text).ToList()
+            frm.Close()
+            Assert.Equal({"Swap the core switch"}, lstSubjects)
+        End Using
+    End Sub
+
     ''' <summary>
     ''' Mono keeps registry writes in memory until a key is flushed; the started program reads the
     ''' settings this test wrote, so they are written out first.

@@ -30,29 +30,35 @@ Public Class TestSite
         mVariables.objTeamSettings = New cTeamSettings
         Assert.True(mVariables.objTeamSettings.ReadSettingsData())
 
+        ListKey = AddList("Tickets", "HD", {"Printer jams on floor 2", "New laptop for Ann"}, TicketIDs)
+    End Sub
+
+    ''' <summary>A configured ticket list on the site, as the admin adds it, with its tickets.</summary>
+    Public Function AddList(strName As String, strPrefix As String, arrSubjects As String(), lstIDs As List(Of Integer)) As String
         Dim objConnection As New cSharePointConnection With {.ServerPath = SiteUrl}
-        Assert.True(objConnection.CreateNewList("Tickets", "Helpdesk tickets", ListTemplateType.GenericList))
-        objConnection.ListName = "Tickets"
+        Assert.True(objConnection.CreateNewList(strName, "Helpdesk tickets", ListTemplateType.GenericList))
+        objConnection.ListName = strName
         Assert.True(objConnection.AddNewFields(New Collection From {mSharePoint.NewFieldSP(False, "TITBody", FieldType.Note, False, mSharePoint.SPNoteFieldType.RichTextFullHtml), mSharePoint.NewFieldSP(False, "TITResolved", FieldType.Boolean), mSharePoint.NewFieldSP(False, "TITStatus", FieldType.Text)}))
-        Dim objList As New cConfiguredList With {.ListSiteURL = SiteUrl, .ListName = "Tickets", .ListGUID = "", .PrefixCode = "HD", .Mappings = New cMappings}
+        Dim objList As New cConfiguredList With {.ListSiteURL = SiteUrl, .ListName = strName, .ListGUID = "", .PrefixCode = strPrefix, .Mappings = New cMappings}
         objList.Mappings.dicList.Add("Subject", New cMapping With {.OutlookField = "Subject", .SharePointField = "Title"})
         objList.Mappings.dicList.Add("HTMLBody", New cMapping With {.OutlookField = "HTMLBody", .SharePointField = "TITBody"})
         objList.Mappings.dicList.Add("Resolved", New cMapping With {.OutlookField = "Resolved", .SharePointField = "TITResolved"})
         objList.Mappings.dicList.Add("ProblemStatus", New cMapping With {.OutlookField = "ProblemStatus", .SharePointField = "TITStatus"})
-        ListKey = GetKeyName(SiteUrl, "Tickets")
-        objTeamSettings.objConfiguredListsMail.DicList.Add(ListKey, objList)
+        Dim strKey As String = GetKeyName(SiteUrl, strName)
+        objTeamSettings.objConfiguredListsMail.DicList.Add(strKey, objList)
         Assert.True(objTeamSettings.SaveConfiguredList("strTPS1", objTeamSettings.objConfiguredListsMail.ToStringValues))
         objTeamSettings.SaveTeamSettingsToRegistry()
 
         objSelectedConfigureList = objList
-        For Each strSubject As String In {"Printer jams on floor 2", "New laptop for Ann"}
+        For Each strSubject As String In arrSubjects
             Dim dicFields As New Dictionary(Of String, cNameValuePair)
             dicFields.Add("Title", New cNameValuePair With {.FieldName = "Title", .FieldValue = strSubject})
             dicFields.Add("TITBody", New cNameValuePair With {.FieldName = "TITBody", .FieldValue = "<p>" & strSubject & "</p>"})
-            TicketIDs.Add(mSharePoint.PerformSharePointOperation(mSharePoint.OperationMode.TicketMode, mSharePoint.SharePointActionMode.CreateNewTicket, dicFields, Nothing, 0, Nothing, False))
+            lstIDs.Add(mSharePoint.PerformSharePointOperation(mSharePoint.OperationMode.TicketMode, mSharePoint.SharePointActionMode.CreateNewTicket, dicFields, Nothing, 0, Nothing, False))
         Next
-        Assert.True(TicketIDs.All(Function(i) i > 0))
-    End Sub
+        Assert.True(lstIDs.All(Function(i) i > 0))
+        Return strKey
+    End Function
 
     ''' <summary>A field of a ticket as the SharePoint store holds it.</summary>
     Public Function GetField(intID As Integer, strField As String) As Object
