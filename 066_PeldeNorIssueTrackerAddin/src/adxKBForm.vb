@@ -134,7 +134,7 @@ L0:
 20:     If ArticleID = 0 Then ' not passed so zero
             ' nothing stored in the database, discard item in outlook
 30:         blnDeleteDraft = True
-40:         ouiCurrInspector.Close(Outlook.OlInspectorClose.olDiscard)
+40:         CType(ouiCurrInspector, Outlook._Inspector).Close(Outlook.OlInspectorClose.olDiscard)
 
 50:     Else
 
@@ -146,7 +146,7 @@ L0:
 
 70:         If vAns = MsgBoxResult.Yes Then
 80:             DeleteKBFromSharePointList(ArticleID)
-90:             ouiCurrInspector.Close(Outlook.OlInspectorClose.olDiscard)
+90:             CType(ouiCurrInspector, Outlook._Inspector).Close(Outlook.OlInspectorClose.olDiscard)
 100:            mRedemption.DeleteItemFromOutlookPermanently(ouiPostItem)
 110:        End If ' kb exists then delete
 120:    End If ' ID = 0
@@ -193,7 +193,7 @@ L0:
 
 210:    ouiDraftFolder = Nothing
 220:    ouiPostItem.Save()
-230:    ouiCurrInspector.Close(Outlook.OlInspectorClose.olSave)
+230:    CType(ouiCurrInspector, Outlook._Inspector).Close(Outlook.OlInspectorClose.olSave)
 240:    Exit Sub
 L0:
 250:    subGlobalErrorHandler(Err, Erl, "KBForm.cbSaveDraft_Click", "")

@@ -225,7 +225,12 @@ hell:
 80:     subGlobalErrorHandler(Err, Erl, "adxTicketForm.tbSLANotMapped_DoubleClick", "")
     End Sub
 
-    Private Sub tbRespondByDateNotMapped_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tbRespondByDateNotMapped_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tbRespondByDateNotMapped.DoubleClick
+10:     On Error GoTo hell
+20:     LaunchMappingForUnamppedField(tbRespondByDateNotMapped.Text, tbRespondByDateNotMapped.Tag)
+30:     Exit Sub
+hell:
+40:     subGlobalErrorHandler(Err, Erl, "adxTicketForm.tbRespondByDateNotMapped_DoubleClick", "")
     End Sub
 
     Private Sub tbImportanceNotMapped_DoubleClick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tbImportanceNotMapped.DoubleClick

@@ -92,7 +92,7 @@ Partial Public Class adxTicketForm
 240:        subSetUserDefinedFieldValue(objFields, "Ticket.Draft", False, VariantType.Boolean, False, False)
 250:        On Error Resume Next
 260:        ouiPostItem.Save()
-270:        ouiCurrInspector.Close(Outlook.OlInspectorClose.olSave)
+270:        CType(ouiCurrInspector, Outlook._Inspector).Close(Outlook.OlInspectorClose.olSave)
             ' Save and close errors are swallowed and not reported, after Resolved and Draft have
             ' already been set.
             Err.Clear()
@@ -115,7 +115,7 @@ L0:
 40:     subSetUserDefinedFieldValue(objFields, "Ticket.Draft", False, VariantType.Boolean, False, False)
         On Error Resume Next
 50:     ouiPostItem.Save()
-60:     ouiCurrInspector.Close(Outlook.OlInspectorClose.olSave)
+60:     CType(ouiCurrInspector, Outlook._Inspector).Close(Outlook.OlInspectorClose.olSave)
         Err.Clear()
 70:     Exit Sub
 L0:
@@ -135,7 +135,7 @@ L0:
 40:     subSetUserDefinedFieldValue(objFields, "Ticket.Draft", False, VariantType.Boolean, False, False)
         On Error Resume Next
 50:     ouiPostItem.Save()
-60:     ouiCurrInspector.Close(Outlook.OlInspectorClose.olSave)
+60:     CType(ouiCurrInspector, Outlook._Inspector).Close(Outlook.OlInspectorClose.olSave)
         Err.Clear()
 70:     Exit Sub
 L0:
@@ -175,7 +175,7 @@ L0:
 170:        subSetUserDefinedFieldValue(objFields, "Ticket.Draft", False, VariantType.Boolean, False, False)
             On Error Resume Next
 180:        ouiPostItem.Save()
-190:        ouiCurrInspector.Close(Outlook.OlInspectorClose.olSave)
+190:        CType(ouiCurrInspector, Outlook._Inspector).Close(Outlook.OlInspectorClose.olSave)
             Err.Clear()
 200:    End If
 210:    Exit Sub

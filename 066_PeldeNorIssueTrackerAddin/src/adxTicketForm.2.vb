@@ -143,7 +143,7 @@ L0:
 10:     On Error GoTo L0
 20:     If TicketID = 0 Then
 30:         blnDeleteDraft = True
-40:         ouiCurrInspector.Close(Outlook.OlInspectorClose.olDiscard)
+40:         CType(ouiCurrInspector, Outlook._Inspector).Close(Outlook.OlInspectorClose.olDiscard)
 50:
         Else
 
@@ -153,7 +153,7 @@ L0:
                 Case MsgBoxResult.Yes
 70:
 80:                 DeleteTicketFromSharePointList(TicketID, strConfiguredListKey)
-90:                 ouiCurrInspector.Close(Outlook.OlInspectorClose.olDiscard)
+90:                 CType(ouiCurrInspector, Outlook._Inspector).Close(Outlook.OlInspectorClose.olDiscard)
 100:                DeleteItemFromOutlookPermanently(ouiPostItem)
 110:
                 Case Else
@@ -300,7 +300,7 @@ L1:
         On Error Resume Next
 220:    ouiPostItem.Save()
 
-230:    ouiCurrInspector.Close(Outlook.OlInspectorClose.olSave)
+230:    CType(ouiCurrInspector, Outlook._Inspector).Close(Outlook.OlInspectorClose.olSave)
         Call Err.Clear()
 240:    Exit Sub
 L0:
@@ -333,7 +333,7 @@ L0:
 80:
 90:     On Error Resume Next
 41:     ouiPostItem.Save()
-500:    ouiCurrInspector.Close(Outlook.OlInspectorClose.olSave)
+500:    CType(ouiCurrInspector, Outlook._Inspector).Close(Outlook.OlInspectorClose.olSave)
 
         Call Err.Clear()
 130:    Exit Sub

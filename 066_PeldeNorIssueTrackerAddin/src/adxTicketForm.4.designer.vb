@@ -77,9 +77,4 @@ Partial Class adxTicketForm
     Friend WithEvents BackgroundWorker1 As _
         System.ComponentModel.BackgroundWorker
 
-    Private ReadOnly Property ouiPostItem As Microsoft.Office.Interop.Outlook.PostItem
-        Get
-            Return _ouiPostItem
-        End Get
-    End Property
 End Class

@@ -216,7 +216,7 @@ Error_Handler:
 10:     On Error GoTo Error_Handler
 
         'Commit any change to the dictionary
-        objMonitoredFolderSettingsList.FromFPS(fps)
+        ReadFoldersFromView()
 
 40:     Dim objData As cMonitoredFolderData
 50:     Dim objList As New cMonitoredFolderDataList

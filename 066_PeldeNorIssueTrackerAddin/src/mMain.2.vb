@@ -435,8 +435,8 @@ ErrorHandler:
 
     ''' <summary>
     ''' Only three sections send anything. ClientSettingsConnection sends the literal
-    ''' "TeamDataSource". SyncMode sends the numeric value of TaskKeywordsRemoval, not SyncMode.
-    ''' ReplyTemplates sends its own numeric value. Any other section produces no call.
+    ''' "TeamDataSource". SyncMode and ReplyTemplates send the client's action numbers (005
+    ''' enActionMode SyncSettings 14, ReplyTemplates 16). Any other section produces no call.
     ''' </summary>
     Public Sub LoadTeamDataSourcePanel(ByVal iLocalAdminSections As eAdminSections)
 10:         On Error GoTo ErrorHandler
@@ -445,9 +445,9 @@ ErrorHandler:
 30:         If iLocalAdminSections = eAdminSections.ClientSettingsConnection Then
 40:             strParameter = "TeamDataSource"
 50:         ElseIf iLocalAdminSections = eAdminSections.SyncMode Then
-60:             strParameter = eAdminSections.TaskKeywordsRemoval
+60:             strParameter = mVariables.enActionMode.SyncSettings
 70:         ElseIf iLocalAdminSections = eAdminSections.ReplyTemplates Then
-80:             strParameter = eAdminSections.ReplyTemplates
+80:             strParameter = mVariables.enActionMode.ReplyTemplates
 90:         End If
 
 100:        If strParameter <> "" Then

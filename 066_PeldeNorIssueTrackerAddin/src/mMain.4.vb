@@ -414,7 +414,7 @@ ErrHandler:
                 If objInspector.CurrentItem.EntryID = strItemEntryID Then
                     ' olDiscard drops any unsaved edits in that window. Only the first window
                     ' whose item matches the EntryID is closed.
-                    objInspector.Close(Outlook.OlInspectorClose.olDiscard)
+                    CType(objInspector, Outlook._Inspector).Close(Outlook.OlInspectorClose.olDiscard)
                     Exit For
                 End If
             Next

@@ -30,12 +30,17 @@ Namespace AddinExpress.MSO
         Public Property TooltipText As String = ""
         Public Property SuperTip As String = ""
         Public Property Description As String = ""
+        Public Property DescriptionText As String = ""
         Public Property Id As Integer = 1
         Public Property Width As Integer
         Public ReadOnly Property Controls As New ADXRibbonControlCollection
         ''' <summary>Re-reads the control's values into the command bar.</summary>
         Public Sub UpdateControlObj()
             UpdateCounter += 1
+        End Sub
+        ''' <summary>The same, for the add-in module that owns the command bar.</summary>
+        Public Sub UpdateControlObj(owner As Object)
+            UpdateControlObj()
         End Sub
     End Class
 
