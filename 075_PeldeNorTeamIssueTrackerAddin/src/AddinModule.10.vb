@@ -283,12 +283,12 @@ CatchErr:
 #Region "Misc page"
 
     Private Sub cmdDraftFolderTickets_OnClick(sender As Object, control As AddinExpress.MSO.IRibbonControl, pressed As Boolean) Handles cmdDraftFolderTickets.OnClick
-        mMain.NavigateToDraftFolder(mOutlookCode.eDraftFolder.TicketDraft)
+        mMain.NavigateToDraftFolder(mOutlookCode.eDraftFolder.Tickets)
 
     End Sub
 
     Private Sub cmdDraftFolderKB_OnClick(sender As Object, control As AddinExpress.MSO.IRibbonControl, pressed As Boolean) Handles cmdDraftFolderKB.OnClick
-        mMain.NavigateToDraftFolder(mOutlookCode.eDraftFolder.KBDraft)
+        mMain.NavigateToDraftFolder(mOutlookCode.eDraftFolder.KB)
 
     End Sub
     Private Sub cmdSLACB_Click(sender As Object) Handles cmdSLACB.Click

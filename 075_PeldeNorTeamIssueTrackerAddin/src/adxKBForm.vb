@@ -153,7 +153,7 @@ L0:
 
 30:         blnDeleteDraft = True
 
-40:         ouiCurrInspector.Close(Outlook.OlInspectorClose.olDiscard)
+40:         CType(ouiCurrInspector, Outlook._Inspector).Close(Outlook.OlInspectorClose.olDiscard)
 
 50:     Else
 
@@ -163,7 +163,7 @@ L0:
 
 80:             DeleteKBFromSharePointList(ArticleID)
 
-90:             ouiCurrInspector.Close(Outlook.OlInspectorClose.olDiscard)
+90:             CType(ouiCurrInspector, Outlook._Inspector).Close(Outlook.OlInspectorClose.olDiscard)
 100:            DeleteItemFromOutlookPermanently(ouiPostItem)
 
 110:        End If
@@ -204,7 +204,7 @@ L0:
 
 100:    Dim ofoDraftFolder As Outlook.MAPIFolder = Nothing
 
-110:    ofoDraftFolder = GetTITDraftFolder(eDraftFolder.IssueTrackerDraft)
+110:    ofoDraftFolder = GetTITDraftFolder(eDraftFolder.KB)
 
 120:    Dim strDraftPathFolder As String = ""
 
@@ -228,7 +228,7 @@ L0:
 
 220:    ouiPostItem.Save()
 
-230:    ouiCurrInspector.Close(Outlook.OlInspectorClose.olSave)
+230:    CType(ouiCurrInspector, Outlook._Inspector).Close(Outlook.OlInspectorClose.olSave)
 240:    Exit Sub
 L0:
 250:    subGlobalErrorHandler(Err, Erl, "KBForm.cbSaveDraft_Click", "")
@@ -243,7 +243,7 @@ L0:
 
 10:     On Error GoTo L0
 
-20:     ouiCurrInspector.Close(Outlook.OlInspectorClose.olPromptForSave)
+20:     CType(ouiCurrInspector, Outlook._Inspector).Close(Outlook.OlInspectorClose.olPromptForSave)
 
 30:     Exit Sub
 
@@ -268,7 +268,7 @@ L0:
         ' for update on close.
         ouiPostItem.Save()
 
-50:     ouiCurrInspector.Close(Outlook.OlInspectorClose.olSave)
+50:     CType(ouiCurrInspector, Outlook._Inspector).Close(Outlook.OlInspectorClose.olSave)
 
 130:    Exit Sub
 

@@ -338,9 +338,9 @@ Partial Class adxTicketForm
 
 2080:   If strFormLogoFile <> "" Then
 2090:       picMy.ImageLocation = strFormLogoFile
-2100:       picELREVAN.Visible = False
+2100:       picAMT.Visible = False
 2110:       picMy.Visible = True
-2120:       lblELREVAN.Visible = False
+2120:       lblAMT.Visible = False
 2130:   End If
 
 2140:   If Not objConfiguredList Is Nothing Then

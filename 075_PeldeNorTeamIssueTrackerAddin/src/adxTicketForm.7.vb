@@ -135,7 +135,7 @@ Partial Public Class adxTicketForm
                 ' are set to zero, so 14:35:50 is stored as 14:35:00. The combined text is
                 ' converted to a Date using the current culture. A picker in Custom format counts
                 ' as not set and leaves DueDate untouched.
-                .DueDate = DateSerial(Year(dtpDueDate.Value), Month(dtpDueDate.Value), Day(dtpDueDate.Value)) & " " & TimeSerial(Hour(dtpDueTime.Value), Minute(dtpDueTime.Value), 0)
+                .DueDate = DateSerial(Year(dtpDueDate.Value), Month(dtpDueDate.Value), Microsoft.VisualBasic.DateAndTime.Day(dtpDueDate.Value)) & " " & TimeSerial(Hour(dtpDueTime.Value), Minute(dtpDueTime.Value), 0)
 500:
             End If
 510:
@@ -143,7 +143,7 @@ Partial Public Class adxTicketForm
 520:
                 ' Same rule as the due date: the date comes from dtResponseDate and the hours and
                 ' minutes from dtResponseTime.
-                .ResponseDate = DateSerial(Year(dtResponseDate.Value), Month(dtResponseDate.Value), Day(dtResponseDate.Value)) & " " & TimeSerial(Hour(dtResponseTime.Value), Minute(dtResponseTime.Value), 0)
+                .ResponseDate = DateSerial(Year(dtResponseDate.Value), Month(dtResponseDate.Value), Microsoft.VisualBasic.DateAndTime.Day(dtResponseDate.Value)) & " " & TimeSerial(Hour(dtResponseTime.Value), Minute(dtResponseTime.Value), 0)
 530:
             End If
 540:

@@ -289,7 +289,7 @@ L0:
 240:        Call subSetUserDefinedFieldValue(objFields, "Ticket.Draft", False, VariantType.Boolean, False, False)
 
 250:        ouiPostItem.Save()
-260:        ouiCurrInspector.Close(Outlook.OlInspectorClose.olSave)
+260:        CType(ouiCurrInspector, Outlook._Inspector).Close(Outlook.OlInspectorClose.olSave)
 270:    End If
 
 280:    Exit Sub
@@ -309,7 +309,7 @@ L0:
 40:     Call subSetUserDefinedFieldValue(objFields, "Ticket.Draft", False, VariantType.Boolean, False, False)
 
 50:     ouiPostItem.Save()
-60:     ouiCurrInspector.Close(Outlook.OlInspectorClose.olSave)
+60:     CType(ouiCurrInspector, Outlook._Inspector).Close(Outlook.OlInspectorClose.olSave)
 70:     Exit Sub
 L0:
 80:     Call modErrorHandling.subGlobalErrorHandler(Err, Erl, "adxTicketForm.cmdReOpen_Click", "")
@@ -322,7 +322,7 @@ L0:
 40:     Call subSetUserDefinedFieldValue(objFields, "Ticket.Draft", False, VariantType.Boolean, False, False)
 
 50:     ouiPostItem.Save()
-60:     ouiCurrInspector.Close(Outlook.OlInspectorClose.olSave)
+60:     CType(ouiCurrInspector, Outlook._Inspector).Close(Outlook.OlInspectorClose.olSave)
 70:     Exit Sub
 L0:
 80:     Call modErrorHandling.subGlobalErrorHandler(Err, Erl, "adxTicketForm.cmdAccept_Click", "")
@@ -360,7 +360,7 @@ L0:
 170:        Call subSetUserDefinedFieldValue(objFields, "Ticket.Draft", False, VariantType.Boolean, False, False)
 
 180:        ouiPostItem.Save()
-190:        ouiCurrInspector.Close(Outlook.OlInspectorClose.olSave)
+190:        CType(ouiCurrInspector, Outlook._Inspector).Close(Outlook.OlInspectorClose.olSave)
 200:    End If
 210:    Exit Sub
 L0:

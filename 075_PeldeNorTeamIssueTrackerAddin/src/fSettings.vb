@@ -91,17 +91,17 @@ L4:
 10:     On Error GoTo L0
         'load the values selected for My Settings
 20:     With objTeamSettings
-30:         .HideProgressBar() = Me.chkHideProgressDialog.Checked
-40:         .OpenPublishedItemInWebBrowser() = Me.chkOpenItemAfterSuccessfulPublish.Checked
-50:         If .intUseGlobalSettingForProcessedEmailWorkflow() = False Then
+30:         .HideProgressBar = Me.chkHideProgressDialog.Checked
+40:         .OpenPublishedItemInWebBrowser = Me.chkOpenItemAfterSuccessfulPublish.Checked
+50:         If .intUseGlobalSettingForProcessedEmailWorkflow = False Then
 60:             If Me.optMoveMailsToNone.Checked = True Then
-70:                 .intMoveProcessedEmailsTo() = enumMoveProcessedEmailsTo.None
+70:                 .intMoveProcessedEmailsTo = enumMoveProcessedEmailsTo.None
 80:             ElseIf Me.optMoveMailsToSubfolder.Checked = True Then
-90:                 .intMoveProcessedEmailsTo() = enumMoveProcessedEmailsTo.Subfolder
+90:                 .intMoveProcessedEmailsTo = enumMoveProcessedEmailsTo.Subfolder
 100:            Else
-110:                .intMoveProcessedEmailsTo() = enumMoveProcessedEmailsTo.OwnFolder
+110:                .intMoveProcessedEmailsTo = enumMoveProcessedEmailsTo.OwnFolder
 120:            End If
-130:            .strMoveProcessedEmailsToFolder() = Me.txtOwnFolder.Text
+130:            .strMoveProcessedEmailsToFolder = Me.txtOwnFolder.Text
 140:        End If
 150:
 160:        If Me.optInspectorRibbonFirst.Checked = True Then
@@ -116,49 +116,49 @@ L4:
 250:        End If
 260:        .intUseDedicatedRibbonTabExplorer = Me.chkDedicatedRibbonTabExplorer.Checked
 270:        .intUseDedicatedRibbonTabInspector = Me.chkDedicatedRibbonTabInspector.Checked
-280:        .intAssignSelf() = Me.chkAssignSelf.Checked
-290:        .strDefaultProblemStatus() = Me.cboStatusNewCase.Text
-300:        .strDefaultProblemCategory() = Me.cboProblemCategoryNewCase.Text
-310:        .strDefaultProblemType() = Me.cboProblemTypeNewCase.Text
-320:        .intUseReplyTemplate() = Me.chkUseReplyTemplate.Checked
+280:        .intAssignSelf = Me.chkAssignSelf.Checked
+290:        .strDefaultProblemStatus = Me.cboStatusNewCase.Text
+300:        .strDefaultProblemCategory = Me.cboProblemCategoryNewCase.Text
+310:        .strDefaultProblemType = Me.cboProblemTypeNewCase.Text
+320:        .intUseReplyTemplate = Me.chkUseReplyTemplate.Checked
             ' This statement has no line label, so an error here is reported through Erl with the
             ' preceding label.
             .intContextMenuOnTop = Me.chkContextMenuOnTop.Checked
-330:        .strDefaultSPList() = Me.cboDefaultList.Text
+330:        .strDefaultSPList = Me.cboDefaultList.Text
             'NOTE:
             'This portion has been wrapped in error handling
 340:        On Error Resume Next
-350:        .AppliedLanguage() = Me.cboLangs.Text
+350:        .AppliedLanguage = Me.cboLangs.Text
 360:        Err.Clear()
 370:        On Error GoTo L0
 380:        If Me.optDueDateCurrentTime.Checked = True Then
-390:            .intDueDateSchedule() = enumDueDateSchedule.CurrentTime
+390:            .intDueDateSchedule = enumDueDateSchedule.CurrentTime
 400:        ElseIf Me.optDueDateSchedule.Checked = True Then
-410:            .intDueDateSchedule() = enumDueDateSchedule.Schedule
+410:            .intDueDateSchedule = enumDueDateSchedule.Schedule
 420:        Else
-430:            .intDueDateSchedule() = enumDueDateSchedule.None
+430:            .intDueDateSchedule = enumDueDateSchedule.None
 440:        End If
-450:        .strDueDateAheadDays() = Me.txtDueDateAhead.Text
+450:        .strDueDateAheadDays = Me.txtDueDateAhead.Text
 460:        If Me.optResponseDateCurrentTime.Checked = True Then
-470:            .intResponseDateSchedule() = enumDueDateSchedule.CurrentTime
+470:            .intResponseDateSchedule = enumDueDateSchedule.CurrentTime
 480:        ElseIf Me.optResponseDateSchedule.Checked = True Then
-490:            .intResponseDateSchedule() = enumDueDateSchedule.Schedule
+490:            .intResponseDateSchedule = enumDueDateSchedule.Schedule
 500:        Else
-510:            .intResponseDateSchedule() = enumDueDateSchedule.None
+510:            .intResponseDateSchedule = enumDueDateSchedule.None
 520:        End If
-530:        .strResponseDateAheadDays() = Me.txtResponseDateAhead.Text
+530:        .strResponseDateAheadDays = Me.txtResponseDateAhead.Text
 540:        If Me.optDurationDays.Checked = True Then
-550:            .intShowDurationInReportIn() = enumShowDurationInReportIn.Days
+550:            .intShowDurationInReportIn = enumShowDurationInReportIn.Days
 560:        ElseIf Me.optDurationInHours.Checked = True Then
-570:            .intShowDurationInReportIn() = enumShowDurationInReportIn.Hours
+570:            .intShowDurationInReportIn = enumShowDurationInReportIn.Hours
 580:        Else
-590:            .intShowDurationInReportIn() = enumShowDurationInReportIn.Minutes
+590:            .intShowDurationInReportIn = enumShowDurationInReportIn.Minutes
 600:        End If
-610:        .intEmbedTicketBodyInEmailReply() = Me.chkEmbedTicketBodyInReply.Checked
-620:        .intRetainImagesInEmailReply() = Me.chkRetainInlineImagesInReply.Checked
-630:        .intRetainOtherAttachmentsInEmailReply() = Me.chkRetainOtherAttachmentsInReply.Checked
-640:        .TrackIncomingReplies() = Me.chkTrackIncomingReplies.Checked
-650:        .TrackOutgoingReplies() = Me.chkTractOutgoingReplies.Checked
+610:        .intEmbedTicketBodyInEmailReply = Me.chkEmbedTicketBodyInReply.Checked
+620:        .intRetainImagesInEmailReply = Me.chkRetainInlineImagesInReply.Checked
+630:        .intRetainOtherAttachmentsInEmailReply = Me.chkRetainOtherAttachmentsInReply.Checked
+640:        .TrackIncomingReplies = Me.chkTrackIncomingReplies.Checked
+650:        .TrackOutgoingReplies = Me.chkTractOutgoingReplies.Checked
 660:        Dim objList As cFoldersList
 670:        Dim objItem As ListViewItem
 680:        objList = New cFoldersList
@@ -171,7 +171,7 @@ L4:
                     End If
 720:            End If
 730:        Next
-740:        .EmailTrackingInboxes() = objList.ToText
+740:        .EmailTrackingInboxes = objList.ToText
 750:        objList = Nothing
 760:        objList = New cFoldersList
 770:        For Each objItem In Me.lvEmailTrackingOutgoing.Items
@@ -182,7 +182,7 @@ L4:
                     End If
 800:            End If
 810:        Next
-820:        .EmailTrackingSentItems() = objList.ToText
+820:        .EmailTrackingSentItems = objList.ToText
 830:        objList = Nothing
 840:        objTeamSettings.SaveSettingsToLocalCache()
 850:        Call StopMonitoringInbox()

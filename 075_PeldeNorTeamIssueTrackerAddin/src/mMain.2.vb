@@ -146,7 +146,7 @@ err_Renamed:
             ' Fields are positional and pipe-delimited. The five empty fields after the registry
             ' key keep the default values at fixed offsets, so adding or removing a field here
             ' shifts every value after it.
-            strCommand = "9" & "|" & EncodeValue(OutlookCurrentUserName) & "|" & EncodeValue(OutlookCurrentUserEmail) & "|" &
+            strCommand = "8" & "|" & EncodeValue(OutlookCurrentUserName) & "|" & EncodeValue(OutlookCurrentUserEmail) & "|" &
                      EncodeValue(Replace(strOutlookFolderPath, " ", "*")) & "|" & strOutlookStore & "|" & strOutlookFolderID & "|" & EncodeValue(strSubject) & "|" &
                      Replace(RegistryKey, " ", "*") & "|||||" & strDefaultData
 

@@ -281,7 +281,7 @@ ErrHandler:
 
 40:         For Each objInspector In mOutlookCode.oua.Inspectors
 50:             If objInspector.CurrentItem.EntryID = strItemEntryID Then
-60:                 objInspector.Close(OlInspectorClose.olDiscard)
+60:                 CType(objInspector, Outlook._Inspector).Close(OlInspectorClose.olDiscard)
 70:                 Exit For
 80:             End If
 90:         Next

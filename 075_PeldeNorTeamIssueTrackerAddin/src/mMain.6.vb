@@ -100,7 +100,7 @@ Partial Public Module mMain
 610:        End If
 620:        Dim objTechnicians As New cSingleList
 630:        Dim objDraftFolder As Outlook.MAPIFolder = Nothing
-640:        objDraftFolder = GetTITDraftFolder(eDraftFolder.NewTicket)
+640:        objDraftFolder = GetTITDraftFolder(eDraftFolder.Tickets)
 650:        If objDraftFolder IsNot Nothing Then
 660:            objTicket = CType(objDraftFolder.Items.Add(TIT_TICKET_MESSAGE_CLASSS), Outlook.PostItem)
 670:            objUserProperties = objTicket.UserProperties
@@ -180,8 +180,8 @@ Partial Public Module mMain
 1410:           If objTeamSettings.intAssignSelf <> 0 Then
 1420:               objTechnicians.dicList.Add(CONST_SELF, CONST_SELF)
 1430:           End If
-1440:           subSetUserDefinedFieldValue(objUserProperties, "Ticket.Technicians", objTechnicians.ToString2("/"), VariantType.String, False, False)
-1450:           CopyHTMLCIDImagesFromItemToItem(objEmail, objTicket, True, typHTMLBodyCopy.ReplaceBody, "", False, "", "", blnHasCIDImages)
+1440:           subSetUserDefinedFieldValue(objUserProperties, "Ticket.Technicians", objTechnicians.ToText("/"), VariantType.String, False, False)
+1450:           CopyHTMLCIDImagesFromItemToItem(objEmail, objTicket, True, typHTMLBodyCopy.copyBOF, "", False, "", "", blnHasCIDImages)
 1460:           If blnHasCIDImages Then
 1470:               Dim objMovedTicket As Outlook.PostItem = Nothing
 1480:               objTicket.Save()
@@ -222,7 +222,7 @@ ErrorHandler:
 20:         Dim objTicket As Outlook.PostItem = Nothing
 30:         Dim objUserProperties As Outlook.UserProperties = Nothing
 40:         Dim objDraftFolder As Outlook.MAPIFolder = Nothing
-50:         objDraftFolder = GetTITDraftFolder(eDraftFolder.NewTicket)
+50:         objDraftFolder = GetTITDraftFolder(eDraftFolder.Tickets)
 60:         If objDraftFolder IsNot Nothing Then
 70:             objTicket = CType(objDraftFolder.Items.Add(TIT_TICKET_MESSAGE_CLASSS), Outlook.PostItem)
 80:             objUserProperties = objTicket.UserProperties

@@ -47,11 +47,7 @@ Partial Public Module mMain
 
     Public SelectedViewID As String = ""
 
-    Public Enum eAdminSections
-        ClientSettingsConnection = 0
-        SharePointSettingsList = 2
-        SyncMode = 3
-    End Enum
+    ' eAdminSections: one declaration, in mMain.6.vb (the admin's section numbers, as 093 reads them).
 
 
     Public Const APP_CODE = "TIT"
@@ -139,8 +135,8 @@ Partial Public Module mMain
 
         mViews.PopulateTPOViews()
 
-        strTicketDraftFolderPath = GetTITDraftFolder(eDraftFolder.TicketDraft).FolderPath
-        strKBDraftFolderPath = GetTITDraftFolder(eDraftFolder.KBDraft).FolderPath
+        strTicketDraftFolderPath = GetTITDraftFolder(eDraftFolder.Tickets).FolderPath
+        strKBDraftFolderPath = GetTITDraftFolder(eDraftFolder.KB).FolderPath
 
         ' Tracking begins before folder monitoring. Both read the monitored-folder settings
         ' directly, not colFolderMonitors, so the order does not change which folders get tracked.

@@ -86,45 +86,45 @@ Private Function GetViewID(ByVal oufFolder As Outlook.MAPIFolder, ByVal strViewD
         Select Case strViewDesc
 
             Case VIEW_ID_DESC
-                enViewID = s.TPOMailWithSPTicketID
+                enViewID = s.MailsId
 
             Case VIEW_LIST_DESC
-                enViewID = s.TPOMailBySPTicketList
+                enViewID = s.MailsList
 
             Case VIEW_SITE_DESC
-                enViewID = s.TPOMailBySPTicketSite
+                enViewID = s.MailsSite
 
             Case VIEW_SITE_LIST_DESC
-                enViewID = s.TPOMailBySPTicketSiteList
+                enViewID = s.MailsSiteList
 
             Case VIEW_TICKET_ASSIGNED_TO_DESC
-                enViewID = s.TPOMailByTicketAssignedTo
+                enViewID = s.TicketAssignedTo
 
             ' VIEW_KB_CATEGORIES_TYPES_DESC has the same text as the ticket constant, so both
             ' descriptions land in this case and get the ticket ID.
             Case VIEW_TICKET_CATEGORIES_TYPES_DESC
-                enViewID = s.TPOMailByCategoriesAndTypesn
+                enViewID = s.TicketCategoriesTypes
 
             Case VIEW_TICKET_COMPANIES_DESC
-                enViewID = s.TPOMailByTicketCompanies
+                enViewID = s.TicketCompanies
 
             Case VIEW_TICKET_SLAS_DESC
-                enViewID = s.TPOMailByTicketSLA
+                enViewID = s.TicketSLAs
 
             Case VIEW_TICKET_SHAREPOINT_LISTS_DESC
-                enViewID = s.TPOMailByTicketSharePointList
+                enViewID = s.TicketSharePointLists
 
             Case VIEW_TICKET_ID_DESC
-                enViewID = s.TPOMailByTicketID
+                enViewID = s.TicketID
 
             Case VIEW_TICKET_STATUS_DESC
-                enViewID = s.TPOMailByTicketStatus
+                enViewID = s.TicketStatus
 
             Case VIEW_KB_AUTHORS_DESC
-                enViewID = s.TPOMailByKBAuthors
+                enViewID = s.KBAuthors
 
             Case VIEW_KB_ID_DESC
-                enViewID = s.TPOMailByKBID
+                enViewID = s.KBId
 
         End Select
 
