@@ -48,6 +48,10 @@ Public Class ProcessJob
             Dim intOpen As Integer = NewTicket("New laptop", Now.AddDays(10))
             Assert.True(intLapsed > 0 And intOpen > 0)
 
+            ' Mono keeps registry writes in memory until the key is flushed; the process reads them at start
+            Using k As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\PeldeNor\TIT", True)
+                k.Flush()
+            End Using
             Dim strExe As String = IO.Path.Combine(IO.Path.GetDirectoryName(GetType(ProcessJob).Assembly.Location), "PeldeNor.TeamIssueTrackerProcess.exe")
             Dim psi As New ProcessStartInfo("mono", """" & strExe & """ DoDueDateLapsedCheck") With {.UseShellExecute = False}
             psi.EnvironmentVariables("PELDENOR_SHAREPOINT_STORE") = site.StoreRoot
