@@ -53,6 +53,10 @@ Public Class PublishJob
         psi.EnvironmentVariables("PELDENOR_SHAREPOINT_STORE") = strStore
         psi.EnvironmentVariables("MAILSTORE_ROOT") = strMail
         psi.EnvironmentVariables("MONO_IOMAP") = "all"
+        ' Mono keeps registry writes in memory until the key is flushed; the client reads them at start
+        Using k As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(mCommonCodes.strRegistryRoot, True)
+            If k IsNot Nothing Then k.Flush()
+        End Using
         Using p As Process = Process.Start(psi)
             Assert.True(p.WaitForExit(120000))
             Return p.ExitCode
