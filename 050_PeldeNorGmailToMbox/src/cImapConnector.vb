@@ -85,6 +85,7 @@ Err_Handler:
 
 120:    Return imap.IsAuthenticated
 Err_Handler:
+130:    ConnectToGMailUsingAppPassword = False
 140:    imap.Disconnect()
 150:    MsgBox("There was a problem connecting to Gmail account '" & UserName & "'." & vbCrLf & vbCrLf & "Reported Error: (" & Err.Number & ") " & Err.Description & vbCrLf & "at line: " & Erl() & vbCrLf & vbCrLf & "Please try reconnecting again.", vbCritical, "Gmail to MBOX Converter")
 160:    Err.Clear()
