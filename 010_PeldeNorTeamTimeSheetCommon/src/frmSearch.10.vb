@@ -641,11 +641,11 @@ PROC_ERR:
     ''' This flag decides whether EditTimeSheet builds an appointment or a task object.
     ''' </summary>
     Private Sub optAppointments_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles optAppointments.CheckedChanged
-        blnAppointmentMode = True
+        blnAppointmentMode = optAppointments.Checked
     End Sub
 
     Private Sub optTasks_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles optTasks.CheckedChanged
-        blnAppointmentMode = False
+        blnAppointmentMode = optAppointments.Checked
     End Sub
 
     ' ---- from the Personal line's window (Access rows) ----

@@ -65,6 +65,7 @@ L0:
 90:     strSubject = ReplacePlaceHolderVariables(intNotificationName, strSubject, objReportedItem, dicList)
 100:    On Error Resume Next
         ' Strange that even when not sending the AV scan still happens
+105:    If oua Is Nothing Then oua = New Microsoft.Office.Interop.Outlook.Application
 110:    Dim oMail As MailItem = oua.CreateItem(OlItemType.olMailItem)
         Dim objSafeItem As Object
         Dim blnRes As Boolean

@@ -182,7 +182,7 @@ Error_Handler:
 280:                        End If
 290:                    End If
 300:                End If
-310:                My.Computer.FileSystem.DeleteFile(strFilePath, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
+310:                My.Computer.FileSystem.DeleteFile(strFilePath)
 320:            End If
 330:        End If
 340:        Exit Function
@@ -229,7 +229,7 @@ Error_Handler:
 330:                        End If
 340:                    End If
 350:                End If
-                My.Computer.FileSystem.DeleteFile(strFilePath, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
+                My.Computer.FileSystem.DeleteFile(strFilePath)
 360:            End If
 370:        End If
 380:        Exit Function

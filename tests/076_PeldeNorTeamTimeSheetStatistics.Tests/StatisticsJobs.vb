@@ -62,4 +62,28 @@ Public Class StatisticsJobs
             Assert.Contains("Grand Total|2", rows)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub MemberOpensAPredefinedView()
+        Dim strConn As String = TeamDatabaseWithEntries()
+        Using f As New frmMain
+            f.subLoadAppointmentCube(strConn, "Carl Member")
+            ' the person picks "Items Count by Member" in the list of predefined views and clicks Load
+            Dim tmr As New Timer With {.Interval = 200}
+            AddHandler tmr.Tick, Sub()
+                                     For Each v As frmPredefinedViews In Application.OpenForms.OfType(Of frmPredefinedViews)().ToList()
+                                         If Not v.Visible Then Continue For
+                                         tmr.Stop()
+                                         Dim lv As ListView = CType(v.Controls.Find("lstViews", True)(0), ListView)
+                                         lv.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = "Items Count by Member").Selected = True
+                                         CType(v.Controls.Find("cmdLoad", True)(0), Button).PerformClick()
+                                     Next
+                                 End Sub
+            tmr.Start()
+            CType(GetType(frmMain).GetField("_tsPredefinedViews", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), ToolStripItem).PerformClick()
+            tmr.Dispose()
+            Assert.EndsWith(" - Items Count by Member", f.Text)
+            Assert.Contains("Carl Member|2", GridText(f))
+        End Using
+    End Sub
 End Class

@@ -82,4 +82,28 @@ Public Class ClientJobs
         Assert.Equal("Carl Member", CStr(dt.Rows(0)("ReportedBy")))
         Assert.Equal(90.0, CDbl(dt.Rows(0)("Duration")))
     End Sub
+
+    <Fact>
+    Public Sub MemberWithdrawsAReportedAppointment()
+        Dim strFolder As String = TeamDatabase()
+        Dim objSession As New Redemption.RDOSession
+        objSession.Logon()
+        Dim objAppt As Object = objSession.GetDefaultFolder(9).Items.Add("IPM.Appointment")
+        objAppt.Subject = "Code review"
+        objAppt.Start = Today.AddHours(11)
+        objAppt.End = Today.AddHours(12)
+        objAppt.Save()
+        mOutlookCode.subSetUserDefinedFieldValueRDO(objAppt.UserProperties, "ProjectValue", "Website")
+        objAppt.Save()
+        RunClient(CInt(enActionMode.ReportMode) & "|" & objAppt.StoreID & "|" & objAppt.EntryID & ";")
+        Dim strID As String = CStr(ReadTable(strFolder, "SELECT ID FROM tReportedAppointments").Rows(0)("ID"))
+        ' the add-in tags the item with its report ID when the process hands it back
+        objAppt = objSession.GetMessageFromID(objAppt.EntryID, objAppt.StoreID)
+        mOutlookCode.subSetUserDefinedFieldValueRDO(objAppt.UserProperties, "ReportedID", strID)
+        objAppt.Save()
+
+        RunClient(CInt(enActionMode.WithdrawMode) & "|" & objAppt.StoreID & "|" & objAppt.EntryID & ";|0")
+
+        Assert.Equal(0, ReadTable(strFolder, "SELECT ID FROM tReportedAppointments").Rows.Count)
+    End Sub
 End Class

@@ -86,4 +86,26 @@ Public Class AddinJobs
         Assert.True(dt.Rows.Count = 1, strOut)
         Assert.Equal("Sprint planning", CStr(dt.Rows(0)("Subject")))
     End Sub
+
+    <Fact>
+    Public Sub WithdrawReplyOfTheClientProcessUntagsTheItem()
+        Dim strFolder As String = Path.Combine(Path.GetTempPath(), "tto-addin-tests-" & Process.GetCurrentProcess().Id, Guid.NewGuid().ToString("N").Substring(0, 8))
+        Environment.SetEnvironmentVariable("MAILSTORE_ROOT", Path.Combine(strFolder, "MailStore"))
+        LocalMailStore.StoreManager.Reset()
+        ' the add-in's namespace as Outlook hands it over at start-up
+        mOutlookCode.ounCurrNameSpace = New Microsoft.Office.Interop.Outlook.Application().GetNamespace("MAPI")
+        Dim objAppt As Object = mOutlookCode.ounCurrNameSpace.GetDefaultFolder(9).Items.Add(1)
+        objAppt.Subject = "Sprint planning"
+        objAppt.Save()
+        mOutlookCode.subSetUserDefinedFieldValue(objAppt.UserProperties, "ReportedID", "7")
+        objAppt.Save()
+        ' the client process withdrew report 7 and answers over the pipe with its temp file (084 modMain)
+        Dim strFile As String = Path.Combine(strFolder, "withdraw.txt")
+        File.WriteAllText(strFile, "WITHDRAW|1|" & objAppt.EntryID & "|" & objAppt.Parent.StoreID & "|0|")
+        GetType(AddinModule).Assembly.GetType("PeldeNor.TeamTimeSheetClientAddin.mMain").GetMethod("InterProcessMessages").Invoke(Nothing, New Object() {"WITHDRAW|" & strFile & "|"})
+
+        Dim objRead As Object = mOutlookCode.ounCurrNameSpace.GetItemFromID(objAppt.EntryID, objAppt.Parent.StoreID)
+        Assert.Equal("", CStr(mRedemption.GetFieldValueFromItem(objRead, "ReportedID", VariantType.String, True)))
+        Assert.False(File.Exists(strFile))
+    End Sub
 End Class

@@ -1,0 +1,90 @@
+Imports System.IO
+Imports System.Reflection
+Imports PeldeNor.TeamTimeSheetManager
+
+''' <summary>
+''' The Manager's search window on a member's reported entry: approve it (the member gets the
+''' approval mail through Outlook) and export it to a file through the export menu.
+''' </summary>
+<Collection("registry")>
+Public Class ApprovalJobs
+
+    ''' <summary>Opens the Manager's search (or audit), finds this week's appointments, selects the first row and runs act.</summary>
+    Friend Shared Sub OnFoundEntry(ByVal intSection As eAdminSections, ByVal act As Action(Of frmSearch))
+        RunSection(Of frmSearch)(intSection,
+            Sub(f)
+                CType(f.Controls.Find("optAppointments", True)(0), RadioButton).Checked = True
+                CType(f.Controls.Find("cboTimePeriod", True)(0), ComboBox).Text = mLanguages.LANG_THIS_WEEK
+                Dim tmr As New Timer With {.Interval = 200}
+                Dim intTicks As Integer = 0
+                AddHandler tmr.Tick, Sub()
+                                         intTicks += 1
+                                         Dim lv As ListView = CType(f.Controls.Find("lvResult", True)(0), ListView)
+                                         If lv.Items.Count = 0 AndAlso intTicks < 100 Then Exit Sub
+                                         tmr.Stop()
+                                         If lv.Items.Count > 0 Then lv.Items(0).Selected = True : act(f)
+                                         f.Close()
+                                     End Sub
+                tmr.Start()
+            End Sub, "cmdSearch")
+    End Sub
+
+    ''' <summary>A toolbar button or menu item of the window (not a control, so found by its field).</summary>
+    Friend Shared Function Item(ByVal f As frmSearch, ByVal strName As String) As ToolStripItem
+        Return CType(GetType(frmSearch).GetField("_" & strName, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), ToolStripItem)
+    End Function
+
+    <Fact>
+    Public Sub ManagerApprovesAnEntryAndTheMemberGetsTheMail()
+        OpenTeamDatabase()
+        objGlobalSettings.Members.dicList.Add("Carl Member", New cMember With {.Name = "Carl Member", .Email = "carl@example.org"})
+        Assert.True(objGlobalSettings.SaveGlobalSettings(eAdminSections.Members))
+        objGlobalSettings.MessageTemplates.SetNotificaionEnabledValue("tpoNotifyMemberWhenApproved", -1)
+        Assert.True(objGlobalSettings.SaveGlobalSettings(eAdminSections.EmailTemplates))
+        Dim strID As String = ReportAppointment("Design review", 90, "Website", "Carl Member")
+
+        OnFoundEntry(eAdminSections.scrAuditManager, Sub(f)
+                                                         Item(f, "cmdApprove").PerformClick()
+                                                     End Sub)
+
+        Dim dt As DataTable = mDBFunctions.fncReturnDBRecordset("SELECT Approved, ApprovedBy FROM tReportedAppointments WHERE ID = " & strID, Nothing, True, False)
+        Assert.Equal(1, CInt(dt.Rows(0)("Approved")))
+        Assert.Equal("Ann Manager", CStr(dt.Rows(0)("ApprovedBy")))
+        Dim objSession As New Redemption.RDOSession
+        objSession.Logon()
+        Dim objSent As Object = objSession.GetDefaultFolder(5).Items
+        Assert.Equal(1, CInt(objSent.Count))
+        Assert.Contains("carl@example.org", CStr(objSent.Item(1).To))
+    End Sub
+End Class
+
+''' <summary>The Manager's search window exports the selected entry through the export menu.</summary>
+<Collection("registry")>
+Public Class ExportJobs
+
+    <Fact>
+    Public Sub SearchResultIsExportedAsRichText()
+        Dim strFolder As String = OpenTeamDatabase()
+        ReportAppointment("Design review", 90, "Website", "Carl Member")
+        Dim strFile As String = Path.Combine(strFolder, "entry.rtf")
+        ' Mono's save dialog: the name typed and Save clicked
+        Dim tmrSave As New Timer With {.Interval = 300}
+        AddHandler tmrSave.Tick, Sub()
+                                     For Each d As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                         Dim fld As FieldInfo = d.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance)
+                                         If d.Visible AndAlso fld IsNot Nothing AndAlso TypeOf fld.GetValue(d) Is FileDialog Then
+                                             Dim owner As Object = fld.GetValue(d)
+                                             CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(owner), ComboBox).Text = strFile
+                                             GetType(FileDialog).GetMethod("OnClickOpenSaveButton", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(owner, New Object() {Nothing, EventArgs.Empty})
+                                         End If
+                                     Next
+                                 End Sub
+        tmrSave.Start()
+        ApprovalJobs.OnFoundEntry(eAdminSections.scrSearchTSV1, Sub(f) ApprovalJobs.Item(f, "ExportAsRichTextRTFToolStripMenuItem").PerformClick())
+        tmrSave.Dispose()
+
+        Assert.True(File.Exists(strFile), "no file written")
+        Assert.StartsWith("{\rtf", File.ReadAllText(strFile))
+        Assert.Contains("Design review", File.ReadAllText(strFile))
+    End Sub
+End Class
