@@ -30,6 +30,7 @@ Public Module mKB
 110:        objKB = New cKB
 
 120:        If objKB.GetKBFromOutlookItem(oMail) Then
+125:            objKB.FromItem(oMail) ' the list's mapped fields, which ToSharePoint writes
 130:            If objKB.ID = 0 Then
 140:                bNewItem = True
 150:                intNewItemID = objKB.ToSharePoint(SharePointActionMode.NewLisItem, True, Nothing)
