@@ -17,14 +17,14 @@ Public Class AddinJobs
     Private Const PKS_KEY As String = "Software\PeldeNor\PKS"
     Private Shared ReadOnly strBin As String = Path.GetDirectoryName(GetType(AddinJobs).Assembly.Location)
     Private ReadOnly strRoot As String = Path.Combine(Path.GetTempPath(), "pks-addin-" & Guid.NewGuid.ToString("N"))
-    Private ReadOnly strSite As String = "http://127.0.0.1/sites/kb" & Guid.NewGuid.ToString("N").Substring(0, 6)
+    Friend ReadOnly strSite As String = "http://127.0.0.1/sites/kb" & Guid.NewGuid.ToString("N").Substring(0, 6)
 
-    Private ReadOnly Property strSPStore As String
+    Friend ReadOnly Property strSPStore As String
         Get
             Return Path.Combine(strRoot, "sp")
         End Get
     End Property
-    Private ReadOnly Property strMailStore As String
+    Friend ReadOnly Property strMailStore As String
         Get
             Return Path.Combine(strRoot, "mail")
         End Get
@@ -32,7 +32,7 @@ Public Class AddinJobs
 
     ''' <summary>The KB list on the site and the list in the add-in's settings, as the client's
     ''' "Configure SharePoint KB Lists" keeps it: site, name, prefix code, field mappings.</summary>
-    Private Function ConfigureKBList(Optional blnPreFill As Boolean = True) As String
+    Friend Function ConfigureKBList(Optional blnPreFill As Boolean = True) As String
         SiteStore.RootFolder = strSPStore
         Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(PKS_KEY, False)
         Dim con As New TIT.cSharePointConnection With {.ServerPath = strSite}
@@ -63,7 +63,7 @@ Public Class AddinJobs
         End Using
     End Sub
 
-    Private Sub PutMailInInbox(strSubject As String, strBody As String)
+    Friend Sub PutMailInInbox(strSubject As String, strBody As String)
         Environment.SetEnvironmentVariable("MAILSTORE_ROOT", strMailStore)
         LocalMailStore.StoreManager.Reset()
         Dim app As New Outlook.Application
@@ -86,6 +86,14 @@ Public Class AddinJobs
             End Try
         Next
         Return dic
+    End Function
+
+    Friend Shared Function IsClient(strProcDir As String) As Boolean
+        Try
+            Return IO.File.ReadAllText(Path.Combine(strProcDir, "cmdline")).Contains("PeldeNor.PersonalKBSPClient.exe")
+        Catch
+            Return False
+        End Try
     End Function
 
     ''' <summary>Outlook with the add-in; the control clicked (none: the controls listed); returns the
@@ -138,15 +146,16 @@ Public Class AddinJobs
         End Using
     End Function
 
-    Private Sub CleanUp()
+    Friend Sub CleanUp()
         Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(PKS_KEY, False)
         Try : Directory.Delete(strRoot, True) : Catch : End Try
     End Sub
 
-    Private Function KBItems(strTitle As String) As List(Of ListItem)
+    ''' <summary>The list's items of that title (Nothing: all).</summary>
+    Friend Function KBItems(strTitle As String) As List(Of ListItem)
         Dim con As New TIT.cSharePointConnection With {.ServerPath = strSite, .ListName = "Personal KB"}
         Dim blnAuth As Boolean
-        Return con.GetListItems(New List(Of String) From {"ID", "Title", "KBBody"}, "<Query><Where><Eq><FieldRef Name='Title'/><Value Type='Text'>" & strTitle & "</Value></Eq></Where></Query>", blnAuth).ToList()
+        Return con.GetListItems(New List(Of String) From {"ID", "Title", "KBBody"}, If(strTitle Is Nothing, "<Query></Query>", "<Query><Where><Eq><FieldRef Name='Title'/><Value Type='Text'>" & strTitle & "</Value></Eq></Where></Query>"), blnAuth).ToList()
     End Function
 
     <Fact>
