@@ -11,7 +11,7 @@ Public Module mFileHandling
 
     ''' <summary>A new file name in the temp folder (the file is not created).</summary>
     Public Function GetTempFullFilePath(Optional ByVal strExtension As String = ".tmp") As String
-        Return fncGetTempPath() & "\" & GenerateRandomString(8) & strExtension
+        Return IO.Path.Combine(fncGetTempPath(), GenerateRandomString(8) & strExtension)
     End Function
 
     ''' <summary>intLength random letters and digits.</summary>

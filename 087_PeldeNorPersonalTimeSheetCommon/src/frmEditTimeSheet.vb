@@ -382,7 +382,8 @@ L0:
             sSQL = "BillableHours = " & lngHours
         End If
 
-        If sSQL <> "" Then
+        If sFields = "" Then
+        ElseIf sSQL <> "" Then
             sSQL = sSQL & ", " & sFields
         Else
             sSQL = sFields

@@ -176,7 +176,7 @@ L0:
         Dim strTempFileName As String
         ' The GUID makes each path unique. The file itself is not created here.
         strTempFileName = mFileHandling.GenerateGUID() & ".txt"
-        GetTempFullFilePath = fncClearEndSlash(fncGetTempPath()) & "\" & strTempFileName
+        GetTempFullFilePath = IO.Path.Combine(fncClearEndSlash(fncGetTempPath()), strTempFileName)
 
     Exit Function
 L0:

@@ -60,7 +60,7 @@ Public Module TimeSheetRun
     ''' clicks the named button or toolbar button. A form still open five seconds after the click
     ''' is closed and recorded. With ready, the form is answered once ready says it is filled in.
     ''' </summary>
-    Public Function AnswerForm(Of T As Form)(ByVal answer As Action(Of T), ByVal strButton As String, Optional ByVal ready As Func(Of T, Boolean) = Nothing) As Timer
+    Public Function AnswerForm(Of T As Form)(ByVal answer As Action(Of T), ByVal strButton As String, Optional ByVal ready As Func(Of T, Boolean) = Nothing, Optional ByVal intWaitTicks As Integer = 50) As Timer
         Dim blnDone As Boolean = False
         Dim intTicksAfter As Integer = 0
         Dim tmr As New Timer With {.Interval = 100}
@@ -74,7 +74,7 @@ Public Module TimeSheetRun
                                          If strButton <> "" Then f.BeginInvoke(New Action(Sub() ClickByName(f, strButton)))
                                      Else
                                          intTicksAfter += 1
-                                         If intTicksAfter > 50 Then ErrorReports.Add(f.Text & " stayed open") : f.Close()
+                                         If intTicksAfter > intWaitTicks Then ErrorReports.Add(f.Text & " stayed open") : f.Close()
                                      End If
                                  Next
                              End Sub
@@ -171,14 +171,15 @@ Public Module TimeSheetRun
     ''' <summary>
     ''' The Manager's "Search" section as a person uses it: appointments, the period chosen, the
     ''' Search button; the rows listed ("ID|Subject") once the list is filled (or after 20 s).
+    ''' onResult then works on the filled form before it closes.
     ''' </summary>
-    Public Function SearchAppointments(ByVal strPeriod As String) As List(Of String)
+    Public Function SearchAppointments(ByVal strPeriod As String, Optional ByVal onResult As Action(Of frmSearch) = Nothing) As List(Of String)
         Dim lstRows As New List(Of String)
         Dim tmr = AnswerForm(Of frmSearch)(
             Sub(f)
                 CType(f.Controls.Find("optAppointments", True)(0), RadioButton).Checked = True
                 CType(f.Controls.Find("cboTimePeriod", True)(0), ComboBox).Text = strPeriod
-            End Sub, "cmdSearch")
+            End Sub, "cmdSearch", Nothing, 300)
         Dim tmrRead As New Timer With {.Interval = 200}
         Dim intTicks As Integer = 0
         AddHandler tmrRead.Tick, Sub()
@@ -190,7 +191,11 @@ Public Module TimeSheetRun
                                                  lstRows.Add(it.Name & "|" & it.Text)
                                              Next
                                              tmrRead.Stop()
-                                             f.Close()
+                                             Try
+                                                 If onResult IsNot Nothing Then onResult(f)
+                                             Finally
+                                                 f.Close()
+                                             End Try
                                          End If
                                      Next
                                  End Sub
