@@ -56,6 +56,11 @@ Public Module mMain
 
         objTeamSettings = New cTeamSettings
         objTeamSettings.ReadSettingsFromRegistry()
+        ' 022's cKB (FromDraftPostItem) reads the custom fields and lists from 022's own settings
+        ' object, of the team tracker's type, so it is given those of this client.
+        PeldeNor.TeamKBSPHelper.mVariables.objTeamSettings = New PeldeNor.TeamIssueTrackerHelper.cTeamSettings
+        PeldeNor.TeamKBSPHelper.mVariables.objTeamSettings.objCustomFields.FromString(objTeamSettings.objCustomFields.ToText)
+        PeldeNor.TeamKBSPHelper.mVariables.objTeamSettings.objCustomLists.FromString(objTeamSettings.objCustomLists.ToText)
 
         'Ensure TLS v1.2 (3072) is Enabled on your machine
         System.Net.ServicePointManager.SecurityProtocol = Net.SecurityProtocolType.Tls11 Or

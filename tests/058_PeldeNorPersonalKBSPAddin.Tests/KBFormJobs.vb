@@ -95,9 +95,10 @@ Public Class KBFormJobs
                      End Sub)
         ' Publish asks the client for command 3 on the saved draft and the form's KB list
         Assert.Matches("PeldeNor\.PersonalKBSPClient\.exe 3\|[^|]*\|[^|]*\|" & strStoreID & "\|" & strEntryID & "\|\|\|" & Text.RegularExpressions.Regex.Escape(TIT.mCommonCodes.EncodeValue(F.Key).Replace(" ", "*")) & "\|", strCmd)
-        ' the client puts a new item in the list
+        ' the client puts a new item in the list, titled with the draft's subject
         F.WaitForClients(90)
         Assert.Equal(intBefore + 1, F.Jobs.KBItems(Nothing).Count)
+        Assert.Single(F.Jobs.KBItems("Outlook asks for the password again"))
     End Sub
 
     <Fact>

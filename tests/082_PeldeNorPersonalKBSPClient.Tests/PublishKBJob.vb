@@ -21,7 +21,7 @@ Public Class PublishKBJob
     ''' The KB list on the site (Title and an HTML body column) and the list as the add-in's
     ''' settings keep it: site, name, prefix code and the Outlook-to-SharePoint field mappings.
     ''' </summary>
-    Private Function ConfigureKBList() As String
+    Private Function ConfigureKBList(Optional strBodyField As String = "Body") As String
         SiteStore.RootFolder = strStore
         Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(PKS_KEY, False)
         Dim con As New TIT.cSharePointConnection With {.ServerPath = strSite}
@@ -34,7 +34,7 @@ Public Class PublishKBJob
         PKS.mVariables.objTeamSettings.ReadSettingsFromRegistry()
         Dim objList As New PKS.cConfiguredList With {.ListSiteURL = strSite, .ListName = "Personal KB", .ListGUID = strGUID, .PrefixCode = "KB", .Mappings = New TIT.cMappings}
         objList.Mappings.dicList.Add("Subject", New TIT.cMapping With {.OutlookField = "Subject", .SharePointField = "Title"})
-        objList.Mappings.dicList.Add("Body", New TIT.cMapping With {.OutlookField = "Body", .SharePointField = "KBBody"})
+        objList.Mappings.dicList.Add(strBodyField, New TIT.cMapping With {.OutlookField = strBodyField, .SharePointField = "KBBody"})
         Dim strKey As String = PKS.mCommonCodes.GetKeyFromConfiguredListObject(objList)
         PKS.mVariables.objTeamSettings.objConfiguredListsMail.DicList.Add(strKey, objList)
         PKS.mVariables.objTeamSettings.SaveSettingsToRegistry(PKS.mVariables.eAdminSections.ConfiguredFolders)
@@ -82,6 +82,29 @@ Public Class PublishKBJob
             ' 058 mMain.subPublishItems: section 2, user, e-mail, folder, store, folder ID, item IDs, list key
             Dim strArgs As String = String.Join("|", {"2", "Jane Doe", TIT.mCommonCodes.EncodeValue("jane@example.com"), "Inbox", inbox.StoreID, inbox.EntryID, TIT.mCommonCodes.EncodeValue(mail.EntryID), TIT.mCommonCodes.EncodeValue(strKey)})
             Assert.Equal(0, RunClient(strArgs))
+
+            Dim item As ListItem = Assert.Single(KBItems())
+            Assert.Contains("ipconfig /renew", CStr(item("KBBody")))
+        Finally
+            Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(PKS_KEY, False)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub KBDraftIsPublishedWithItsTitleAndBody()
+        Environment.SetEnvironmentVariable("MAILSTORE_ROOT", strMail)
+        Try
+            ' The KB body of a draft goes to the column mapped to the Outlook field "HTMLBody".
+            Dim strKey As String = ConfigureKBList("HTMLBody")
+            Dim app As New Outlook.Application
+            Dim drafts As Outlook.MAPIFolder = app.GetNamespace("MAPI").GetDefaultFolder(Outlook.OlDefaultFolders.olFolderDrafts)
+            Dim post As Outlook.PostItem = drafts.Items.Add(Outlook.OlItemType.olPostItem)
+            post.Subject = "VPN drops every hour"
+            post.Body = "Renew the DHCP lease:" & vbCrLf & "ipconfig /renew"
+            post.Save()
+
+            ' 058 KB form's Publish: section 3, user, e-mail, draft store, draft ID, two empty fields, list key
+            Assert.Equal(0, RunClient(String.Join("|", {"3", "Jane Doe", "jane@example.com", drafts.StoreID, post.EntryID, "", "", TIT.mCommonCodes.EncodeValue(strKey), ""})))
 
             Dim item As ListItem = Assert.Single(KBItems())
             Assert.Contains("ipconfig /renew", CStr(item("KBBody")))
