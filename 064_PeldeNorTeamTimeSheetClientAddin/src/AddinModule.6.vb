@@ -649,4 +649,35 @@ err_Handler:
 
     End Function
 
+    ''' <summary>The inspector regions' place (0 region, 1 bottom), read and set by the task and appointment forms.</summary>
+    Public Sub setTaskFormLayOut(ByVal intLayout As Integer)
+        On Error Resume Next
+        If intLayout = 0 Then
+            TaskForm.InspectorLayout = ADXOlInspectorLayout.InspectorRegion
+        Else
+            TaskForm.InspectorLayout = ADXOlInspectorLayout.BottomSubpane
+        End If
+        Err.Clear()
+    End Sub
+
+    Public Function getTaskFormLayOut() As Integer
+        If TaskForm.InspectorLayout = ADXOlInspectorLayout.InspectorRegion Then Return 0
+        Return 1
+    End Function
+
+    Public Sub setAppointmentFormLayOut(ByVal intLayout As Integer)
+        On Error Resume Next
+        If intLayout = 0 Then
+            AppointmentForm.InspectorLayout = ADXOlInspectorLayout.InspectorRegion
+        Else
+            AppointmentForm.InspectorLayout = ADXOlInspectorLayout.BottomSubpane
+        End If
+        Err.Clear()
+    End Sub
+
+    Public Function getAppointmentFormLayOut() As Integer
+        If AppointmentForm.InspectorLayout = ADXOlInspectorLayout.InspectorRegion Then Return 0
+        Return 1
+    End Function
+
 End Class

@@ -8,6 +8,7 @@ Imports Outlook = Microsoft.Office.Interop.Outlook
 ''' them to the client process (034, installed beside it), which adds them to the team's SharePoint
 ''' list. The team's settings list and appointment list are made as in tests/034.
 ''' </summary>
+<Collection("The add-in and its settings key")>
 Public Class AddinJobs
 
     Private ReadOnly strMail As String = Path.Combine(Path.GetTempPath(), "tts-addin-mail-" & Guid.NewGuid.ToString("N"))
@@ -18,10 +19,11 @@ Public Class AddinJobs
     Private ReadOnly strBin As String = Path.GetDirectoryName(GetType(AddinJobs).Assembly.Location)
 
     ''' <summary>The manager's settings list and team list; the member's local options.</summary>
-    Private Sub ConfigureTeam()
+    Friend Sub ConfigureTeam()
         Environment.SetEnvironmentVariable("MAILSTORE_ROOT", strMail)
         LocalMailStore.StoreManager.Reset()
         SiteStore.RootFolder = strStore
+        Environment.SetEnvironmentVariable("PELDENOR_SHAREPOINT_STORE", strStore)
         Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\PeldeNor\TTS", False)
         objMySettings = New cMySettings
         objMySettings.SharePointSettingsSiteURL = strSite
@@ -63,7 +65,7 @@ Public Class AddinJobs
     End Sub
 
     ''' <summary>A meeting in the member's calendar, tagged with project and activity unless told otherwise.</summary>
-    Private Function AddAppointment(strSubject As String, dtStart As Date, Optional strProject As String = "Apollo") As Outlook.AppointmentItem
+    Friend Function AddAppointment(strSubject As String, dtStart As Date, Optional strProject As String = "Apollo") As Outlook.AppointmentItem
         Dim cal As Outlook.MAPIFolder = New Outlook.Application().GetNamespace("MAPI").GetDefaultFolder(Outlook.OlDefaultFolders.olFolderCalendar)
         Dim appt As Outlook.AppointmentItem = cal.Items.Add(Outlook.OlItemType.olAppointmentItem)
         appt.Subject = strSubject
@@ -116,7 +118,7 @@ Public Class AddinJobs
     ''' The client processes the add-in started from this folder (the publish, and the start-up
     ''' upgrade check) are given time to finish their work, and ended if they are still running.
     ''' </summary>
-    Private Sub EndClientProcesses()
+    Friend Sub EndClientProcesses()
         Dim strExe As String = Path.Combine(strBin, "PeldeNor.TeamTimeSheetClientSP.exe")
         Dim dtUntil As Date = Now.AddSeconds(60)
         For Each p As Process In Process.GetProcesses()
@@ -133,7 +135,7 @@ Public Class AddinJobs
     End Sub
 
     ''' <summary>The team list's items, once the client processes have had time to write them.</summary>
-    Private Function ListItems(intExpected As Integer) As List(Of Microsoft.SharePoint.Client.ListItem)
+    Friend Function ListItems(intExpected As Integer) As List(Of Microsoft.SharePoint.Client.ListItem)
         Dim con As New cSharePointConnection With {.ServerPath = strSite, .ListName = LIST_NAME}
         Dim blnAuth As Boolean
         Dim colItems As List(Of Microsoft.SharePoint.Client.ListItem) = Nothing
@@ -145,7 +147,7 @@ Public Class AddinJobs
         Return colItems
     End Function
 
-    Private Shared Function AllText(c As Windows.Forms.Control) As String
+    Friend Shared Function AllText(c As Windows.Forms.Control) As String
         Return c.Text & " " & String.Join(" ", c.Controls.Cast(Of Windows.Forms.Control).Select(Function(x) AllText(x)))
     End Function
 
