@@ -1363,7 +1363,7 @@ L5:
                     If objTeamSettings.intNotifyTechnicianWhenAssigned <> 0 Then
                         If Trim(objTeamSettings.MessageTemplates.GetValue("NotifyTechnicianOnTicketAssignment")) <> "" Then
                             ' ouiEmail may be Nothing when no e-mail path was given.
-                            strMsgFromOutlook = mSharePoint.GetMSGFileFromEmail(ouiEmail)
+                            If Not ouiEmail Is Nothing Then strMsgFromOutlook = mSharePoint.GetMSGFileFromEmail(ouiEmail)
                         End If
                     End If
                 End If

@@ -114,6 +114,8 @@ Public Class ClientSite
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
+        ' The key's folder is made again first: another suite on the same key may have removed it.
+        IO.Directory.CreateDirectory(IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), ".mono", "registry", "CurrentUser", TicketSite.REG_KEY.ToLowerInvariant().Replace("\", "/")))
         Site.Dispose()
     End Sub
 End Class

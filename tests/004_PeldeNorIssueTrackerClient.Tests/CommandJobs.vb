@@ -4,7 +4,7 @@ Imports System.IO.Pipes
 ''' The program started as the add-in starts it (066's command lines, by the numbers of the
 ''' helper's enActionMode), working on the ticket list and answering on the add-in's pipe.
 ''' </summary>
-Public Class CommandJobs
+Partial Public Class CommandJobs
 
     Private Shared Function Cmd(intMode As Integer, strFields As String) As String
         Return intMode & "|" & mCommonCodes.EncodeValue("Tech One") & "|" & mCommonCodes.EncodeValue("tech@example.org") & "|" & strFields
