@@ -48,7 +48,7 @@ Partial Public Class adxTicketForm
 280:    subAddListsToComboBox()
 290:    SetupCaptions()
 
-300:    If TicketMode = eTicketMode.Replying Then
+300:    If TicketMode = eTicketMode.EditTicket Then
 310:        If objTeamSettings.intAllowRejectWorkflow Then
 320:            Me.panelReject.Visible = True
 330:            Me.PanelColorReject.Visible = True
@@ -257,7 +257,7 @@ Partial Public Class adxTicketForm
 
 1540:   On Error GoTo L0
 
-1550:   If TicketMode = eTicketMode.Replying Then
+1550:   If TicketMode = eTicketMode.EditTicket Then
 1560:       Me.txtPrefix.Text = fncNZ(funcGetUserDefinedFieldValue(objFields, _
                 "Ticket.PrefixCodeID", _
                 VariantType.String, ""), VariantType.Char)

@@ -2040,7 +2040,7 @@ Partial Class adxTicketForm
         'cbKBHorizontal
         '
         Me.cbKBHorizontal.Appearance = System.Windows.Forms.Appearance.Button
-        Me.cbKBHorizontal.ImageKey = "vertical"
+        Me.cbKBHorizontal.ImageIndex = 19
         Me.cbKBHorizontal.ImageList = Me.il
         Me.cbKBHorizontal.Location = New System.Drawing.Point(35, 5)
         Me.cbKBHorizontal.Name = "cbKBHorizontal"
@@ -2052,7 +2052,7 @@ Partial Class adxTicketForm
         'cbKBVertical
         '
         Me.cbKBVertical.Appearance = System.Windows.Forms.Appearance.Button
-        Me.cbKBVertical.ImageKey = "horizontal"
+        Me.cbKBVertical.ImageIndex = 18
         Me.cbKBVertical.ImageList = Me.il
         Me.cbKBVertical.Location = New System.Drawing.Point(2, 5)
         Me.cbKBVertical.Name = "cbKBVertical"
@@ -2414,7 +2414,7 @@ Partial Class adxTicketForm
         Me.cbRight.Appearance = System.Windows.Forms.Appearance.Button
         Me.cbRight.Dock = System.Windows.Forms.DockStyle.Fill
         Me.cbRight.ImageAlign = System.Drawing.ContentAlignment.MiddleRight
-        Me.cbRight.ImageKey = "FormRight"
+        Me.cbRight.ImageIndex = 35
         Me.cbRight.ImageList = Me.il
         Me.cbRight.Location = New System.Drawing.Point(84, 0)
         Me.cbRight.Margin = New System.Windows.Forms.Padding(0)
@@ -2431,7 +2431,7 @@ Partial Class adxTicketForm
         Me.cbLeft.Appearance = System.Windows.Forms.Appearance.Button
         Me.cbLeft.Dock = System.Windows.Forms.DockStyle.Fill
         Me.cbLeft.ImageAlign = System.Drawing.ContentAlignment.MiddleRight
-        Me.cbLeft.ImageKey = "FormLeft"
+        Me.cbLeft.ImageIndex = 34
         Me.cbLeft.ImageList = Me.il
         Me.cbLeft.Location = New System.Drawing.Point(58, 0)
         Me.cbLeft.Margin = New System.Windows.Forms.Padding(0)

@@ -51,11 +51,12 @@ Public Class TeamSite
         Dim objConnection As New cSharePointConnection With {.ServerPath = SiteUrl}
         Assert.True(objConnection.CreateNewList("Tickets", "Helpdesk tickets", ListTemplateType.GenericList))
         objConnection.ListName = "Tickets"
-        Assert.True(objConnection.AddNewFields(New Collection From {mSharePoint.NewFieldSP(False, "TITBody", FieldType.Note, False, mSharePoint.SPNoteFieldType.RichTextFullHtml), mSharePoint.NewFieldSP(False, "TITResolved", FieldType.Boolean)}))
+        Assert.True(objConnection.AddNewFields(New Collection From {mSharePoint.NewFieldSP(False, "TITBody", FieldType.Note, False, mSharePoint.SPNoteFieldType.RichTextFullHtml), mSharePoint.NewFieldSP(False, "TITResolved", FieldType.Boolean), mSharePoint.NewFieldSP(False, "TITRejected", FieldType.Boolean)}))
         Dim objList As New cConfiguredList With {.ListSiteURL = SiteUrl, .ListName = "Tickets", .ListGUID = "", .PrefixCode = "HD", .Mappings = New cMappings}
         objList.Mappings.dicList.Add("Subject", New cMapping With {.OutlookField = "Subject", .SharePointField = "Title"})
         objList.Mappings.dicList.Add("HTMLBody", New cMapping With {.OutlookField = "HTMLBody", .SharePointField = "TITBody"})
         objList.Mappings.dicList.Add("Resolved", New cMapping With {.OutlookField = "Resolved", .SharePointField = "TITResolved"})
+        objList.Mappings.dicList.Add("Rejected", New cMapping With {.OutlookField = "Rejected", .SharePointField = "TITRejected"})
         ListKey = GetKeyName(SiteUrl, "Tickets")
         objTeamSettings.objConfiguredListsMail.DicList.Add(ListKey, objList)
         Assert.True(objTeamSettings.SaveConfiguredList("strTPS1", objTeamSettings.objConfiguredListsMail.ToStringValues))
@@ -63,6 +64,7 @@ Public Class TeamSite
             objTeamSettings.KBListSiteURL = SiteUrl
             objTeamSettings.KBListName = "KB"
         End If
+        objTeamSettings.intAllowRejectWorkflow = 1
         objTeamSettings.SaveTeamSettingsToRegistry()
         FlushRegistry(Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\PeldeNor\TIT", True))
 
