@@ -8,11 +8,16 @@ Public Module mMain
 
     <STAThread>
     Public Sub Main()
+        RunCommand(Command())
+    End Sub
+
+    ''' <summary>Runs one command line of the add-in (the program's own, or one handed over in the same process).</summary>
+    Public Sub RunCommand(ByVal strCommandLine As String)
 10:     On Error GoTo L0
         Dim af() As String
         Dim strCommand As String
 
-20:     strCommand = Trim(Replace(Command(), "*", " "))
+20:     strCommand = Trim(Replace(strCommandLine, "*", " "))
 30:     If strCommand = "" Then
 40:         MsgBox("This application is designed to be executed from Outlook!", vbCritical, "Team Knowledgebase SP")
 50:         Exit Sub
@@ -63,6 +68,12 @@ Public Module mMain
 242:    If Not PeldeNor.TeamIssueTrackerHelper.mLicense.subGetLicense() Then Exit Sub
 
 243:    Select Case CInt(Val(af(0)))
+            Case eAddInModes.ReplyTemplates
+                ' the member's reply templates are kept in the local cache; the team client's
+                ' template editor shows them and saves them back there
+2410:           objTeamSettings.strReplyTemplates = ReadSettingFromRegistry("", "ReplyTemplates", "")
+2420:           Dim fTemplates As New PeldeNor.TeamIssueTrackerClient.frmTemplates
+2430:           fTemplates.ShowDialog()
             Case eAddInModes.SearchForSharePointTickets
 244:            Dim fSearch As New frmSearch
 250:            fSearch.ShowDialog()

@@ -708,8 +708,8 @@ L0:
         If strSite <> "" Then
             ' Both spellings, with and without a trailing slash, are deleted, so a key stored
             ' under either form is removed. A missing key is ignored.
-            DeleteKey(Microsoft.Win32.RegistryHive.CurrentUser, "Software\PeldeNor\TKBSP\" & strSite)
-            DeleteKey(Microsoft.Win32.RegistryHive.CurrentUser, "Software\PeldeNor\TKBSP\" & strSite & "/")
+            DeleteKey(Microsoft.Win32.RegistryHive.CurrentUser, "Software\PeldeNor\TIT\" & strSite)
+            DeleteKey(Microsoft.Win32.RegistryHive.CurrentUser, "Software\PeldeNor\TIT\" & strSite & "/")
         End If
 
         Err.Clear()
@@ -721,11 +721,11 @@ L0:
                     Dim strRootSite As String = ""
                     strRootSite = GetRootSiteURL(objConfiguredList.ListSiteURL)
                     On Error Resume Next
-                    DeleteKey(Microsoft.Win32.RegistryHive.CurrentUser, "Software\PeldeNor\TKBSP\" & strRootSite)
+                    DeleteKey(Microsoft.Win32.RegistryHive.CurrentUser, "Software\PeldeNor\TIT\" & strRootSite)
                     ' The slash variant is added only when the root site URL does not already
                     ' end in "/".
                     If Right(strRootSite, 1) <> "/" Then
-                        DeleteKey(Microsoft.Win32.RegistryHive.CurrentUser, "Software\PeldeNor\TKBSP\" & strRootSite & "/")
+                        DeleteKey(Microsoft.Win32.RegistryHive.CurrentUser, "Software\PeldeNor\TIT\" & strRootSite & "/")
                     End If
                     Err.Clear()
                 End If

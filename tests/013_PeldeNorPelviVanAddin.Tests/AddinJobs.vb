@@ -84,7 +84,8 @@ Public Class AddinJobs
             Dim objRead As New Redemption.RDOSession
             objRead.Logon()
             objItems = objRead.GetFolderFromPath(strKBFolder).Items
-        Loop Until objItems.Count > 0 OrElse Date.Now > dtUntil
+        ' the client saves the article, then its ID: wait for both
+        Loop Until (objItems.Count > 0 AndAlso objItems(1).UserProperties.Find(KB_ID) IsNot Nothing) OrElse Date.Now > dtUntil
         Assert.True(objItems.Count = 1, strOut)
         Dim objKB = objItems(1)
         Assert.Equal(KB_MESSAGE_CLASSS, objKB.MessageClass)
