@@ -136,7 +136,7 @@ namespace PeldeNor.TeamIssueTrackerOLAPStatistics
 
             // The menu and toolbar handlers of frmMain.Designer.cs.
             _ExitToolStripMenuItem.Click += ExitToolStripMenuItem_Click;
-            _CloseCubeToolStripMenuItem.Click += tsResetChartGrid_Click;
+            _CloseCubeToolStripMenuItem.Click += CloseCubeToolStripMenuItem_Click;
             _tsOpenView.Click += tsOpenView_Click;
             _SaveOLAPViewToolStripMenuItem.Click += tsSaveView_Click;
             _SaveOLAPViewAsToolStripMenuItem.Click += SaveOLAPViewAsToolStripMenuItem_Click;

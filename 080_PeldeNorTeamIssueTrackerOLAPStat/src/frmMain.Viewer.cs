@@ -111,6 +111,8 @@ namespace PeldeNor.TeamIssueTrackerOLAPStatistics
                     }
                 }
                 TolapCube1.Active = true;
+                TolapGrid1.ShowToolbox = true; // the cube's tree, whose hierarchies and measures the user lays out
+                TolapChart1.ShowToolbox = true;
                 Text = "Team Issue Tracker Statistics - " + Mytable.Rows.Count + " tickets";
                 sbBar1.Text = Path.GetFileName(strDBPath);
             }
@@ -127,8 +129,8 @@ namespace PeldeNor.TeamIssueTrackerOLAPStatistics
                 foreach (TDimension d in TolapGrid1.Dimensions)
                     foreach (THierarchy h in d.Hierarchies)
                     {
-                        TolapGrid1.PivotingOut(h, TLayoutArea.laColumn);
-                        TolapGrid1.PivotingOut(h, TLayoutArea.laRow);
+                        ResumeNext(() => TolapGrid1.PivotingOut(h, TLayoutArea.laColumn));
+                        ResumeNext(() => TolapGrid1.PivotingOut(h, TLayoutArea.laRow));
                     }
                 foreach (TMeasure ms in TolapGrid1.Measures) ms.Visible = false;
             }
@@ -142,16 +144,30 @@ namespace PeldeNor.TeamIssueTrackerOLAPStatistics
                 foreach (TDimension d in TolapChart1.Dimensions)
                     foreach (THierarchy h in d.Hierarchies)
                     {
-                        TolapChart1.PivotingOut(h, TLayoutArea.laColumn);
-                        TolapChart1.PivotingOut(h, TLayoutArea.laRow);
+                        ResumeNext(() => TolapChart1.PivotingOut(h, TLayoutArea.laColumn));
+                        ResumeNext(() => TolapChart1.PivotingOut(h, TLayoutArea.laRow));
                     }
                 foreach (TMeasure ms in TolapChart1.Measures)
                 {
-                    TolapChart1.PivotingOut(ms, TLayoutArea.laColumn);
-                    TolapChart1.PivotingOut(ms, TLayoutArea.laRow);
+                    ResumeNext(() => TolapChart1.PivotingOut(ms, TLayoutArea.laColumn));
+                    ResumeNext(() => TolapChart1.PivotingOut(ms, TLayoutArea.laRow));
                 }
             }
             catch (Exception) { }
+        }
+
+        /// <summary>A step whose error is skipped (the VB twin's On Error Resume Next): an item not on an axis is left as it is.</summary>
+        private static void ResumeNext(Action step)
+        {
+            try { step(); } catch (Exception) { }
+        }
+
+        /// <summary>Close Cube (046's twin): the layouts are cleared, then the cube loses its data and goes inactive.</summary>
+        private void CloseCubeToolStripMenuItem_Click(object sender, EventArgs e)
+        {
+            EmptyGridChartReset();
+            ResumeNext(() => TolapCube1.DataSource = null);
+            ResumeNext(() => TolapCube1.Active = false);
         }
 
         private void EmptyGridChartReset()

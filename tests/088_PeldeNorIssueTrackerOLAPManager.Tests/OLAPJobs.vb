@@ -124,7 +124,7 @@ Public Class OLAPJobs
     ''' The OK button's export of the ticked list (frmOLAPManager.GetDataToDB, the step before the
     ''' viewer is started): the empty template becomes tblTable and gets one row per ticket.
     ''' </summary>
-    Private Shared Sub ExportTickedList(site As HelpdeskSite)
+    Friend Shared Sub ExportTickedList(site As HelpdeskSite)
         mVariables.objSelectedConfigureList = site.ConfiguredList
         Using f As New frmOLAPManager
             f.Show()
