@@ -907,14 +907,17 @@ EditTimeSheet_Error:
         DelcineTimeSheets()
     End Sub
 
-    ''' <summary>Approves the selected entries (Approved = 1) and tells each member.</summary>
+    ''' <summary>Approves the selected entries (Approved = True, -1: the row's buttons compare it with True) and tells each member.</summary>
     Private Sub ApproveTimesheets()
-        SetApprovalOfSelected(1)
+        SetApprovalOfSelected(-1)
     End Sub
 
-    ''' <summary>Declines the selected entries (Approved = -1) and tells each member.</summary>
+    ''' <summary>
+    ''' Declines the selected entries (Approved = 0 with the approver set, as the search's Declined
+    ''' filter, colours and counts read a declined entry) and tells each member.
+    ''' </summary>
     Private Sub DelcineTimeSheets()
-        SetApprovalOfSelected(-1)
+        SetApprovalOfSelected(0)
     End Sub
 
     ''' <summary>
@@ -955,13 +958,13 @@ EditTimeSheet_Error:
             End With
 200:        adcCmd.Dispose()
 
-210:        objItem.BackColor = IIf(intState > 0, Color.LightGreen, Color.LightPink)
+210:        objItem.BackColor = IIf(intState <> 0, Color.LightGreen, Color.LightPink)
 
 220:        dtRows = fncReturnDBRecordset("Select * from " & strTable & " where ID = " & CLng(Val(objItem.Name)))
 230:        If dtRows IsNot Nothing AndAlso dtRows.Rows.Count > 0 Then
 240:            objData = IIf(blnAppointmentMode, CObj(New cAppointmentData), CObj(New cTaskData))
 250:            objData.FromRecordset(dtRows.Rows(0))
-260:            If intState > 0 Then
+260:            If intState <> 0 Then
 270:                SendEmailNotificationToMemberWhenApproved(objData)
                 Else
 280:                SendEmailNotificationToMemberWhenDeclined(objData)

@@ -1031,11 +1031,11 @@ ErrorHandler:
     End Sub
 
     Private Sub DelcineTimeSheets()
-        Call SetApprovalOfSelectedTimeSheets(-1)
+        Call SetApprovalOfSelectedTimeSheets(0)
     End Sub
 
     ''' <summary>
-    ''' Writes the approval (1 approved, -1 declined) and the approver into each selected time
+    ''' Writes the approval (1 approved, 0 with the approver set declined, as the search reads them) and the approver into each selected time
     ''' sheet, mails its member as the template options say and searches again.
     ''' </summary>
     Private Sub SetApprovalOfSelectedTimeSheets(ByVal intApproval As Integer)

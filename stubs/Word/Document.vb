@@ -1,5 +1,6 @@
 ' Stand-in for Word's Documents collection and Document (see Application.vb). A document is the file
 ' it was opened from; ExportAsFixedFormat and SaveAs convert that file with LibreOffice.
+' XPS is LibreOffice's PDF written as XPS by Ghostscript (gs -sDEVICE=xpswrite, Debian's ghostscript).
 Imports System.IO
 Imports System.IO.Compression
 Imports System.Runtime.InteropServices
@@ -142,6 +143,7 @@ Public Class Document
                                    Optional ByVal [To] As Object = Nothing, Optional ByVal Item As Object = Nothing, Optional ByVal IncludeDocProps As Object = Nothing,
                                    Optional ByVal KeepIRM As Object = Nothing, Optional ByVal CreateBookmarks As Object = Nothing, Optional ByVal DocStructureTags As Object = Nothing,
                                    Optional ByVal BitmapMissingFonts As Object = Nothing, Optional ByVal UseISO19005_1 As Object = Nothing)
+        If ExportFormat = 18 Then SaveAsXps(OutputFileName) : Return  ' wdExportFormatXPS
         If ExportFormat <> 17 Then Throw New COMException("XPS export is not available.", &H800A1066)
         Dim blnPdfA As Boolean = LibreOffice.IsGiven(UseISO19005_1) AndAlso CBool(UseISO19005_1)
         Dim strSource As String = SourceForExport()
@@ -159,6 +161,12 @@ Public Class Document
                       Optional ByVal InsertLineBreaks As Object = Nothing, Optional ByVal AllowSubstitutions As Object = Nothing, Optional ByVal LineEnding As Object = Nothing,
                       Optional ByVal AddBiDiMarks As Object = Nothing)
         Dim strTarget As String = If(LibreOffice.IsGiven(FileName), CStr(FileName), strFullName)
+        If LibreOffice.IsGiven(FileFormat) AndAlso CInt(FileFormat) = 18 Then SaveAsXps(strTarget) : Saved = True : Return  ' wdFormatXPS
+        If LibreOffice.IsGiven(FileFormat) AndAlso CInt(FileFormat) = 9 Then  ' wdFormatWebArchive
+            SaveAsWebArchive(LibreOffice.NativePath(strTarget))
+            Saved = True
+            Return
+        End If
         Dim strFilter As String
         If LibreOffice.IsGiven(FileFormat) Then
             strFilter = FilterOfFormat(CInt(FileFormat))
@@ -170,8 +178,68 @@ Public Class Document
         Saved = True
     End Sub
 
+    ''' <summary>
+    ''' A single-file web page (MHTML): the page as HTML (the source itself, or LibreOffice's HTML of
+    ''' it) and the local pictures it names, as the parts of one multipart/related MIME message.
+    ''' </summary>
+    Private Sub SaveAsWebArchive(ByVal strTarget As String)
+        Dim strHtml As String = SourceForExport()
+        Dim strDir As String = ""
+        If Not {".htm", ".html"}.Contains(IO.Path.GetExtension(strHtml).ToLowerInvariant()) Then
+            strDir = IO.Path.Combine(IO.Path.GetTempPath(), "word-" & Guid.NewGuid().ToString("N"))
+            Directory.CreateDirectory(strDir)
+            objApp.objLibreOffice.Convert(strHtml, IO.Path.Combine(strDir, "page.htm"), "html:HTML (StarWriter)", If(strHtml = strFullName, InFilter(), ""))
+            strHtml = IO.Path.Combine(strDir, "page.htm")
+        End If
+        Try
+            Dim strPage As String = File.ReadAllText(strHtml)
+            Dim strBoundary As String = "----=_NextPart_" & Guid.NewGuid().ToString("N")
+            Dim sb As New Text.StringBuilder()
+            sb.Append("MIME-Version: 1.0" & vbCrLf & "Content-Type: multipart/related; type=""text/html""; boundary=""" & strBoundary & """" & vbCrLf & vbCrLf)
+            sb.Append("This is a multi-part message in MIME format." & vbCrLf)
+            AppendPart(sb, strBoundary, "text/html; charset=""utf-8""", "file:///" & IO.Path.GetFileName(strHtml), Text.Encoding.UTF8.GetBytes(strPage))
+            Dim lstDone As New List(Of String)
+            For Each m As Text.RegularExpressions.Match In Text.RegularExpressions.Regex.Matches(strPage, "src\s*=\s*[""']([^""':]+)[""']", Text.RegularExpressions.RegexOptions.IgnoreCase)
+                Dim strSrc As String = m.Groups(1).Value
+                Dim strPic As String = IO.Path.Combine(IO.Path.GetDirectoryName(strHtml), Uri.UnescapeDataString(strSrc).Replace("\"c, "/"c))
+                If lstDone.Contains(strSrc) OrElse Not File.Exists(strPic) Then Continue For
+                lstDone.Add(strSrc)
+                AppendPart(sb, strBoundary, "image/" & IO.Path.GetExtension(strPic).TrimStart("."c).ToLowerInvariant().Replace("jpg", "jpeg"), strSrc, File.ReadAllBytes(strPic))
+            Next
+            sb.Append("--" & strBoundary & "--" & vbCrLf)
+            File.WriteAllText(strTarget, sb.ToString(), Text.Encoding.ASCII)
+        Finally
+            If strDir <> "" Then Try : Directory.Delete(strDir, True) : Catch : End Try
+        End Try
+    End Sub
+
+    Private Shared Sub AppendPart(ByVal sb As Text.StringBuilder, ByVal strBoundary As String, ByVal strType As String, ByVal strLocation As String, ByVal bytData() As Byte)
+        sb.Append(vbCrLf & "--" & strBoundary & vbCrLf & "Content-Type: " & strType & vbCrLf & "Content-Transfer-Encoding: base64" & vbCrLf & "Content-Location: " & strLocation & vbCrLf & vbCrLf)
+        sb.Append(Convert.ToBase64String(bytData, Base64FormattingOptions.InsertLineBreaks) & vbCrLf)
+    End Sub
+
     Public Sub SaveAs2(Optional ByVal FileName As Object = Nothing, Optional ByVal FileFormat As Object = Nothing)
         SaveAs(FileName, FileFormat)
+    End Sub
+
+    ''' <summary>XPS: a PDF made by LibreOffice, written as XPS by Ghostscript's xpswrite device (Debian's ghostscript).</summary>
+    Private Sub SaveAsXps(ByVal strTarget As String)
+        Dim strPdf As String = IO.Path.Combine(IO.Path.GetTempPath(), "word-" & Guid.NewGuid().ToString("N") & ".pdf")
+        Dim strSource As String = SourceForExport()
+        strTarget = IO.Path.GetFullPath(LibreOffice.NativePath(strTarget))
+        Try
+            objApp.objLibreOffice.Convert(strSource, strPdf, LibreOffice.PdfFilter("writer", False), If(strSource = strFullName, InFilter(), ""))
+            Dim psi As New ProcessStartInfo("gs", "-q -dNOPAUSE -dBATCH -dSAFER -sDEVICE=xpswrite -sOutputFile=""" & strTarget & """ """ & strPdf & """") With {
+                .UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True, .CreateNoWindow = True}
+            Using p As Process = Process.Start(psi)
+                Dim tErr = p.StandardError.ReadToEndAsync()
+                p.StandardOutput.ReadToEnd()
+                p.WaitForExit()
+                If p.ExitCode <> 0 OrElse Not IO.File.Exists(strTarget) Then Throw New COMException("The XPS document could not be written: " & tErr.Result, &H800A1066)
+            End Using
+        Finally
+            Try : IO.File.Delete(strPdf) : Catch : End Try
+        End Try
     End Sub
 
     ''' <summary>Closes the document; the source file is never written back.</summary>

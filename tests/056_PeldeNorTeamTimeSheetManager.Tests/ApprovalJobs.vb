@@ -48,7 +48,7 @@ Public Class ApprovalJobs
                                                      End Sub)
 
         Dim dt As DataTable = mDBFunctions.fncReturnDBRecordset("SELECT Approved, ApprovedBy FROM tReportedAppointments WHERE ID = " & strID, Nothing, True, False)
-        Assert.Equal(1, CInt(dt.Rows(0)("Approved")))
+        Assert.Equal(-1, CInt(dt.Rows(0)("Approved")))
         Assert.Equal("Ann Manager", CStr(dt.Rows(0)("ApprovedBy")))
         Dim objSession As New Redemption.RDOSession
         objSession.Logon()
@@ -56,18 +56,56 @@ Public Class ApprovalJobs
         Assert.Equal(1, CInt(objSent.Count))
         Assert.Contains("carl@example.org", CStr(objSent.Item(1).To))
     End Sub
+
+    ''' <summary>Selects only the row of the entry with this ID.</summary>
+    Private Shared Sub SelectEntry(ByVal f As frmSearch, ByVal strID As String)
+        For Each i As ListViewItem In CType(f.Controls.Find("lvResult", True)(0), ListView).Items
+            i.Selected = (i.Name = strID)
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub ManagerDeclinesAnApprovedEntryAndTheMemberGetsTheDeclineMail()
+        OpenTeamDatabase()
+        objGlobalSettings.Members.dicList("Carl Member") = New cMember With {.Name = "Carl Member", .Email = "carl@example.org"}
+        Assert.True(objGlobalSettings.SaveGlobalSettings(eAdminSections.Members))
+        objGlobalSettings.MessageTemplates.SetNotificaionEnabledValue("tpoNotifyMemberWhenApproved", 0)
+        objGlobalSettings.MessageTemplates.SetNotificaionEnabledValue("tpoNotifyMemberWhenDecline", -1)
+        objGlobalSettings.MessageTemplates.SetValue("tpoNotifyMemberWhenDeclineSubject", "Time sheet declined")
+        Assert.True(objGlobalSettings.SaveGlobalSettings(eAdminSections.EmailTemplates))
+        Dim strID As String = ReportAppointment("Design review", 90, "Website", "Carl Member")
+        OnFoundEntry(eAdminSections.scrAuditManager, Sub(f)
+                                                         SelectEntry(f, strID)
+                                                         Item(f, "cmdApprove").PerformClick()
+                                                     End Sub)
+
+        ' the approved row offers Decline; declining writes "not approved, decided by" and mails the member
+        Dim blnDeclineOffered As Boolean = False
+        OnFoundEntry(eAdminSections.scrAuditManager, Sub(f)
+                                                         SelectEntry(f, strID)
+                                                         blnDeclineOffered = Item(f, "cmdDecline").Enabled
+                                                         Item(f, "cmdDecline").PerformClick()
+                                                     End Sub)
+
+        Assert.True(blnDeclineOffered, "Decline not offered on an approved entry")
+        Dim dt As DataTable = mDBFunctions.fncReturnDBRecordset("SELECT Approved, ApprovedBy FROM tReportedAppointments WHERE ID = " & strID, Nothing, True, False)
+        Assert.Equal(0, CInt(dt.Rows(0)("Approved")))
+        Assert.Equal("Ann Manager", CStr(dt.Rows(0)("ApprovedBy")))
+        Dim objSession As New Redemption.RDOSession
+        objSession.Logon()
+        Dim objSent As Object = objSession.GetDefaultFolder(5).Items
+        Assert.Equal(1, CInt(objSent.Count))
+        Assert.Contains("carl@example.org", CStr(objSent.Item(1).To))
+        Assert.Equal("Time sheet declined", CStr(objSent.Item(1).Subject))
+    End Sub
 End Class
 
 ''' <summary>The Manager's search window exports the selected entry through the export menu.</summary>
 <Collection("registry")>
 Public Class ExportJobs
 
-    <Fact>
-    Public Sub SearchResultIsExportedAsRichText()
-        Dim strFolder As String = OpenTeamDatabase()
-        ReportAppointment("Design review", 90, "Website", "Carl Member")
-        Dim strFile As String = Path.Combine(strFolder, "entry.rtf")
-        ' Mono's save dialog: the name typed and Save clicked
+    ''' <summary>Mono's save dialog answered as a person would: the name typed and Save clicked.</summary>
+    Private Shared Function AnswerSaveDialog(ByVal strFile As String) As Timer
         Dim tmrSave As New Timer With {.Interval = 300}
         AddHandler tmrSave.Tick, Sub()
                                      For Each d As Form In Application.OpenForms.Cast(Of Form)().ToList()
@@ -80,7 +118,48 @@ Public Class ExportJobs
                                      Next
                                  End Sub
         tmrSave.Start()
+        Return tmrSave
+    End Function
+
+    <Fact>
+    Public Sub SearchResultIsExportedAsRichText()
+        Dim strFolder As String = OpenTeamDatabase()
+        ReportAppointment("Design review", 90, "Website", "Carl Member")
+        Dim strFile As String = Path.Combine(strFolder, "entry.rtf")
+        Dim tmrSave As Timer = AnswerSaveDialog(strFile)
         ApprovalJobs.OnFoundEntry(eAdminSections.scrSearchTSV1, Sub(f) ApprovalJobs.Item(f, "ExportAsRichTextRTFToolStripMenuItem").PerformClick())
+        tmrSave.Dispose()
+
+        Assert.True(File.Exists(strFile), "no file written")
+        Assert.StartsWith("{\rtf", File.ReadAllText(strFile))
+        Assert.Contains("Design review", File.ReadAllText(strFile))
+    End Sub
+
+    <Fact>
+    Public Sub SearchResultIsExportedAsPdfFromTheRowMenu()
+        ' PDF (and XPS) take Word's fixed-format export, not SaveAs
+        Dim strFolder As String = OpenTeamDatabase()
+        ReportAppointment("Design review", 90, "Website", "Carl Member")
+        Dim strFile As String = Path.Combine(strFolder, "entry.pdf")
+        Dim tmrSave As Timer = AnswerSaveDialog(strFile)
+        ApprovalJobs.OnFoundEntry(eAdminSections.scrSearchTSV1, Sub(f) ApprovalJobs.Item(f, "AsAdobePDFToolStripMenuItem").PerformClick())
+        tmrSave.Dispose()
+
+        Assert.True(File.Exists(strFile), "no file written")
+        Assert.StartsWith("%PDF-", File.ReadAllText(strFile))
+    End Sub
+
+    <Fact>
+    Public Sub SummaryReportIsExportedFromTheReportEditorTab()
+        ' the report tab's Export to File menu: the report's HTML, laid out at the report's width
+        Dim strFolder As String = OpenTeamDatabase()
+        ReportAppointment("Design review", 90, "Website", "Carl Member")
+        Dim strFile As String = Path.Combine(strFolder, "report.rtf")
+        Dim tmrSave As Timer = AnswerSaveDialog(strFile)
+        ApprovalJobs.OnFoundEntry(eAdminSections.ManagerReportDefaults, Sub(f)
+                                                                            CType(f.Controls.Find("tabMain", True)(0), TabControl).SelectedIndex = 2
+                                                                            ApprovalJobs.Item(f, "RichTextrtfToolStripMenuItem").PerformClick()
+                                                                        End Sub)
         tmrSave.Dispose()
 
         Assert.True(File.Exists(strFile), "no file written")

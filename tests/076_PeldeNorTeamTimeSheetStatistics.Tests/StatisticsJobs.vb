@@ -86,4 +86,62 @@ Public Class StatisticsJobs
             Assert.Contains("Carl Member|2", GridText(f))
         End Using
     End Sub
+
+    ''' <summary>Mono's save dialog: the name typed and Save clicked.</summary>
+    Private Function AnswerSaveDialog(ByVal strFile As String) As Timer
+        Dim tmr As New Timer With {.Interval = 300}
+        AddHandler tmr.Tick, Sub()
+                                 For Each d As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                     Dim fld As Reflection.FieldInfo = d.GetType().GetField("owner", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                                     If d.Visible AndAlso fld IsNot Nothing AndAlso TypeOf fld.GetValue(d) Is FileDialog Then
+                                         Dim owner As Object = fld.GetValue(d)
+                                         CType(GetType(FileDialog).GetField("fileNameComboBox", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(owner), ComboBox).Text = strFile
+                                         GetType(FileDialog).GetMethod("OnClickOpenSaveButton", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(owner, New Object() {Nothing, EventArgs.Empty})
+                                     End If
+                                 Next
+                             End Sub
+        tmr.Start()
+        Return tmr
+    End Function
+
+    <Fact>
+    Public Sub MemberSavesAViewAndOpensItFromTheViewsList()
+        Dim strConn As String = TeamDatabaseWithEntries()
+        ' the views folder the list shows: My Documents\Team TimeSheet Statistics\Views
+        Dim strViews As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "Team TimeSheet Statistics", "Views")
+        Directory.CreateDirectory(strViews)
+        Dim strFile As String = Path.Combine(strViews, "Per project " & Guid.NewGuid().ToString("N").Substring(0, 6) & ".olapreport")
+        Try
+            Using f As New frmMain
+                f.subLoadAppointmentCube(strConn, "Carl Member")
+                f.ShowReportGrid2Dimensions1Measure("", "Project", "Items")
+                Dim tmrSave As Timer = AnswerSaveDialog(strFile)
+                CType(GetType(frmMain).GetField("_tsSaveView", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), ToolStripItem).PerformClick()
+                tmrSave.Dispose()
+                Assert.True(File.Exists(strFile), "the view was not saved")
+
+                ' another layout, then the saved view picked in the list and loaded
+                f.ShowReportGrid2Dimensions1Measure("", "Reported By", "Items")
+                Assert.DoesNotContain("Website|1", GridText(f))
+                Dim tmr As New Timer With {.Interval = 200}
+                AddHandler tmr.Tick, Sub()
+                                         For Each v As frmViews In Application.OpenForms.OfType(Of frmViews)().ToList()
+                                             If Not v.Visible Then Continue For
+                                             tmr.Stop()
+                                             Dim lv As ListView = CType(v.Controls.Find("lv", True)(0), ListView)
+                                             lv.Items.Cast(Of ListViewItem)().First(Function(i) Path.GetFileName(CStr(i.Tag)) = Path.GetFileName(strFile)).Selected = True
+                                             CType(v.Controls.Find("cmdLoad", True)(0), Button).PerformClick()
+                                         Next
+                                     End Sub
+                tmr.Start()
+                CType(GetType(frmMain).GetField("_tsOpenView", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f), ToolStripItem).PerformClick()
+                tmr.Dispose()
+                Dim rows As List(Of String) = GridText(f)
+                Assert.Contains("Intranet|1", rows)
+                Assert.Contains("Website|1", rows)
+            End Using
+        Finally
+            File.Delete(strFile)
+        End Try
+    End Sub
 End Class
