@@ -197,6 +197,10 @@ ErrorHandler:
         ' dtGenerated is turned into text with the current culture's date format before the name
         ' is made valid.
         strDefaultFileName = GetValidWindowsFileName2(strReportHeader & " - By " & strCurrentUserName & " On " & dtGenerated)
+        ' The browser's report, or the editor's copy that ToHTML fills alike where the browser keeps
+        ' no DocumentText (Mono's WebBrowser).
+        Dim strBrowserHTML As String = webBrowser.DocumentText
+        If strBrowserHTML = "" Then strBrowserHTML = wwwReportEditor.HTML
 
         ' Errors raised before this point, such as from building the default name, go to the
         ' caller.
@@ -309,7 +313,7 @@ ErrorHandler:
                 ' spreadsheet.
                 Select Case tabMain.SelectedIndex
                     Case 0, 1
-                        My.Computer.FileSystem.WriteAllText(strOutputFile, webBrowser.DocumentText, False)
+                        My.Computer.FileSystem.WriteAllText(strOutputFile, strBrowserHTML, False)
                     Case 2
                         My.Computer.FileSystem.WriteAllText(strOutputFile, wwwReportEditor.HTML, False)
                     Case 3
@@ -347,7 +351,7 @@ ErrorHandler:
                 If strOutputFile <> "" Then
                     Select Case tabMain.SelectedIndex
                         Case 0, 1
-                            ExportToDOCX("PDF", strOutputFile, webBrowser.DocumentText)
+                            ExportToDOCX("PDF", strOutputFile, strBrowserHTML)
                         Case 2
                             ExportToDOCX("PDF", strOutputFile, wwwReportEditor.HTML)
                         Case 3
@@ -369,7 +373,7 @@ ErrorHandler:
                         ' For XPS, DOCX, DOC and RTF, tab 3 also uses the browser's HTML. Only PDF
                         ' and HTML have a spreadsheet path here.
                         Case 0, 1, 3
-                            ExportToDOCX("XPS", strOutputFile, webBrowser.DocumentText)
+                            ExportToDOCX("XPS", strOutputFile, strBrowserHTML)
                         Case 2
                             ExportToDOCX("XPS", strOutputFile, wwwReportEditor.HTML)
                     End Select
@@ -380,7 +384,7 @@ ErrorHandler:
                 If strOutputFile <> "" Then
                     Select Case tabMain.SelectedIndex
                         Case 0, 1, 3
-                            ExportToDOCX("DOCX", strOutputFile, webBrowser.DocumentText)
+                            ExportToDOCX("DOCX", strOutputFile, strBrowserHTML)
                         Case 2
                             ExportToDOCX("DOCX", strOutputFile, wwwReportEditor.HTML)
                     End Select
@@ -391,7 +395,7 @@ ErrorHandler:
                 If strOutputFile <> "" Then
                     Select Case tabMain.SelectedIndex
                         Case 0, 1, 3
-                            ExportToDOCX("DOC", strOutputFile, webBrowser.DocumentText)
+                            ExportToDOCX("DOC", strOutputFile, strBrowserHTML)
                         Case 2
                             ExportToDOCX("DOC", strOutputFile, wwwReportEditor.HTML)
                     End Select
@@ -404,7 +408,7 @@ ErrorHandler:
                 If strOutputFile <> "" Then
                     Select Case tabMain.SelectedIndex
                         Case 0, 1, 3
-                            ExportToDOCX("RTF", strOutputFile, webBrowser.DocumentText)
+                            ExportToDOCX("RTF", strOutputFile, strBrowserHTML)
                         Case 2
                             ExportToDOCX("RTF", strOutputFile, wwwReportEditor.HTML)
                     End Select

@@ -143,4 +143,38 @@ Public Class AddinTests
             UiThread.Run(Sub() mLicense.subMarkItem(False))
         End Try
     End Sub
+    <Fact>
+    Public Sub PublishYesterdayButton_ReportsTheCalendarItemsOfThatPeriodOnly()
+        UiThread.DialogHandler = AddressOf AnswerYes
+        Dim objYesterday As Object = Nothing
+        UiThread.Run(Sub()
+                         For Each arr In {New Object() {"Client workshop", Today.AddDays(-1)}, New Object() {"Older workshop", Today.AddDays(-2)}}
+                             Dim objAppt As Object = F.Calendar.Items.Add(Microsoft.Office.Interop.Outlook.OlItemType.olAppointmentItem)
+                             objAppt.Subject = arr(0)
+                             objAppt.Start = CDate(arr(1)).AddHours(14)
+                             objAppt.End = CDate(arr(1)).AddHours(15)
+                             objAppt.UserProperties.Add("ProjectValue", Microsoft.Office.Interop.Outlook.OlUserPropertyType.olText).Value = "Website"
+                             objAppt.UserProperties.Add("ActivityValue", Microsoft.Office.Interop.Outlook.OlUserPropertyType.olText).Value = "Workshop"
+                             objAppt.Save()
+                             If objYesterday Is Nothing Then objYesterday = objAppt
+                         Next
+                         ' the calendar shown, nothing selected: the period button reports the folder's items of yesterday
+                         F.Calendar.GetExplorer().ClearSelection()
+                         F.Control("cmdPublishYesterday").PerformClick(F.App.ActiveExplorer())
+                     End Sub)
+        ' the Client the add-in started writes the entry, then tells the add-in which ID to tag
+        Dim dt As DataTable = Nothing
+        Dim objWatch = Stopwatch.StartNew()
+        Do While objWatch.ElapsedMilliseconds < 60000
+            dt = F.ReadTable("SELECT ID, Subject, ActivityValue, Duration FROM tReportedAppointments WHERE Subject LIKE '%workshop'")
+            If dt.Rows.Count > 0 Then Exit Do
+            Threading.Thread.Sleep(500)
+        Loop
+        Dim strID As String = WaitForTag(objYesterday, Function(s) s <> "")
+        Assert.True(strID <> "", String.Join(vbLf, UiThread.SeenWindows))
+        Assert.Equal(1, dt.Rows.Count)
+        Assert.Equal("Client workshop", CStr(dt.Rows(0)("Subject")))
+        Assert.Equal(strID, CStr(dt.Rows(0)("ID")))
+        Assert.Equal(60.0, CDbl(dt.Rows(0)("Duration")))
+    End Sub
 End Class

@@ -101,6 +101,35 @@ Public Class ReportJobs
         NoErrors()
     End Sub
 
+    ''' <summary>The report's Word formats (doc, docx, rtf, xps) hand its HTML to Word.</summary>
+    <Fact>
+    Public Sub ReportExportsToWordDocument()
+        Dim strFile As String = Path.Combine(strHome, Guid.NewGuid().ToString("N") & ".docx")
+        SearchOneEntry(Sub(f) ExportReport(f, "Word20072013docxToolStripMenuItem", strFile))
+        Using zip = IO.Compression.ZipFile.OpenRead(strFile)
+            Using sr As New StreamReader(zip.GetEntry("word/document.xml").Open())
+                Assert.Contains("Design review", sr.ReadToEnd())
+            End Using
+        End Using
+        NoErrors()
+    End Sub
+
+    ''' <summary>The selected entry as XPS: Word's fixed-format export, as for PDF.</summary>
+    <Fact>
+    Public Sub SelectedEntryExportsAsXpsDocument()
+        Dim strFile As String = Path.Combine(strHome, Guid.NewGuid().ToString("N") & ".xps")
+        SearchOneEntry(Sub(f)
+                           Dim tmr = AnswerDialogs(strFile)
+                           ClickMenuItem(f, "AsXPSDocumentToolStripMenuItem")
+                           tmr.Dispose()
+                       End Sub)
+        NoErrors()
+        Using zip = IO.Compression.ZipFile.OpenRead(strFile)
+            Assert.NotNull(zip.GetEntry("FixedDocumentSequence.fdseq"))
+            Assert.Contains(zip.Entries, Function(e) e.FullName.EndsWith(".fpage") AndAlso e.Length > 0)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub ReportPrintsTheHtmlReport()
         Dim strHtml As String = ""
@@ -115,6 +144,22 @@ Public Class ReportJobs
         Assert.Contains("Design review", strHtml)
         ' the editor's print document went to the printer; on a machine without one, Mono says so
         ErrorReports.RemoveAll(Function(s) s.Contains("Search.Print_Click") AndAlso s.Contains("No printers are installed"))
+        NoErrors()
+    End Sub
+
+    ''' <summary>The list's Print button: the print template filled with the selected entry, then printed.</summary>
+    <Fact>
+    Public Sub SelectedEntryPrintsTheFilledTemplate()
+        Dim strHtml As String = ""
+        SearchOneEntry(Sub(f)
+                           Dim tmr = AnswerDialogs("", DialogResult.Cancel)
+                           ClickByName(f, "cmdPrint")
+                           tmr.Dispose()
+                           strHtml = CType(f.Controls.Find("wwwReportEditor", True)(0), Object).HTML
+                       End Sub)
+        Assert.Contains("Design review", strHtml)
+        ' the print went to the printer; on a machine without one, Mono says so
+        ErrorReports.RemoveAll(Function(s) s.Contains("Search.subPrintSelectedItems") AndAlso s.Contains("No printers are installed"))
         NoErrors()
     End Sub
 
