@@ -104,6 +104,11 @@ Public Module mMain
 267:            If CInt(Val(FieldOf(af, 8))) > 0 AndAlso DeleteItemFromSharePoint(CInt(Val(FieldOf(af, 8)))) Then subSendMessage("0")
             Case eAddInModes.InitiateContextualReply
                 ' mode|user|e-mail|store|entry|
+                ' the member's reply templates (template editor) and whether to use them (add-in's
+                ' options) are kept in the local cache, not in the team's settings list
+2675:           objTeamSettings.intUseReplyTemplate = CInt(ReadSettingFromRegistry("", "intUseReplyTemplate", "-1"))
+2676:           objTeamSettings.ReplyTemplates.FromString(ReadSettingFromRegistry("", "ReplyTemplates", ""))
+2677:           PeldeNor.TeamIssueTrackerHelper.mReplyNotifications.subLoadDefaultReplyTemplates(objTeamSettings.ReplyTemplates)
 268:            funcStartRedemption()
 269:            ReplyEmailWithKB(af(3), af(4))
 270:    End Select

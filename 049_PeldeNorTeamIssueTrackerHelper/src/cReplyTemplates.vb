@@ -7,13 +7,20 @@ Public Class cReplyTemplates
 
     Public Function GetValue(ByVal strName As String) As Object
         Dim strValue As String = ""
-        If dicList.TryGetValue(strName, strValue) Then Return strValue
+        If dicList.TryGetValue(ConvertDisplayNameToDBName(strName), strValue) Then Return strValue
         Return ""
     End Function
 
     Public Sub SetValue(ByVal strName As String, ByVal Value As Object)
-        dicList(strName) = CStr(fncNZ(Value, VariantType.String))
+        dicList(ConvertDisplayNameToDBName(strName)) = CStr(fncNZ(Value, VariantType.String))
     End Sub
+
+    ''' <summary>A display name (REPLY_MESSAGETEMPLATE_DISPLAY) gives the stored name of the same index; any other name passes through.</summary>
+    Private Function ConvertDisplayNameToDBName(ByVal strName As String) As String
+        Dim intIndex As Integer = If(REPLY_MESSAGETEMPLATE_DISPLAY Is Nothing OrElse strName = "", -1, Array.IndexOf(REPLY_MESSAGETEMPLATE_DISPLAY, strName))
+        If intIndex < 0 Then Return strName
+        Return {TEMPLATE_FILE, TEMPLATE_INLINE, TEMPLATE_URL, TEMPLATE_EMAIL_REPLY, TEMPLATE_EMAIL_TECH_REPLY}(intIndex)
+    End Function
 
     Public Sub FromString(ByVal strData As String)
 10:     On Error GoTo L0

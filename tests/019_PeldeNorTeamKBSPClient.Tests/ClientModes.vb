@@ -91,37 +91,61 @@ Public Class ClientModes
     Public Sub ReplyModeAnswersTheMailWithTheKBPickedInThePicker()
         Try
             NewTeamKBSite()
-            Dim ctx As New Microsoft.SharePoint.Client.ClientContext(TIT.mVariables.objMySettings.SharePointSettingsSiteURL)
-            Dim objItem = ctx.Web.Lists.GetByTitle("Team KB").AddItem(New Microsoft.SharePoint.Client.ListItemCreationInformation)
-            objItem("Title") = "Toner smears"
-            objItem("KBBody") = "<p>Replace the toner cartridge and run a cleaning page.</p>"
-            objItem.Update()
-            ctx.ExecuteQuery()
-            Dim app As New Outlook.Application
-            Dim ns = app.GetNamespace("MAPI")
-            Dim fld As Outlook.MAPIFolder = ns.GetDefaultFolder(Outlook.OlDefaultFolders.olFolderInbox)
-            Dim mail As Outlook.MailItem = fld.Items.Add(Outlook.OlItemType.olMailItem)
-            mail.Subject = "Prints are smeared"
-            mail.Body = "Every page has grey lines."
-            mail.SenderName = "Carl Caller"
-            mail.Save()
+            Dim objReply As Object = ReplyWithTheTonerKB()
+            Assert.StartsWith("RE:", CStr(objReply.Subject), StringComparison.OrdinalIgnoreCase)
+            Assert.Contains("Replace the toner cartridge and run a cleaning page.", CStr(objReply.HTMLBody))
+        Finally
+            CleanUp()
+        End Try
+    End Sub
 
-            UiThread.DialogHandler = Function(objForm)
-                                         If objForm.GetType().Name <> "frmSelectKB" Then Return False
-                                         ' answered once its Load (which lets other events run first) has listed the KB lists
-                                         Dim tmrLoaded As New Timer With {.Interval = 200}
-                                         AddHandler tmrLoaded.Tick, Sub()
-                                                                        If Find(Of CheckComboBoxTest.CheckedComboBox)(objForm, "cmbSharePointLists").Items.Count = 0 Then Exit Sub
-                                                                        tmrLoaded.Stop()
-                                                                        Try
-                                                                            PickTheKB(objForm, objItem.Id)
-                                                                        Catch ex As Exception
-                                                                            UiThread.SeenWindows.Add("picker not answered: " & ex.ToString())
-                                                                            objForm.Close()
-                                                                        End Try
-                                                                    End Sub
-                                         tmrLoaded.Start()
-                                         Return True
+    ''' <summary>Mode 10 then mode 3: the inline template the member edits in the template editor is the one the KB reply is written with.</summary>
+    <Fact>
+    Public Sub ReplyModeUsesTheInlineTemplateEditedInTheTemplateEditor()
+        Try
+            NewTeamKBSite()
+            EditTheInlineTemplate("<p>From the help desk, on KB_SUBJECT:</p>KB_BODY")
+            Dim strBody As String = CStr(ReplyWithTheTonerKB().HTMLBody)
+            Assert.Contains("<p>From the help desk, on Toner smears:</p>", strBody)
+            Assert.Contains("Replace the toner cartridge and run a cleaning page.", strBody)
+        Finally
+            CleanUp()
+        End Try
+    End Sub
+
+    ''' <summary>Mode 3 on a new mail, answered with the KB "Toner smears" picked in the picker (inserted as HTML): the draft the add-in is told to show.</summary>
+    Private Function ReplyWithTheTonerKB() As Object
+        Dim ctx As New Microsoft.SharePoint.Client.ClientContext(TIT.mVariables.objMySettings.SharePointSettingsSiteURL)
+        Dim objItem = ctx.Web.Lists.GetByTitle("Team KB").AddItem(New Microsoft.SharePoint.Client.ListItemCreationInformation)
+        objItem("Title") = "Toner smears"
+        objItem("KBBody") = "<p>Replace the toner cartridge and run a cleaning page.</p>"
+        objItem.Update()
+        ctx.ExecuteQuery()
+        Dim app As New Outlook.Application
+        Dim ns = app.GetNamespace("MAPI")
+        Dim fld As Outlook.MAPIFolder = ns.GetDefaultFolder(Outlook.OlDefaultFolders.olFolderInbox)
+        Dim mail As Outlook.MailItem = fld.Items.Add(Outlook.OlItemType.olMailItem)
+        mail.Subject = "Prints are smeared"
+        mail.Body = "Every page has grey lines."
+        mail.SenderName = "Carl Caller"
+        mail.Save()
+
+        UiThread.DialogHandler = Function(objForm)
+                                     If objForm.GetType().Name <> "frmSelectKB" Then Return False
+                                     ' answered once its Load (which lets other events run first) has listed the KB lists
+                                     Dim tmrLoaded As New Timer With {.Interval = 200}
+                                     AddHandler tmrLoaded.Tick, Sub()
+                                                                    If Find(Of CheckComboBoxTest.CheckedComboBox)(objForm, "cmbSharePointLists").Items.Count = 0 Then Exit Sub
+                                                                    tmrLoaded.Stop()
+                                                                    Try
+                                                                        PickTheKB(objForm, objItem.Id)
+                                                                    Catch ex As Exception
+                                                                        UiThread.SeenWindows.Add("picker not answered: " & ex.ToString())
+                                                                        objForm.Close()
+                                                                    End Try
+                                                                End Sub
+                                     tmrLoaded.Start()
+                                     Return True
                                      End Function
             Dim fncHandedBack As Func(Of String) = ListenAsTheAddin()
             ' as the add-in's ReplyEmailWithKB2 builds it: mode|user|e-mail|store|entry|
@@ -130,13 +154,8 @@ Public Class ClientModes
             Dim strSeen As String = String.Join(vbLf, UiThread.SeenWindows)
             Assert.True(strHandedBack <> "", "nothing handed back: " & strSeen)
             ' "display the draft mail|its entry ID|"
-            Dim objReply As Object = ns.GetItemFromID(Split(strHandedBack, "|")(1), ns.GetDefaultFolder(Outlook.OlDefaultFolders.olFolderDrafts).StoreID)
-            Assert.StartsWith("RE:", CStr(objReply.Subject), StringComparison.OrdinalIgnoreCase)
-            Assert.Contains("Replace the toner cartridge and run a cleaning page.", CStr(objReply.HTMLBody))
-        Finally
-            CleanUp()
-        End Try
-    End Sub
+            Return ns.GetItemFromID(Split(strHandedBack, "|")(1), ns.GetDefaultFolder(Outlook.OlDefaultFolders.olFolderDrafts).StoreID)
+    End Function
 
     ''' <summary>The person ticks the team's KB list, searches, clicks the article and inserts it as HTML.</summary>
     Private Shared Sub PickTheKB(objForm As Form, intID As Integer)
@@ -158,23 +177,27 @@ Public Class ClientModes
     Public Sub ReplyTemplatesModeSavesTheEditedTemplate()
         Try
             NewTeamKBSite()
-            UiThread.DialogHandler = Function(objForm)
-                                         If objForm.GetType().Name <> "frmTemplates" Then Return False
-                                         ' the person picks the second template (KB inline), writes it, saves
-                                         Find(Of ComboBox)(objForm, "cmbTemplate").SelectedIndex = 1
-                                         Dim objEditor As Object = Find(Of Control)(objForm, "HTMLEditor")
-                                         objEditor.HTML = "<p>Dear KB_SENDER_NAME, see KB_ID below.</p>"
-                                         CType(objForm.GetType().GetProperty("cmdSave", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public).GetValue(objForm), ToolStripButton).PerformClick()
-                                         Return True
-                                     End Function
-            ' as the add-in's LoadTeamDataSourcePanel(ReplyTemplates) builds it: mode|user|e-mail|
-            UiThread.Run(Sub() PeldeNor.TeamKBSPClient.mMain.RunCommand("10|" & strUser))
+            EditTheInlineTemplate("<p>Dear KB_SENDER_NAME, see KB_ID below.</p>")
             Dim objSaved As New TIT.cReplyTemplates
             objSaved.FromString(TIT.mCommonCodes.ReadSettingFromRegistry("", "ReplyTemplates", ""))
             Assert.True(objSaved.dicList.Values.Contains("<p>Dear KB_SENDER_NAME, see KB_ID below.</p>"), String.Join(vbLf, UiThread.SeenWindows) & vbLf & String.Join(vbLf, objSaved.dicList.Keys))
         Finally
             CleanUp()
         End Try
+    End Sub
+
+    ''' <summary>Mode 10: the person picks the second template (KB inline) in the editor, writes it and saves.</summary>
+    Private Shared Sub EditTheInlineTemplate(strHTML As String)
+        UiThread.DialogHandler = Function(objForm)
+                                     If objForm.GetType().Name <> "frmTemplates" Then Return False
+                                     Find(Of ComboBox)(objForm, "cmbTemplate").SelectedIndex = 1
+                                     Dim objEditor As Object = Find(Of Control)(objForm, "HTMLEditor")
+                                     objEditor.HTML = strHTML
+                                     CType(objForm.GetType().GetProperty("cmdSave", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public).GetValue(objForm), ToolStripButton).PerformClick()
+                                     Return True
+                                 End Function
+        ' as the add-in's LoadTeamDataSourcePanel(ReplyTemplates) builds it: mode|user|e-mail|
+        UiThread.Run(Sub() PeldeNor.TeamKBSPClient.mMain.RunCommand("10|" & strUser))
     End Sub
 
     ''' <summary>The licence rule: once the team's trial is over, the client opens no job (here the template editor) and saves nothing.</summary>
