@@ -34,6 +34,11 @@ Namespace My.Resources
             Return "<html><body style=""font-family:Segoe UI,Arial;font-size:10pt""><p>Dear TIT_CALLER_NAME,</p><p>" & strIntro & "</p><p>Ticket TIT_TICKET_ID: TIT_SUBJECT</p></body></html>"
         End Function
 
+        ' a reply with a KB article: cKB fills the KB_ placeholders, KB_BODY with the article (or its link)
+        Private Function KBReply(ByVal strIntro As String, ByVal strArticle As String) As String
+            Return "<html><body style=""font-family:Segoe UI,Arial;font-size:10pt""><p>Dear KB_SENDER_NAME,</p><p>" & strIntro & "</p><p>KB #KB_ID: KB_SUBJECT</p>" & strArticle & "</body></html>"
+        End Function
+
         Public ReadOnly Property NOTIFY_CALLER_ON_NEW_TICKET As String
             Get
                 Return Notice("Your request has been received", "Thank you, TIT_CALLER_NAME. We have logged your request as ticket TIT_TICKET_ID and will respond by TIT_RESPONSE_DATE.")
@@ -146,17 +151,17 @@ Namespace My.Resources
         End Property
         Public ReadOnly Property TEMPLATE_FILE As String
             Get
-                Return Reply("Please find the answer to your question attached.")
+                Return KBReply("Please find the answer to your question attached.", "")
             End Get
         End Property
         Public ReadOnly Property TEMPLATE_INLINE As String
             Get
-                Return Reply("Please find the answer to your question below.")
+                Return KBReply("Please find the answer to your question below.", "KB_BODY")
             End Get
         End Property
         Public ReadOnly Property TEMPLATE_URL As String
             Get
-                Return Reply("The answer to your question is published here:")
+                Return KBReply("The answer to your question is published here:", "<p>KB_BODY</p>")
             End Get
         End Property
 
