@@ -280,7 +280,7 @@ Namespace RadarSoft.WinForms
             If objCube Is Nothing OrElse Not objCube.Active OrElse objCube.Table Is Nothing Then Return p
             Dim dicRows As New Dictionary(Of String, TPivotTuple), dicCols As New Dictionary(Of String, TPivotTuple)
             Dim dicBuckets As New Dictionary(Of String, List(Of Object))
-            For Each r As DataRow In objCube.Table.Rows
+            For Each r As DataRow In objCube.ActiveTable.Rows
                 If r.RowState = DataRowState.Deleted Then Continue For
                 Dim rt As TPivotTuple = MakeTuple(AxesLayout.RowAxis, r)
                 Dim ct As TPivotTuple = MakeTuple(AxesLayout.ColumnAxis, r)

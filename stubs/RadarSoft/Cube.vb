@@ -16,6 +16,7 @@ Namespace RadarSoft.WinForms
         Public Property DefaultFormat As String = ""
         Public Property IsCalculated As Boolean
         Friend Table As DataTable
+        Friend CalculatedType As Type
     End Class
 
     ''' <summary>A hierarchy of the cube: members from a column (or a date part of it), or a
@@ -137,6 +138,7 @@ Namespace RadarSoft.WinForms.Desktop
 
         Private objDataSource As Object
         Private blnActive As Boolean
+        Private tblActive As DataTable
 
         Public Property DataSource As Object
             Get
@@ -144,6 +146,7 @@ Namespace RadarSoft.WinForms.Desktop
             End Get
             Set(value As Object)
                 objDataSource = value
+                tblActive = Nothing
                 If value Is Nothing Then
                     Measures.Clear()
                     Dimensions.Clear()
@@ -163,6 +166,15 @@ Namespace RadarSoft.WinForms.Desktop
             End Get
         End Property
 
+        ''' <summary>The rows the grids and charts read while the cube is active: the table itself, or
+        ''' (with calculated measures) the copy of it that holds their columns.</summary>
+        Friend ReadOnly Property ActiveTable As DataTable
+            Get
+                If tblActive IsNot Nothing Then Return tblActive
+                Return Table
+            End Get
+        End Property
+
         ''' <summary>Activating computes the calculated fields and tells the grids and charts bound to
         ''' the cube to rebuild.</summary>
         Public Property Active As Boolean
@@ -172,20 +184,24 @@ Namespace RadarSoft.WinForms.Desktop
             Set(value As Boolean)
                 If value AndAlso Table Is Nothing Then Throw New InvalidOperationException("The cube has no data source.")
                 blnActive = value
+                tblActive = Nothing
                 If value Then CalculateFields()
                 RaiseEvent StructureChanged(Me, EventArgs.Empty)
             End Set
         End Property
 
+        ''' <summary>With calculated measures, copies the table, adds their columns to the copy and
+        ''' lets the OnCalculateField handler fill them row by row; the caller's table is left as it is.</summary>
         Private Sub CalculateFields()
-            Dim blnAny As Boolean = False
+            If Not Measures.Any(Function(m) m.IsCalculated) Then Return
+            Dim tbl As DataTable = Table.Copy()
             For Each m As TCubeMeasure In Measures
-                If m.IsCalculated Then blnAny = True
+                If m.IsCalculated AndAlso Not tbl.Columns.Contains(m.SourceColumn) Then tbl.Columns.Add(m.SourceColumn, If(m.CalculatedType, GetType(Double)))
             Next
-            If Not blnAny Then Return
-            For Each r As DataRow In Table.Rows
-                RaiseEvent OnCalculateField(Me, New TCalculateFieldArgs(r))
+            For Each r As DataRow In tbl.Rows
+                If r.RowState <> DataRowState.Deleted Then RaiseEvent OnCalculateField(Me, New TCalculateFieldArgs(r))
             Next
+            tblActive = tbl
         End Sub
 
         Private Function CheckColumn(ByVal tbl As DataTable, ByVal strColumn As String) As DataTable
@@ -203,12 +219,14 @@ Namespace RadarSoft.WinForms.Desktop
             Return m
         End Function
 
-        ''' <summary>Adds a column of the given type to the table; its values come from the
-        ''' OnCalculateField handler when the cube is activated.</summary>
+        ''' <summary>A measure of the given type whose values come from the OnCalculateField handler
+        ''' when the cube is activated; its column is made in the cube's copy of the table only.</summary>
         Public Function AddCalculatedMeasure(ByVal tbl As DataTable, ByVal tType As Type, ByVal strDisplayName As String) As TCubeMeasure
-            If Not tbl.Columns.Contains(strDisplayName) Then tbl.Columns.Add(strDisplayName, tType)
-            Dim m As TCubeMeasure = AddMeasure(tbl, strDisplayName, strDisplayName)
-            m.IsCalculated = True
+            If tbl Is Nothing Then tbl = Table
+            If tbl Is Nothing Then Throw New ArgumentNullException("tbl")
+            Dim m As New TCubeMeasure With {.DisplayName = strDisplayName, .SourceColumn = strDisplayName, .Table = tbl, .IsCalculated = True, .CalculatedType = tType}
+            If objDataSource Is Nothing Then objDataSource = tbl
+            Measures.Add(m)
             Return m
         End Function
 
@@ -279,7 +297,7 @@ Namespace RadarSoft.WinForms.Desktop
         End Sub
 
         Private Sub WriteCube(ByVal s As Stream)
-            Dim tbl As DataTable = Table
+            Dim tbl As DataTable = ActiveTable
             If tbl Is Nothing Then Throw New InvalidOperationException("The cube has no data.")
             If tbl.TableName = "" Then tbl.TableName = "Table"
             Dim xs As New XmlWriterSettings With {.Indent = True}
@@ -335,8 +353,14 @@ Namespace RadarSoft.WinForms.Desktop
             Measures.Clear()
             Dimensions.Clear()
             objDataSource = tbl
+            tblActive = Nothing
             For Each e As XmlElement In root.SelectNodes("Measures/Measure")
-                Dim m As TCubeMeasure = AddMeasure(tbl, e.GetAttribute("Column"), e.GetAttribute("DisplayName"))
+                Dim m As TCubeMeasure
+                If e.GetAttribute("Calculated") = "True" AndAlso Not tbl.Columns.Contains(e.GetAttribute("Column")) Then
+                    m = AddCalculatedMeasure(tbl, GetType(Double), e.GetAttribute("DisplayName"))
+                Else
+                    m = AddMeasure(tbl, e.GetAttribute("Column"), e.GetAttribute("DisplayName"))
+                End If
                 m.AggregateFunction = CType([Enum].Parse(GetType(TFunction), e.GetAttribute("Function")), TFunction)
                 m.DefaultFormat = e.GetAttribute("Format")
                 m.IsCalculated = (e.GetAttribute("Calculated") = "True")

@@ -110,6 +110,8 @@ Public Class StatisticsJobs
         ' the views folder the list shows: My Documents\Team TimeSheet Statistics\Views
         Dim strViews As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments), "Team TimeSheet Statistics", "Views")
         Directory.CreateDirectory(strViews)
+        ' Mono's file dialog starts on the desktop and stops on a message when that folder is missing
+        Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory))
         Dim strFile As String = Path.Combine(strViews, "Per project " & Guid.NewGuid().ToString("N").Substring(0, 6) & ".olapreport")
         Try
             Using f As New frmMain

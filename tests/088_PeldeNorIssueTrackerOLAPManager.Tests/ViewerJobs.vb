@@ -80,6 +80,9 @@ Public Class ViewerJobs
             Assert.Equal({"E-mail|1", "LAN|1", "Printer|2", "Grand Total|4"}, GridRows(v))
             dlg.Views.Enqueue("Cases6") : Click(v, "tsPredefinedViews") ' Status - Time Spent
             Assert.Equal({"Open|3.5", "Resolved|1.5", "Grand Total|5"}, GridRows(v))
+            ' the calculated measure stands once, and not again as a custom field of tblTable
+            Dim grid = CType(v.Controls.Find("TolapGrid1", True)(0), RadarSoft.WinForms.Grid.TOLAPGrid)
+            Assert.Equal({1, 0}, {grid.Measures.Where(Function(m) m.DisplayName = "Average Time Spent").Count(), grid.Dimensions.Where(Function(d) d.DisplayName = "Custom Fields").SelectMany(Function(d) d.Hierarchies).Count(Function(h) h.DisplayName = "Average Time Spent")})
             Assert.Empty(dlg.Seen)
         End Using
     End Sub
