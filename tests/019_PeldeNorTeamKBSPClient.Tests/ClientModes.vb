@@ -200,6 +200,35 @@ Public Class ClientModes
         UiThread.Run(Sub() PeldeNor.TeamKBSPClient.mMain.RunCommand("10|" & strUser))
     End Sub
 
+    ''' <summary>Mode 10: Reset to Original, confirmed, puts the shipped default of the chosen template (KB inline) back in the editor.</summary>
+    <Fact>
+    Public Sub ReplyTemplatesModeResetGivesBackTheDefaultTemplate()
+        Try
+            NewTeamKBSite()
+            Dim strAfterReset As String = Nothing
+            UiThread.DialogHandler = Function(objForm)
+                                         If objForm.GetType().Name = "frmTemplates" Then
+                                             Find(Of ComboBox)(objForm, "cmbTemplate").SelectedIndex = 1
+                                             Dim objEditor As Object = Find(Of Control)(objForm, "HTMLEditor")
+                                             objEditor.HTML = "<p>mine</p>"
+                                             CType(objForm.GetType().GetProperty("cmdReset", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public).GetValue(objForm), ToolStripButton).PerformClick()
+                                             strAfterReset = CStr(objEditor.HTML)
+                                             objForm.Close()
+                                             Return True
+                                         End If
+                                         ' the confirmation: OK
+                                         Dim objOK As Button = objForm.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = "OK")
+                                         If objOK Is Nothing Then Return False
+                                         objOK.PerformClick()
+                                         Return True
+                                     End Function
+            UiThread.Run(Sub() PeldeNor.TeamKBSPClient.mMain.RunCommand("10|" & strUser))
+            Assert.Contains("KB_BODY", strAfterReset)
+        Finally
+            CleanUp()
+        End Try
+    End Sub
+
     ''' <summary>The licence rule: once the team's trial is over, the client opens no job (here the template editor) and saves nothing.</summary>
     <Fact>
     Public Sub ExpiredTrial_ReplyTemplatesModeOpensNothing()
