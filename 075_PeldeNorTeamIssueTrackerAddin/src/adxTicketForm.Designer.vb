@@ -1127,7 +1127,7 @@ Partial Class adxTicketForm
         '
         Me.dtpDueDate.Dock = System.Windows.Forms.DockStyle.Fill
         Me.dtpDueDate.Font = New System.Drawing.Font("Tahoma", 8.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.dtpDueDate.Format = System.Windows.Forms.DateTimePickerFormat.Custom
+        Me.dtpDueDate.Format = System.Windows.Forms.DateTimePickerFormat.[Short]
         Me.dtpDueDate.Location = New System.Drawing.Point(0, 1)
         Me.dtpDueDate.Margin = New System.Windows.Forms.Padding(0, 1, 1, 0)
         Me.dtpDueDate.Name = "dtpDueDate"

@@ -23,7 +23,8 @@ Partial Public Class adxTicketForm
 50:         ouiPostItem = Me.InspectorObj.CurrentItem
 60:     End If
 70:     If ouiPostItem Is Nothing Then Exit Sub
-80:     blnNewEmptyCase = (ouiPostItem.EntryID & "" = "")
+        ' a raised ticket the client opens for editing is shown before it is saved: not a new case
+80:     blnNewEmptyCase = (ouiPostItem.EntryID & "" = "") And CStr(funcGetUserDefinedFieldValue(ouiPostItem.UserProperties, "Ticket.ID", VariantType.String, "") & "") = ""
 90:     objFields = ouiPostItem.UserProperties
 100:    LoadDataToForm()
 110:    Exit Sub
@@ -199,7 +200,8 @@ L1:
 80:     frmForm.TechniciansList = CurrentTechs
 90:     If frmForm.ShowDialog = DialogResult.OK Then
 100:        Dim newTechs As New cSingleList
-110:        newTechs.FromString(frmForm.strTechnicians)
+        ' the picker joins the ticked technicians with ":"
+110:        newTechs.FromString(frmForm.strTechnicians, ":")
 120:        RemoveExistingTechsFromList()
 130:        For Each strTech As String In newTechs.dicList.Values
 140:            If Not lbTechnicians.Items.Contains(strTech) Then lbTechnicians.Items.Add(strTech)

@@ -84,11 +84,11 @@ EH:
 30:     If objConfiguredList Is Nothing Then Exit Sub
 40:     objSelectedConfigureList = objConfiguredList
 50:     Dim strWhere As String = ""
-60:     Dim strEmailField As String = mSharePoint.GetSharePointFieldName("CallerEmail")
+60:     Dim strEmailField As String = mSharePoint.GetSharePointFieldName("SenderEmailAddress")
 70:     Select Case cmbRelatedCaseFilter.SelectedIndex
             Case 1
 80:             If Trim(cmbCompany.Text) = "" Then Exit Sub
-90:             strWhere = mSharePoint.getQueryXMLLogicalOperator(mSharePoint.GetSharePointFieldName("CallerCompany"), Trim(cmbCompany.Text), "Text", "Eq", False)
+90:             strWhere = mSharePoint.getQueryXMLLogicalOperator(mSharePoint.GetSharePointFieldName("SenderCompanyName"), Trim(cmbCompany.Text), "Text", "Eq", False)
 100:        Case 2
 110:            If InStr(txtCallerEmail.Text, "@") = 0 Then Exit Sub
 120:            strWhere = mSharePoint.getQueryXMLLogicalOperator(strEmailField, Mid(Trim(txtCallerEmail.Text), InStr(Trim(txtCallerEmail.Text), "@")), "Text", "Contains", False)
@@ -103,7 +103,7 @@ EH:
 210:    Dim objConnection As cSharePointConnection = mSharePoint.ConnectToSharePointListCommonCode(mSharePoint.OperationMode.ConfigureList)
 220:    If objConnection Is Nothing Then Exit Sub
 230:    Dim strDueField As String = mSharePoint.GetSharePointFieldName("DueDate")
-240:    Dim strTechField As String = mSharePoint.GetSharePointFieldName("Technicians")
+240:    Dim strTechField As String = mSharePoint.GetSharePointFieldName("AssignTo")
 250:    Dim lstFields As New List(Of String) From {"ID", "Created", "Title"}
 260:    If strDueField <> "" Then lstFields.Add(strDueField)
 270:    If strTechField <> "" Then lstFields.Add(strTechField)
@@ -134,7 +134,7 @@ EH:
 10:     On Error GoTo EH
 20:     tvKB.Nodes.Clear()
 30:     If objTeamSettings.KBListSiteURL = "" Then Exit Sub
-40:     Dim objConnection As cSharePointConnection = mSharePoint.ConnectToSharePointListCommonCode(mSharePoint.OperationMode.ActivityGroup)
+40:     Dim objConnection As cSharePointConnection = mSharePoint.ConnectToSharePointListCommonCode(mSharePoint.OperationMode.KBMode)
 50:     If objConnection Is Nothing Then Exit Sub
 60:     Dim blnAuthenticated As Boolean
 70:     Dim colItems As IEnumerable(Of ListItem) = objConnection.GetListItems(New List(Of String) From {"ID", "Title"}, "", blnAuthenticated)

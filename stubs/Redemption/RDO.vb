@@ -58,7 +58,7 @@ Namespace Redemption
 
     ''' <summary>A MAPI session: the profile's stores plus the .pst files added to it.</summary>
     <ComVisible(True), ProgId("Redemption.RDOSession")>
-    Public Class RDOSession
+    Partial Public Class RDOSession
         Private m_LoggedOn As Boolean
         Private m_PstStore As StoreData
         Friend ReadOnly App As New Outlook.Application()

@@ -99,4 +99,33 @@ Public Class ClientJobs
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Action mode 10 (the ticket form's "E-mail caller"): a reply to the ticket's caller is opened,
+    ''' its subject carrying the ticket code.
+    ''' </summary>
+    <Fact>
+    Public Sub ReplyToCallerOpensAMailToTheTicketsCaller()
+        Using site As New TestSite
+            Environment.SetEnvironmentVariable("MAILSTORE_ROOT", IO.Path.Combine(site.StoreRoot, "mail"))
+            Dim objConnection As New cSharePointConnection With {.ServerPath = site.SiteUrl, .ListName = "Tickets"}
+            Assert.True(objConnection.AddNewFields(New Collection From {mSharePoint.NewFieldSP(False, "TITCallerEmail", Microsoft.SharePoint.Client.FieldType.Text)}))
+            objSelectedConfigureList = objTeamSettings.GetCommonConfigureListFromKey(site.ListKey)
+            objSelectedConfigureList.Mappings.dicList.Add("SenderEmailAddress", New cMapping With {.OutlookField = "SenderEmailAddress", .SharePointField = "TITCallerEmail"})
+            Dim ctx As New Microsoft.SharePoint.Client.ClientContext(site.SiteUrl)
+            Dim objItem As Microsoft.SharePoint.Client.ListItem = ctx.Web.Lists.GetByTitle("Tickets").GetItemById(site.TicketIDs(0))
+            objItem("TITCallerEmail") = "ann@example.com"
+            objItem.Update()
+            ctx.ExecuteQuery()
+            mOutlookCode.oua = New Microsoft.Office.Interop.Outlook.Application()
+            mOutlookCode.ounCurrNameSpace = mOutlookCode.oua.GetNamespace("MAPI")
+
+            mMain.ReplyToCallerOfTicketOperation(site.TicketIDs(0))
+
+            Dim objReply As Object = mOutlookCode.oua.Inspectors(mOutlookCode.oua.Inspectors.Count).CurrentItem
+            Assert.Equal("ann@example.com", CStr(objReply.To))
+            Assert.StartsWith("Re: Printer jams on floor 2", CStr(objReply.Subject))
+            Assert.Contains("HD-" & site.TicketIDs(0), CStr(objReply.Subject))
+        End Using
+    End Sub
+
 End Class

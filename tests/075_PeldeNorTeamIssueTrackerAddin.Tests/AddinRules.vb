@@ -62,20 +62,28 @@ Public Class AddinRules
         mMain.strLastPipeMessage = ""
         Dim objThread As New Threading.Thread(AddressOf PipeServer.createPipeServer) With {.IsBackground = True}
         objThread.Start()
-        Dim strAnswer As String = "Ticket #7 successfully removed from 'helpdesk-tickets'!"
-        Dim dtUntil As Date = Date.Now.AddSeconds(20)
-        Do
-            mCommonCodes.subSendMessage(strAnswer)
-            Threading.Thread.Sleep(300)
-        Loop Until mMain.strLastPipeMessage = strAnswer OrElse Date.Now > dtUntil
-        Assert.Equal(strAnswer, mMain.strLastPipeMessage)
-        ' the listener serves the next program too
-        dtUntil = Date.Now.AddSeconds(20)
-        Do
+        Try
+            Dim strAnswer As String = "Ticket #7 successfully removed from 'helpdesk-tickets'!"
+            Dim dtUntil As Date = Date.Now.AddSeconds(20)
+            Do
+                mCommonCodes.subSendMessage(strAnswer)
+                Threading.Thread.Sleep(300)
+            Loop Until mMain.strLastPipeMessage = strAnswer OrElse Date.Now > dtUntil
+            Assert.Equal(strAnswer, mMain.strLastPipeMessage)
+            ' the listener serves the next program too
+            dtUntil = Date.Now.AddSeconds(20)
+            Do
+                mCommonCodes.subSendMessage("555")
+                Threading.Thread.Sleep(300)
+            Loop Until mMain.strLastPipeMessage = "555" OrElse Date.Now > dtUntil
+            Assert.Equal("555", mMain.strLastPipeMessage)
+        Finally
+            ' the listener ends, so that the answers of programs started by later tests (a popup on
+            ' this thread) do not reach this process
+            objThread.Abort()
             mCommonCodes.subSendMessage("555")
-            Threading.Thread.Sleep(300)
-        Loop Until mMain.strLastPipeMessage = "555" OrElse Date.Now > dtUntil
-        Assert.Equal("555", mMain.strLastPipeMessage)
+            objThread.Join(5000)
+        End Try
     End Sub
 
     ''' <summary>A number from the admin or client (settings saved) reloads the team settings from the registry cache; a notice or a SharePoint action code does not.</summary>
