@@ -373,7 +373,7 @@ Partial Class adxKBForm
         Me.cbRight.Appearance = System.Windows.Forms.Appearance.Button
         Me.cbRight.Dock = System.Windows.Forms.DockStyle.Fill
         Me.cbRight.ImageAlign = System.Drawing.ContentAlignment.MiddleRight
-        Me.cbRight.ImageKey = "FormRight"
+        Me.cbRight.ImageIndex = 1
         Me.cbRight.ImageList = Me.ilKB
         Me.cbRight.Location = New System.Drawing.Point(72, 0)
         Me.cbRight.Margin = New System.Windows.Forms.Padding(0)
@@ -390,7 +390,7 @@ Partial Class adxKBForm
         Me.cbLeft.Appearance = System.Windows.Forms.Appearance.Button
         Me.cbLeft.Dock = System.Windows.Forms.DockStyle.Fill
         Me.cbLeft.ImageAlign = System.Drawing.ContentAlignment.MiddleRight
-        Me.cbLeft.ImageKey = "FormLeft"
+        Me.cbLeft.ImageIndex = 0
         Me.cbLeft.ImageList = Me.ilKB
         Me.cbLeft.Location = New System.Drawing.Point(46, 0)
         Me.cbLeft.Margin = New System.Windows.Forms.Padding(0)

@@ -221,7 +221,7 @@ L0:
         ' to the SharePoint list.
 
 40:     On Error Resume Next
-50:     ouiPostItem.Close(Outlook.OlInspectorClose.olSave)
+50:     CType(ouiCurrInspector, Outlook._Inspector).Close(Outlook.OlInspectorClose.olSave)
 60:     If Err.Number <> 0 Then
 70:         ouiPostItem.Close(Outlook.OlInspectorClose.olDiscard)
 80:     End If

@@ -61,7 +61,7 @@ Partial Public Class adxTicketForm
 290:    subAddListsToComboBox()
 300:    SetupCaptions()
 
-310:    If TicketMode = mSharePoint.eTicketMode.ClosedTicket Then
+310:    If TicketMode = mSharePoint.eTicketMode.EditTicket Then
 320:        If objTeamSettings.intAllowRejectWorkflow Then
 330:            panelReject.Visible = True
 340:            PanelColorReject.Visible = True
@@ -253,7 +253,7 @@ Partial Public Class adxTicketForm
 
 1790:   On Error GoTo L0
 
-1800:   If TicketMode = mSharePoint.eTicketMode.ClosedTicket Then
+1800:   If TicketMode = mSharePoint.eTicketMode.EditTicket Then
 1810:       txtPrefix.Text = mCommonCodes.fncNZ(mOutlookCode.funcGetUserDefinedFieldValue(objFields, "Ticket.PrefixCodeID", VariantType.String, ""), VariantType.Char)
 1820:       tbDateCreated.Text = mOutlookCode.funcGetUserDefinedFieldValue(objFields, "Ticket.CreatedOn", VariantType.Date, "") & " (" & mCommonCodes.fncNZ(mOutlookCode.funcGetUserDefinedFieldValue(objFields, "Ticket.Author", VariantType.String, ""), VariantType.Char) & ")"
 1830:       tbLastModified.Text = mOutlookCode.funcGetUserDefinedFieldValue(objFields, "Ticket.Modified", VariantType.Date, "") & " (" & mCommonCodes.fncNZ(mOutlookCode.funcGetUserDefinedFieldValue(objFields, "Ticket.Editor", VariantType.String, ""), VariantType.Char) & ")"

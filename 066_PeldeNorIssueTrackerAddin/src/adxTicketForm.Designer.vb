@@ -1935,7 +1935,7 @@ Partial Class adxTicketForm
         Me.cbRight.Appearance = System.Windows.Forms.Appearance.Button
         Me.cbRight.Dock = System.Windows.Forms.DockStyle.Top
         Me.cbRight.ImageAlign = System.Drawing.ContentAlignment.MiddleRight
-        Me.cbRight.ImageKey = "FormRight"
+        Me.cbRight.ImageIndex = 35
         Me.cbRight.ImageList = Me.il
         Me.cbRight.Location = New System.Drawing.Point(81, 0)
         Me.cbRight.Margin = New System.Windows.Forms.Padding(0)
@@ -1952,7 +1952,7 @@ Partial Class adxTicketForm
         Me.cbLeft.Appearance = System.Windows.Forms.Appearance.Button
         Me.cbLeft.Dock = System.Windows.Forms.DockStyle.Top
         Me.cbLeft.ImageAlign = System.Drawing.ContentAlignment.MiddleRight
-        Me.cbLeft.ImageKey = "FormLeft"
+        Me.cbLeft.ImageIndex = 34
         Me.cbLeft.ImageList = Me.il
         Me.cbLeft.Location = New System.Drawing.Point(0, 0)
         Me.cbLeft.Margin = New System.Windows.Forms.Padding(0)

@@ -23,7 +23,8 @@ PROC_ERR:
     ''' text is a message for the user.
     '''  1 (the client synchronised the settings), 555 (a program saved them): re-read the cache,
     '''    the ribbon and the breach timer.
-    '''  4 a draft the client saved (entry ID in Drafts, or a .msg file): shown to the user.
+    '''  2, 3, 4 a ticket post, a KB post or a draft the client saved (.msg file, or entry ID in
+    '''    Drafts): shown to the user.
     '''  5 hand-off file "StoreID|EntryID|Techs": the technician field of the mail's view.
     '''  8 "PREFIX-ID|techs": the ticket is complete; its due-date appointments leave the
     '''    technicians' calendars.
@@ -47,7 +48,7 @@ PROC_ERR:
 80:             objTeamSettings.ReadSettingsFromLocalCache()
 90:             RefreshRibbonControls()
 100:            ReloadBreachCheck()
-            Case 4
+            Case 2, 3, 4
 110:            DisplaySavedItem(arrParts(1))
             Case 5
 120:            TagProccessedEmailTechsOutlookView(iMsg)
@@ -134,6 +135,8 @@ PROC_ERR:
 140:    ElseIf UBound(arrParts) >= 6 Then
 150:        strTechs = arrParts(6)
 160:    End If
+        ' A ticket raised from a post of its own (no source mail) leaves no mail to tag.
+165:    If arrParts(0) = "" Then Exit Sub
 170:    Dim objItem As Object = ounCurrNameSpace.GetItemFromID(arrParts(0), arrParts(1))
 180:    If objItem Is Nothing Then Exit Sub
 190:    SaveResponseFlagToOutlookItem(objItem, objConfiguredList, arrParts(4), CInt(arrParts(2)), blnNewIssue, blnOpenInBrowser, strTechs)

@@ -80,6 +80,35 @@ Namespace LocalMailStore
             d.SetProp("To", JoinRecipients(d, 1))
             d.SetProp("CC", JoinRecipients(d, 2))
             d.SetProp("BCC", JoinRecipients(d, 3))
+            ReadUserProps(d, m)
+        End Sub
+
+        ''' <summary>
+        ''' The item's user properties and message class, kept in the .msg as Outlook keeps them (named
+        ''' properties, which MsgKit writes by number only): here one private string property holding
+        ''' them as the store's XML.
+        ''' </summary>
+        Private Const USERPROPS_ID As String = "6A01"
+
+        Private Sub ReadUserProps(d As ItemData, m As MsgReader.Outlook.Storage.Message)
+            Dim strXml = TryCast(m.GetMapiProperty(USERPROPS_ID), String)
+            If String.IsNullOrEmpty(strXml) Then Exit Sub
+            Dim x = ItemData.FromXml(System.Xml.Linq.XElement.Parse(strXml))
+            d.MessageClass = x.MessageClass
+            d.UserProps.AddRange(x.UserProps)
+        End Sub
+
+        Private Sub WriteUserProps(d As ItemData, ms As MemoryStream)
+            Dim x As New ItemData With {.MessageClass = d.MessageClass}
+            x.UserProps.AddRange(d.UserProps)
+            Dim b = System.Text.Encoding.Unicode.GetBytes(x.ToXml().ToString())
+            ms.Position = 0
+            Using root = OpenMcdf.RootStorage.Open(ms, OpenMcdf.StorageModeFlags.LeaveOpen)
+                Using st = root.CreateStream("__substg1.0_" & USERPROPS_ID & "001F")
+                    st.Write(b, 0, b.Length)
+                End Using
+                root.Flush(True)
+            End Using
         End Sub
 
         Private Function ItemFromEmbedded(em As MsgReader.Outlook.Storage.Message) As ItemData
@@ -174,7 +203,15 @@ Namespace LocalMailStore
                     em.Attachments.Add(ms, If(a.FileName <> "", a.FileName, "attachment" & k), -1, a.ContentId <> "", If(a.ContentId = "", Nothing, a.ContentId))
                     k += 1
                 Next
-                em.Save(s)
+                If d.UserProps.Count = 0 AndAlso d.MessageClass = "IPM.Note" Then
+                    em.Save(s)
+                Else
+                    Using ms As New MemoryStream()
+                        em.Save(ms)
+                        WriteUserProps(d, ms)
+                        ms.WriteTo(s)
+                    End Using
+                End If
             End Using
         End Sub
 

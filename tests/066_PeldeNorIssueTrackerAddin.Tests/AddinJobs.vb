@@ -7,7 +7,7 @@ Imports Outlook = Microsoft.Office.Interop.Outlook
 ''' of the main window, the answers of the programs over the pipe, the breach timer), then the
 ''' rules they rest on.
 ''' </summary>
-Public Class AddinJobs
+Partial Public Class AddinJobs
     Implements IClassFixture(Of AddinFixture)
 
     Private ReadOnly F As AddinFixture
