@@ -143,6 +143,10 @@ ErrHand:
             Exit Sub
         End If
 40:     strReportFileName = GetValidWindowsFileName2(strReportHeader & " - By " & strCurrentUserName & " On " & dtGenerated)
+        ' The browser's report, or the editor's copy that ToHTML fills alike where the browser keeps
+        ' no DocumentText (Mono's WebBrowser).
+        Dim strBrowserHTML As String = webBrowser.DocumentText
+        If strBrowserHTML = "" Then strBrowserHTML = wwwReportEditor.HTML
 50:     On Error GoTo SaveTicketDataError
 60:     Select Case UCase(Ext)
             ' The active sheet is unprotected before saving. A save error is shown to the user
@@ -225,7 +229,7 @@ ErrHand:
                     ' Tab indexes are fixed: 0 and 1 are the browser views, 2 is the editor, 3 is
                     ' the spread sheet. Any other index writes nothing.
                     Case 0, 1   'View Report Output Summary / Detailed
-660:                    My.Computer.FileSystem.WriteAllText(strOuputFile_Report, webBrowser.DocumentText, False)
+660:                    My.Computer.FileSystem.WriteAllText(strOuputFile_Report, strBrowserHTML, False)
 670:                Case 2  'EDIT REPORT
 680:                    My.Computer.FileSystem.WriteAllText(strOuputFile_Report, wwwReportEditor.HTML, False)
 690:                Case 3  'FS
@@ -258,7 +262,7 @@ ErrHand:
                         ' there is a missing output file sent to the error handler. The other tabs
                         ' convert their HTML through ExportToDOCX.
                         Case 0, 1  'View Report Output Summary / Detailed
-910:                        ExportToDOCX("PDF", strOuputFile_Report, webBrowser.DocumentText)
+910:                        ExportToDOCX("PDF", strOuputFile_Report, strBrowserHTML)
 920:                    Case 2  'EDIT REPORT
 930:                        ExportToDOCX("PDF", strOuputFile_Report, wwwReportEditor.HTML)
 940:                    Case 3  'FS
@@ -280,7 +284,7 @@ ErrHand:
                         ' Tab 3 here takes the browser's HTML, not the spread sheet, because this
                         ' path converts HTML.
                         Case 0, 1, 3 'View Report Output Summary / Detailed
-1070:                       ExportToDOCX("XPS", strOuputFile_Report, webBrowser.DocumentText)
+1070:                       ExportToDOCX("XPS", strOuputFile_Report, strBrowserHTML)
 1080:                   Case 2  'EDIT REPORT
 1090:                       ExportToDOCX("XPS", strOuputFile_Report, wwwReportEditor.HTML)
 1100:               End Select
@@ -290,7 +294,7 @@ ErrHand:
 1130:           If strOuputFile_Report <> "" Then
 1140:               Select Case tabMain.SelectedIndex
                         Case 0, 1, 3 'View Report Output Summary / Detailed
-1150:                       ExportToDOCX("DOCX", strOuputFile_Report, webBrowser.DocumentText)
+1150:                       ExportToDOCX("DOCX", strOuputFile_Report, strBrowserHTML)
 1160:                   Case 2  'EDIT REPORT
 1170:                       ExportToDOCX("DOCX", strOuputFile_Report, wwwReportEditor.HTML)
 1180:               End Select
@@ -300,7 +304,7 @@ ErrHand:
 1210:           If strOuputFile_Report <> "" Then
 1220:               Select Case tabMain.SelectedIndex
                         Case 0, 1, 3  'View Report Output Summary / Detailed
-1230:                       ExportToDOCX("DOC", strOuputFile_Report, webBrowser.DocumentText)
+1230:                       ExportToDOCX("DOC", strOuputFile_Report, strBrowserHTML)
 1240:                   Case 2  'EDIT REPORT
 1250:                       ExportToDOCX("DOC", strOuputFile_Report, wwwReportEditor.HTML)
 1260:               End Select
@@ -310,7 +314,7 @@ ErrHand:
 1290:           If strOuputFile_Report <> "" Then
 1300:               Select Case tabMain.SelectedIndex
                         Case 0, 1, 3  'View Report Output Summary / Detailed
-1310:                       ExportToDOCX("RTF", strOuputFile_Report, webBrowser.DocumentText)
+1310:                       ExportToDOCX("RTF", strOuputFile_Report, strBrowserHTML)
 1320:                   Case 2  'EDIT REPORT
 1330:                       ExportToDOCX("RTF", strOuputFile_Report, wwwReportEditor.HTML)
 1340:               End Select

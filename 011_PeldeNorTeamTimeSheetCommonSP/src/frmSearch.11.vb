@@ -205,6 +205,10 @@ error_handler:
         End If
 
 40:     strFileName = GetValidWindowsFileName2(strReportHeader & " - By " & strCurrentUserName & " On " & dtGenerated)
+        ' The browser's report, or the editor's copy that ToHTML fills alike where the browser keeps
+        ' no DocumentText (Mono's WebBrowser).
+        Dim strBrowserHTML As String = webBrowser.DocumentText
+        If strBrowserHTML = "" Then strBrowserHTML = wwwReportEditor.HTML
 50:     On Error GoTo error_handler
 60:     Select Case UCase(Ext)
             ' Sheet protection is turned off before saving and is not turned back on here, so the
@@ -297,7 +301,7 @@ error_handler:
                     ' Tabs 0 and 1 take the browser's DocumentText, tab 2 the editor's HTML and
                     ' tab 3 the Result grid. The PDF case uses the same mapping.
                     Case 0, 1 'WEB BROWSER _ PRINT TEMPLATE
-660:                    If FullPath <> "" Then My.Computer.FileSystem.WriteAllText(FullPath, webBrowser.DocumentText, False)
+660:                    If FullPath <> "" Then My.Computer.FileSystem.WriteAllText(FullPath, strBrowserHTML, False)
 
                     Case 2 'EDITOR
 680:                    If FullPath <> "" Then My.Computer.FileSystem.WriteAllText(FullPath, wwwReportEditor.HTML, False)
@@ -327,7 +331,7 @@ error_handler:
 890:            If FullPath <> "" Then
 900:                Select Case tabMain.SelectedIndex
                         Case 0, 1 'WEB BROWSER _ PRINT TEMPLATE
-910:                        ExportToDOCX("PDF", FullPath, webBrowser.DocumentText)
+910:                        ExportToDOCX("PDF", FullPath, strBrowserHTML)
                         Case 2 'EDITOR
 930:                        ExportToDOCX("PDF", FullPath, wwwReportEditor.HTML)
                         ' For the grid, Spread prints sheet 0 straight to the PDF file instead of
@@ -351,7 +355,7 @@ error_handler:
                         ' Tab 3 here takes the browser's document, not the grid. Only PDF and HTML
                         ' export the Result grid itself.
                         Case 0, 1, 3 'WEB BROWSER _ PRINT TEMPLATE _ RESULT
-1070:                       ExportToDOCX("XPS", FullPath, webBrowser.DocumentText)
+1070:                       ExportToDOCX("XPS", FullPath, strBrowserHTML)
                         Case 2
 1090:                       ExportToDOCX("XPS", FullPath, wwwReportEditor.HTML)
                     End Select
@@ -362,7 +366,7 @@ error_handler:
 1130:           If FullPath <> "" Then
 1140:               Select Case tabMain.SelectedIndex
                         Case 0, 1, 3 'WEB BROWSER _ PRINT TEMPLATE _ RESULT
-1150:                       ExportToDOCX("DOCX", FullPath, webBrowser.DocumentText)
+1150:                       ExportToDOCX("DOCX", FullPath, strBrowserHTML)
                         Case 2
 1170:                       ExportToDOCX("DOCX", FullPath, wwwReportEditor.HTML)
                     End Select
@@ -373,7 +377,7 @@ error_handler:
 1210:           If FullPath <> "" Then
 1220:               Select Case tabMain.SelectedIndex
                         Case 0, 1, 3 'WEB BROWSER _ PRINT TEMPLATE _ RESULT
-1230:                       ExportToDOCX("DOC", FullPath, webBrowser.DocumentText)
+1230:                       ExportToDOCX("DOC", FullPath, strBrowserHTML)
                         Case 2
 1250:                       ExportToDOCX("DOC", FullPath, wwwReportEditor.HTML)
                     End Select
@@ -384,7 +388,7 @@ error_handler:
 1290:           If FullPath <> "" Then
 1300:               Select Case tabMain.SelectedIndex
                         Case 0, 1, 3 'WEB BROWSER _ PRINT TEMPLATE _ RESULT
-1310:                       ExportToDOCX("RTF", FullPath, webBrowser.DocumentText)
+1310:                       ExportToDOCX("RTF", FullPath, strBrowserHTML)
                         Case 2
 1330:                       ExportToDOCX("RTF", FullPath, wwwReportEditor.HTML)
                     End Select

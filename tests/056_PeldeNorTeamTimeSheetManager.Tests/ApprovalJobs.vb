@@ -150,14 +150,15 @@ Public Class ExportJobs
     End Sub
 
     <Fact>
-    Public Sub SummaryReportIsExportedFromTheReportEditorTab()
-        ' the report tab's Export to File menu: the report's HTML, laid out at the report's width
+    Public Sub SummaryReportIsExportedFromTheReportTab()
+        ' the report tab's Export to File menu: the report's HTML (the editor's copy where the browser
+        ' keeps none, as Mono's), laid out at the report's width
         Dim strFolder As String = OpenTeamDatabase()
         ReportAppointment("Design review", 90, "Website", "Carl Member")
         Dim strFile As String = Path.Combine(strFolder, "report.rtf")
         Dim tmrSave As Timer = AnswerSaveDialog(strFile)
         ApprovalJobs.OnFoundEntry(eAdminSections.ManagerReportDefaults, Sub(f)
-                                                                            CType(f.Controls.Find("tabMain", True)(0), TabControl).SelectedIndex = 2
+                                                                            CType(f.Controls.Find("tabMain", True)(0), TabControl).SelectedIndex = 1
                                                                             ApprovalJobs.Item(f, "RichTextrtfToolStripMenuItem").PerformClick()
                                                                         End Sub)
         tmrSave.Dispose()
