@@ -199,8 +199,8 @@ Partial Public Class frmSearch
             ' CInt(True) is -1, so a resolved, not rejected item with sender s and recipient t
             ' gives "s|t|-1|0|".
             CurrentSubItem.Tag = strHistoryFields
-            ' Named so the ID cell can be found by the key "ID".
-            CurrentSubItem.Name = "ID"
+            ' Named after its column ("TicketID"): the report reads each cell by its column's name.
+            CurrentSubItem.Name = "TicketID"
 
 1040:       For Each strFieldName As String In CurrentChosenColumns.DicList.Values
 1050:           If strFieldName = "AssignTo" Then

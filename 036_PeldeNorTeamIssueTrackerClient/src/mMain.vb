@@ -1165,7 +1165,7 @@ L0:
 240:
             objfrmSelectKB = Nothing
 250:
-            If (strSelectedID <> "") Then
+            If Val(strSelectedID) > 0 Then ' frmSelectKB leaves SelectedID at 0 when no article is inserted
 260:
                 EmailObject.Subject = strSubject
 270:

@@ -124,11 +124,11 @@ Public Module mVariables
     End Function
 
     Public Function fncGetFileName(ByVal strPath As String) As String
-        Return IO.Path.GetFileName(Replace(strPath & "", "\", "/").Replace("", "/").Split("/"c).Last)
+        Return IO.Path.GetFileName(Replace(strPath & "", "\", "/").Split("/"c).Last)
     End Function
 
     Public Function GetFileNameWithoutExtension(ByVal strPath As String) As String
-        Return IO.Path.GetFileNameWithoutExtension(fncGetFileName(strPath))
+        Return Left(strPath, Len(strPath) - Len(IO.Path.GetExtension(fncGetFileName(strPath)))) ' the folder stays: callers add the new extension
     End Function
 
     Public Function fncGetTempPath() As String
