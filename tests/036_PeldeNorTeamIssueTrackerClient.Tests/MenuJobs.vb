@@ -342,13 +342,13 @@ Public Class MenuJobs
         End Using
     End Sub
 
-    ''' <summary>The report's Word export from the editable tab converts the editor's report through Word.</summary>
+    ''' <summary>The report's Word export from the report tab converts the report (the editor's copy where the browser keeps none, as Mono's) through Word.</summary>
     <Fact>
-    Public Sub ReportInTheEditorIsExportedToAWordDocument()
+    Public Sub ReportTabIsExportedToAWordDocument()
         Using site As New TestSite
             Dim lstSeen As New List(Of String)
             Dim frm As frmSearch = SearchAndSelect(enSearchMode.SearchSummaryReports, "")
-            Ctl(Of TabControl)(frm, "tabMain").SelectedIndex = 2
+            Ctl(Of TabControl)(frm, "tabMain").SelectedIndex = 1
             Dim strFile As String = IO.Path.Combine(site.StoreRoot, "report.docx")
             ExportTo(frm, "Word20072013docxToolStripMenuItem", strFile, lstSeen)
             frm.Close()
