@@ -37,6 +37,10 @@ Partial Public Class frmSearch
 20:     Dim strSaveFileName As String = ""
 30:     If lvResult.Items.Count = 0 Then tsWarning.Text = "No report to export!" : Exit Sub
 40:     strSaveFileName = GetValidWindowsFileName2(strReportHeader & " - By " & OutlookCurrentUserName & " On " & dtGenerated)
+        ' The browser's report, or the editor's copy that ToHTML fills alike where the browser keeps
+        ' no DocumentText (Mono's WebBrowser).
+        Dim strBrowserHTML As String = webBrowser.DocumentText
+        If strBrowserHTML = "" Then strBrowserHTML = wwwReportEditor.HTML
 50:     On Error GoTo PROC_ERR
         'Excel 932003 xls
         'Excel 200720132016 xlsx
@@ -118,7 +122,7 @@ Partial Public Class frmSearch
                     ' Tabs 0 and 1 write the browser's HTML, tab 2 the editor's HTML, and tab 3
                     ' the sheet itself. Any other tab index writes nothing.
                     Case 0, 1
-670:                    If strOutputFile <> "" Then My.Computer.FileSystem.WriteAllText(strOutputFile, webBrowser.DocumentText, False)
+670:                    If strOutputFile <> "" Then My.Computer.FileSystem.WriteAllText(strOutputFile, strBrowserHTML, False)
 680:                Case 2
 690:                    If strOutputFile <> "" Then My.Computer.FileSystem.WriteAllText(strOutputFile, wwwReportEditor.HTML, False)
 700:                Case 3
@@ -148,7 +152,7 @@ Partial Public Class frmSearch
                         ' PDF from tabs 0 to 2 goes through the Word conversion. Only tab 3 prints
                         ' the sheet straight to PDF.
                         Case 0, 1
-920:                        ExportToDOCX("PDF", strOutputFile, webBrowser.DocumentText)
+920:                        ExportToDOCX("PDF", strOutputFile, strBrowserHTML)
 930:                    Case 2
 940:                        ExportToDOCX("PDF", strOutputFile, wwwReportEditor.HTML)
 950:                    Case 3
@@ -169,7 +173,7 @@ Partial Public Class frmSearch
                         ' Unlike the HTML and PDF cases, tab 3 takes the browser's HTML here, not
                         ' the sheet.
                         Case 0, 1, 3
-1080:                       ExportToDOCX("XPS", strOutputFile, webBrowser.DocumentText)
+1080:                       ExportToDOCX("XPS", strOutputFile, strBrowserHTML)
 1090:                   Case 2
 1100:                       ExportToDOCX("XPS", strOutputFile, wwwReportEditor.HTML)
 1110:               End Select
@@ -180,7 +184,7 @@ Partial Public Class frmSearch
 1140:           If strOutputFile <> "" Then
 1150:               Select Case tabMain.SelectedIndex
                         Case 0, 1, 3
-1160:                       ExportToDOCX("DOCX", strOutputFile, webBrowser.DocumentText)
+1160:                       ExportToDOCX("DOCX", strOutputFile, strBrowserHTML)
 1170:                   Case 2
 1180:                       ExportToDOCX("DOCX", strOutputFile, wwwReportEditor.HTML)
 1190:               End Select
@@ -191,7 +195,7 @@ Partial Public Class frmSearch
 1220:           If strOutputFile <> "" Then
 1230:               Select Case tabMain.SelectedIndex
                         Case 0, 1, 3
-1240:                       ExportToDOCX("DOC", strOutputFile, webBrowser.DocumentText)
+1240:                       ExportToDOCX("DOC", strOutputFile, strBrowserHTML)
 1250:                   Case 2
 1260:                       ExportToDOCX("DOC", strOutputFile, wwwReportEditor.HTML)
 1270:               End Select
@@ -202,7 +206,7 @@ Partial Public Class frmSearch
 1300:           If strOutputFile <> "" Then
 1310:               Select Case tabMain.SelectedIndex
                         Case 0, 1, 3
-1320:                       ExportToDOCX("RTF", strOutputFile, webBrowser.DocumentText)
+1320:                       ExportToDOCX("RTF", strOutputFile, strBrowserHTML)
 1330:                   Case 2
 1340:                       ExportToDOCX("RTF", strOutputFile, wwwReportEditor.HTML)
 1350:               End Select

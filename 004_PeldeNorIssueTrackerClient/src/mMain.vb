@@ -30,6 +30,11 @@ L0:
     End Function
 
     Sub Main()
+        RunCommand(Command())
+    End Sub
+
+    ''' <summary>Runs one command line of the add-in (the program's own, or one handed over in the same process).</summary>
+    Public Sub RunCommand(ByVal strCommandLine As String)
         On Error GoTo L6
 
         Dim objReqItems
@@ -67,7 +72,7 @@ L0:
         ' Parameters come from the command line first, then the temp-folder parameter file, then
         ' the ProcessParameters registry value. When all three are empty, the program ends with a
         ' message.
-        varInput = Command()
+        varInput = strCommandLine
 
         If varInput = "" Then
             Dim strFilePath As String = ""
@@ -631,7 +636,7 @@ L0:
 
     ''' <summary>
     ''' Entry IDs and message paths are matched by index. The list is taken from the prefix code of
-    ''' the ticket the user picked, while the message reports SelectedKey.
+    ''' the ticket the user picked, and the message names that list.
     ''' </summary>
     Private Sub AddEmailToExistingTicket(ByVal varEntryIDs As Object, ByVal varMSgs As Object)
         On Error GoTo L0
@@ -675,7 +680,7 @@ L0:
                         ' path.
                         strMsg = Replace(LANG_EMAILS_SUCCESSFULLY_ADDED_TO_TICKET, "[COUNT]", intIndex)
                         strMsg = Replace(strMsg, "[ID]", intTicketNum)
-                        subSendMessage(strMsg & " - " & SelectedKey)
+                        subSendMessage(strMsg & " - " & GetKeyFromConfiguredListObject(objSelectedConfigureList))
                     End If
                 End If
             End If

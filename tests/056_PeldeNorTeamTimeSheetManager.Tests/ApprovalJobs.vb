@@ -106,6 +106,8 @@ Public Class ExportJobs
 
     ''' <summary>Mono's save dialog answered as a person would: the name typed and Save clicked.</summary>
     Private Shared Function AnswerSaveDialog(ByVal strFile As String) As Timer
+        ' Mono's file dialog starts on the desktop and stops on a message when that folder is missing
+        IO.Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory))
         Dim tmrSave As New Timer With {.Interval = 300}
         AddHandler tmrSave.Tick, Sub()
                                      For Each d As Form In Application.OpenForms.Cast(Of Form)().ToList()
