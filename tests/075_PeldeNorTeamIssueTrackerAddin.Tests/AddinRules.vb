@@ -81,7 +81,7 @@ Public Class AddinRules
             ' the listener ends, so that the answers of programs started by later tests (a popup on
             ' this thread) do not reach this process
             objThread.Abort()
-            mCommonCodes.subSendMessage("555")
+            Try : mCommonCodes.subSendMessage("555") : Catch : End Try ' wakes a listener still waiting; none may be left to answer
             objThread.Join(5000)
         End Try
     End Sub
