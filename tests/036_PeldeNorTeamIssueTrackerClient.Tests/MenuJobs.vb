@@ -34,6 +34,12 @@ Public Class MenuJobs
                                          f.Tag = "answered"
                                          CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(owner), ComboBox).Text = strFile
                                          f.BeginInvoke(New Action(Sub() GetType(FileDialog).GetMethod("OnClickOpenSaveButton", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(owner, New Object() {Nothing, EventArgs.Empty})))
+                                     ElseIf TypeOf owner Is FolderBrowserDialog Then
+                                         ' the folder chosen (strFile), then the dialog's OK
+                                         f.Tag = "answered"
+                                         lstSeen.Add("folder dialog")
+                                         CType(owner, FolderBrowserDialog).SelectedPath = strFile
+                                         f.BeginInvoke(New Action(Sub() CType(GetType(FolderBrowserDialog).GetField("okButton", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(owner), Button).PerformClick()))
                                      ElseIf f.GetType().Name = "frmMarkResolve" Then
                                          f.Tag = "answered"
                                          lstSeen.Add(f.GetType().Name)
@@ -131,6 +137,28 @@ Public Class MenuJobs
                 Next
                 Assert.Contains("Printer jams on floor 2", lstCells)
             End Using
+        End Using
+    End Sub
+
+    ''' <summary>Several tickets selected: the export goes to a folder picked in Mono's folder dialog, one file a ticket named prefix-ID.</summary>
+    <Fact>
+    Public Sub ListMenuExportsSeveralTicketsToAChosenFolder()
+        Using site As New TestSite
+            Dim lstSeen As New List(Of String)
+            IO.Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory))
+            Dim strFolder As String = IO.Directory.CreateDirectory(IO.Path.Combine(site.StoreRoot, "export")).FullName
+            Dim frm As frmSearch = SearchAndSelect(enSearchMode.Search, "Printer jams on floor 2")
+            Ctl(Of ListView)(frm, "lvResult").Items.Cast(Of ListViewItem).First(Function(i) i.Text = "New laptop for Ann").Selected = True
+            Dim strFile1 As String = IO.Path.Combine(strFolder, "HD-" & site.TicketIDs(0) & ".htm")
+            Dim strFile2 As String = IO.Path.Combine(strFolder, "HD-" & site.TicketIDs(1) & ".htm")
+            Using tmr As Timer = AnswerDialogs(strFolder, lstSeen)
+                Click(frm, "AsWebpagehtmToolStripMenuItem")
+                Pump(Function() IO.File.Exists(strFile1) And IO.File.Exists(strFile2), 60)
+            End Using
+            frm.Close()
+            Assert.True(IO.File.Exists(strFile1) And IO.File.Exists(strFile2), String.Join(vbLf, lstSeen) & vbLf & String.Join(vbLf, IO.Directory.GetFiles(strFolder)))
+            Assert.Contains("Printer jams on floor 2 Ticket #HD-" & site.TicketIDs(0), IO.File.ReadAllText(strFile1))
+            Assert.Contains("New laptop for Ann Ticket #HD-" & site.TicketIDs(1), IO.File.ReadAllText(strFile2))
         End Using
     End Sub
 
