@@ -401,7 +401,8 @@ LocalError:
                     '
                 End If
                 ''
-                My.Computer.FileSystem.DeleteFile(strParentFile, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
+                ' one argument: Mono's three-argument DeleteFile looks for a directory and fails
+                My.Computer.FileSystem.DeleteFile(strParentFile)
             End If
         End If
         '
@@ -472,7 +473,8 @@ LocalError:
                     End If
                     '
                 End If
-                My.Computer.FileSystem.DeleteFile(strParentFile, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
+                ' one argument: Mono's three-argument DeleteFile looks for a directory and fails
+                My.Computer.FileSystem.DeleteFile(strParentFile)
             End If
         End If
         '

@@ -84,8 +84,43 @@ Public Class AddinFixture
         Return dt
     End Function
 
+    ''' <summary>
+    ''' Waits for the programs the add-in started from this process (the Client) to end, ends any
+    ''' still running after two minutes, then lets the add-in handle the pipe lines they sent last.
+    ''' </summary>
+    Public Sub EndChildren()
+        Dim objWatch = Stopwatch.StartNew()
+        Dim lstLeft As List(Of Process) = Children()
+        Do While lstLeft.Count > 0 AndAlso objWatch.ElapsedMilliseconds < 120000
+            Threading.Thread.Sleep(200)
+            lstLeft = Children()
+        Loop
+        For Each p In lstLeft
+            Try : p.Kill() : p.WaitForExit(10000) : Catch : End Try
+        Next
+        UiThread.Run(Sub() UiThread.Pump(500))
+    End Sub
+
+    ''' <summary>The running processes whose parent is this one (from /proc/PID/stat).</summary>
+    Private Function Children() As List(Of Process)
+        Dim lst As New List(Of Process)
+        Dim intMe As Integer = Process.GetCurrentProcess().Id
+        For Each strDir In Directory.GetDirectories("/proc")
+            Dim intPid As Integer
+            If Not Integer.TryParse(Path.GetFileName(strDir), intPid) Then Continue For
+            Try
+                Dim strStat As String = File.ReadAllText(Path.Combine(strDir, "stat"))
+                Dim arrFields = strStat.Substring(strStat.LastIndexOf(")"c) + 2).Split(" "c)
+                If arrFields(0) <> "Z" AndAlso CInt(arrFields(1)) = intMe Then lst.Add(Process.GetProcessById(intPid))
+            Catch
+            End Try
+        Next
+        Return lst
+    End Function
+
     Public Sub Dispose() Implements IDisposable.Dispose
         Try
+            EndChildren()
             UiThread.Run(Sub() AddinModule.HostDisconnect())
         Finally
             Registry.CurrentUser.DeleteSubKeyTree("Software\PeldeNor\PTO", False)

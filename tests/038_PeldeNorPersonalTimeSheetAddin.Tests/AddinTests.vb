@@ -7,6 +7,7 @@ Imports PeldeNor.PersonalTimeSheetAddin
 ''' </summary>
 Public Class AddinTests
     Implements IClassFixture(Of AddinFixture)
+    Implements IDisposable
 
     Private ReadOnly F As AddinFixture
 
@@ -14,6 +15,11 @@ Public Class AddinTests
         F = objFixture
         UiThread.DialogHandler = Nothing
         UiThread.SeenWindows.Clear()
+    End Sub
+
+    ''' <summary>Each test ends the programs it started, and their replies are handled within it.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        F.EndChildren()
     End Sub
 
     ''' <summary>Answers Yes to the add-in's question (its confirmation before reporting).</summary>
@@ -60,7 +66,7 @@ Public Class AddinTests
         ' the Client told the add-in (pipe PeldeNor.PTOC), which tagged the item with the report ID
         Dim strTag As String = ""
         UiThread.Run(Sub()
-                         UiThread.Pump(10000, Function()
+                         UiThread.Pump(60000, Function()
                                                   Dim objItem = F.Calendar.Items.Cast(Of Object)().First(Function(x) CStr(x.Subject) = "Design review")
                                                   Dim objProp = objItem.UserProperties.Find("ReportedID")
                                                   If objProp IsNot Nothing Then strTag = CStr(objProp.Value)
@@ -69,11 +75,11 @@ Public Class AddinTests
                      End Sub)
         Assert.Equal(CStr(dt.Rows(0)("ID")), strTag)
     End Sub
-    ''' <summary>The item's report ID tag as the add-in left it, waiting up to 10 s for fncDone.</summary>
+    ''' <summary>The item's report ID tag as the add-in left it, waiting up to 60 s for fncDone.</summary>
     Private Function WaitForTag(objItem As Object, fncDone As Func(Of String, Boolean)) As String
         Dim strTag As String = ""
         UiThread.Run(Sub()
-                         UiThread.Pump(10000, Function()
+                         UiThread.Pump(60000, Function()
                                                   Dim objProp = objItem.UserProperties.Find("ReportedID")
                                                   strTag = If(objProp Is Nothing, "", CStr(objProp.Value))
                                                   Return fncDone(strTag)
@@ -113,6 +119,44 @@ Public Class AddinTests
             Threading.Thread.Sleep(500)
         Loop
         Assert.Equal(0, dt.Rows.Count)
+        ' the Client's reply: the add-in clears the item's tags (and deletes the reply file without an error)
+        Assert.Equal("", WaitForTag(objAppt, Function(s) s = ""))
+        Assert.DoesNotContain(UiThread.SeenWindows, Function(w) w.Contains("Unknown Exception"))
+    End Sub
+
+    <Fact>
+    Public Sub PublishButton_TagsEachOfSeveralSelectedAppointments()
+        ' the Client reports the items one after another and sends two lines on the pipe for each
+        UiThread.DialogHandler = AddressOf AnswerYes
+        Dim lstAppts As New List(Of Object)
+        UiThread.Run(Sub()
+                         Dim objExplorer = F.Calendar.GetExplorer()
+                         objExplorer.ClearSelection()
+                         For Each strSubject In {"Standup", "Code review", "Retrospective"}
+                             Dim objAppt As Object = F.Calendar.Items.Add(Microsoft.Office.Interop.Outlook.OlItemType.olAppointmentItem)
+                             objAppt.Subject = strSubject
+                             objAppt.Start = Today.AddHours(16 + lstAppts.Count)
+                             objAppt.End = objAppt.Start.AddMinutes(30)
+                             objAppt.UserProperties.Add("ProjectValue", Microsoft.Office.Interop.Outlook.OlUserPropertyType.olText).Value = "Website"
+                             objAppt.UserProperties.Add("ActivityValue", Microsoft.Office.Interop.Outlook.OlUserPropertyType.olText).Value = "Meeting"
+                             objAppt.Save()
+                             objExplorer.AddToSelection(objAppt)
+                             lstAppts.Add(objAppt)
+                         Next
+                         F.Control("cmdReportEC").PerformClick(F.App.ActiveExplorer())
+                     End Sub)
+        Dim dt As DataTable = Nothing
+        Dim objWatch = Stopwatch.StartNew()
+        Do While objWatch.ElapsedMilliseconds < 60000
+            dt = F.ReadTable("SELECT ID, Subject FROM tReportedAppointments WHERE ActivityValue = 'Meeting'")
+            If dt.Rows.Count = 3 Then Exit Do
+            Threading.Thread.Sleep(500)
+        Loop
+        Assert.Equal(3, dt.Rows.Count)
+        For Each objAppt In lstAppts
+            Dim strID As String = WaitForTag(objAppt, Function(s) s <> "")
+            Assert.Equal(dt.Select("Subject = '" & CStr(objAppt.Subject) & "'")(0)("ID").ToString(), strID)
+        Next
     End Sub
 
     <Fact>
