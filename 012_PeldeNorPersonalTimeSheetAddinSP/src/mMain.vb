@@ -237,7 +237,7 @@ ErrorHandler:
 310:            End If
 320:        End If
             ' Delete the file
-330:        My.Computer.FileSystem.DeleteFile(strPathFile, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
+330:        My.Computer.FileSystem.DeleteFile(strPathFile) ' one argument: Mono's three-argument DeleteFile looks for a directory and fails
 340:    End If
 
 360:    Exit Function
@@ -316,7 +316,7 @@ ErrorHandler:
 420:            End If
 430:        End If
             ' Delete the file
-440:        My.Computer.FileSystem.DeleteFile(strPathFile, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
+440:        My.Computer.FileSystem.DeleteFile(strPathFile) ' one argument: Mono's three-argument DeleteFile looks for a directory and fails
 450:    End If
 
 470:    Exit Function

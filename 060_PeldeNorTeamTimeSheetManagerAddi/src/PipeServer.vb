@@ -10,23 +10,31 @@ Public Class PipeServer
     Public Shared pipeName As String = "PeldeNor.TTOM"
     Public Shared owner As Form
 
-    ''' <summary>Serves one client after another until the process ends (a background thread).</summary>
+    ''' <summary>
+    ''' Serves one client after another until the process ends (a background thread). The next
+    ''' instance listens before a client's lines are handled, so a client that writes meanwhile
+    ''' (the Client's second line, another program's reply) is served next instead of dropped.
+    ''' </summary>
     Public Shared Sub createPipeServer()
+        Dim pipe As NamedPipeServerStream = Nothing
         Do
             Try
-                Using pipe As New NamedPipeServerStream(pipeName, PipeDirection.In, 1, PipeTransmissionMode.Byte)
-                    pipe.WaitForConnection()
-                    Using sr As New StreamReader(pipe)
-                        Dim strLine As String = sr.ReadLine()
-                        While strLine IsNot Nothing
-                            DeliverMessage(strLine)
-                            strLine = sr.ReadLine()
-                        End While
-                    End Using
+                If pipe Is Nothing Then pipe = New NamedPipeServerStream(pipeName, PipeDirection.In, NamedPipeServerStream.MaxAllowedServerInstances, PipeTransmissionMode.Byte)
+                pipe.WaitForConnection()
+                Dim pipeNext As New NamedPipeServerStream(pipeName, PipeDirection.In, NamedPipeServerStream.MaxAllowedServerInstances, PipeTransmissionMode.Byte)
+                Using sr As New StreamReader(pipe)
+                    pipe = pipeNext
+                    Dim strLine As String = sr.ReadLine()
+                    While strLine IsNot Nothing
+                        DeliverMessage(strLine)
+                        strLine = sr.ReadLine()
+                    End While
                 End Using
             Catch ex As Exception
                 ' a pipe this platform cannot serve ends the listener; the add-in runs without it
                 If TypeOf ex Is PlatformNotSupportedException OrElse TypeOf ex Is NotImplementedException Then Exit Do
+                If pipe IsNot Nothing Then pipe.Dispose()
+                pipe = Nothing
                 Threading.Thread.Sleep(500)
             End Try
         Loop
