@@ -45,7 +45,7 @@ Module mMain
                 On Error Resume Next
                 ' The file is deleted permanently after one read. A later launch without a new
                 ' file falls back to the registry value.
-                My.Computer.FileSystem.DeleteFile(strFileNameParameters, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
+                My.Computer.FileSystem.DeleteFile(strFileNameParameters) ' one argument: Mono's three-argument DeleteFile looks for a directory and fails
 
                 ' An empty file is treated like a missing one. The registry value is tried, and if
                 ' that is empty too, a message is shown and the process stops.

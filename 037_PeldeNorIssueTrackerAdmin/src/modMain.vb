@@ -43,7 +43,7 @@ Public Module modMain
 
 
 130:            On Error Resume Next
-140:            My.Computer.FileSystem.DeleteFile(strParameterFile, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
+140:            My.Computer.FileSystem.DeleteFile(strParameterFile) ' one argument: Mono's three-argument DeleteFile looks for a directory and fails
 
 150:            If vCmdLine = "" Then
 160:                vCmdLine = Trim(ReadSettingFromRegistry("", "ProcessParameters", ""))

@@ -28,7 +28,7 @@ Module mMain
 110:        If My.Computer.FileSystem.FileExists(strFileName) = True Then
 120:            strCommandLine = My.Computer.FileSystem.ReadAllText(strFileName)
 130:            On Error Resume Next
-140:            My.Computer.FileSystem.DeleteFile(strFileName, Microsoft.VisualBasic.FileIO.UIOption.OnlyErrorDialogs, Microsoft.VisualBasic.FileIO.RecycleOption.DeletePermanently)
+140:            My.Computer.FileSystem.DeleteFile(strFileName) ' one argument: Mono's three-argument DeleteFile looks for a directory and fails
 150:            If strCommandLine = "" Then
                     'reading from registry.. this is fall back for read/write issues on "temp" folder
 160:                strCommandLine = Trim(ReadSettingFromRegistry("", "ProcessParameters", ""))
