@@ -85,7 +85,7 @@ L0:
                 On Error Resume Next
                 ' The file is deleted after reading so a later start without arguments does not
                 ' replay the same request.
-                My.Computer.FileSystem.DeleteFile(strFilePath, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
+                My.Computer.FileSystem.DeleteFile(strFilePath) ' one argument: Mono's three-argument DeleteFile looks for a directory and fails
                 If varInput = "" Then
                     varInput = VB.Trim(ReadSettingFromRegistry("", "ProcessParameters", ""))
                     If varInput = "" Then

@@ -274,9 +274,10 @@ L0:
 170:                        intCount += 1
 180:                    End If
 190:                Next
-200:            Else
-                    ' Root nodes without children are only collected here. Removing them inside
-                    ' the For Each over tvKB.Nodes would change the collection being enumerated.
+200:            ElseIf objTreeCategories.Tag = "category" Then
+                    ' Categories without articles are only collected here (an article with no
+                    ' category sits at the root and stays). Removing them inside the For Each over
+                    ' tvKB.Nodes would change the collection being enumerated.
                     col.Add(objTreeCategories.Name)
 220:            End If
 

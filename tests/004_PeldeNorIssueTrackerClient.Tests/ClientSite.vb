@@ -13,6 +13,10 @@ Public Class ClientSite
     Public ReadOnly Subjects As String() = {"Printer on floor 2 jams", "VPN drops every hour", "New laptop for Carol"}
 
     Public Sub New()
+        ' The in-process command runs' UI thread (UiThread) keeps watching every thread's modal
+        ' windows once started; outside a run it leaves them to this test's own DialogWatcher,
+        ' which would else miss a message box that the UI thread's watcher closed first.
+        UiThread.DialogHandler = Function(objForm) True
         Assert.True(objTeamSettings.ReadSettingsData(True))
         Dim objList As cConfiguredList = Site.AddTicketList()
         ' The problem category and type columns, which every team list maps (the keyword search reads them).

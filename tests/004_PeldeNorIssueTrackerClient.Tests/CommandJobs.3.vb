@@ -70,4 +70,54 @@ Partial Public Class CommandJobs
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Command 21 (the add-in's "reply with KB"): the person picks the article in the KB picker and
+    ''' inserts it inline; the reply to the mail, holding the article, is handed to the add-in (code 4).
+    ''' </summary>
+    <Fact>
+    Public Sub ReplyWithKBCommandHandsTheAddinTheReplyWithTheArticle()
+        Using cs As New ClientSite
+            AddKBList(cs)
+            Using ctx As New ClientContext(cs.Site.SiteUrl)
+                Dim it = ctx.Web.Lists.GetByTitle("Knowledge Base").AddItem(New ListItemCreationInformation)
+                it("Title") = "Resetting a VPN token"
+                it("KBAnswer") = "<p>Open the token portal and choose Reset.</p>"
+                it.Update()
+                ctx.ExecuteQuery()
+            End Using
+            Dim objMail As Object = SaveMsg(cs, "vpn.msg", "IPM.Note", "VPN token expired", "<p>My token no longer works.</p>")
+            objMail.Save()
+            Dim lstMessages = RunHereAndListen(Cmd(21, "STORE1|MAIL1|" & mCommonCodes.EncodeValue(IO.Path.Combine(cs.Site.MailRoot, "vpn.msg")) & "|"),
+                Function(objForm)
+                    If objForm.GetType() IsNot GetType(frmSelectKB) Then Return False
+                    ' The picker lets events run while it opens (its Load): it is answered from its
+                    ' own loop once open, as a person would, not inside its Load.
+                    Dim tmr As New Timer With {.Interval = 500}
+                    AddHandler tmr.Tick, Sub()
+                                             tmr.Dispose()
+                                             Dim tv = Find(Of TreeView)(objForm, "tvKB")
+                                             UiThread.Pump(30000, Function() tv.Nodes.Count > 0)
+                                             Dim objNode As TreeNode = tv.Nodes.Find("1", True).FirstOrDefault()
+                                             If objNode Is Nothing Then
+                                                 Find(Of Button)(objForm, "cmdCancel").PerformClick()
+                                                 Exit Sub
+                                             End If
+                                             ClientSite.Raise(objForm, "tvKB_NodeMouseClick", tv, New TreeNodeMouseClickEventArgs(objNode, MouseButtons.Left, 1, 0, 0))
+                                             Find(Of RadioButton)(objForm, "optHTML").Checked = True
+                                             Find(Of Button)(objForm, "cmdInsert").PerformClick()
+                                         End Sub
+                    tmr.Start()
+                    Return True
+                End Function)
+            Dim strReply As String = lstMessages.SingleOrDefault(Function(m) m.StartsWith("4|"))
+            Assert.True(strReply IsNot Nothing, String.Join(" ; ", lstMessages))
+            Assert.DoesNotContain(lstMessages, Function(m) m.Contains("Exception"))
+            mRedemption.funcStartRedemption()
+            mRedemption.StartRdoSession()
+            Dim objReply As Object = mRedemption.objRdoSession.GetMessageFromID(strReply.Split("|"c)(1))
+            Assert.StartsWith("RE: VPN token expired", CStr(objReply.Subject), StringComparison.OrdinalIgnoreCase)
+            Assert.Contains("Open the token portal and choose Reset.", CStr(objReply.HTMLBody))
+        End Using
+    End Sub
+
 End Class
