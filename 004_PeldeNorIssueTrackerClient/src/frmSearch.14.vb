@@ -227,7 +227,7 @@ PROC_ERR:
     ''' </summary>
     Private Sub ExportToDOCX(FormatExtension As String, OutputFile As String, strHTMLContent As String)
         If OutputFile <> "" Then
-            OutputFile = GetFilePathWithoutExtension(OutputFile)
+            OutputFile = GetFileNameWithoutExtension(OutputFile)
             Dim strFileTemp As String = ""
             strFileTemp = fncClearEndSlash(fncGetTempPath()) & "\" & GenerateRandomString(7) & ".htm"
             My.Computer.FileSystem.WriteAllText(strFileTemp, strHTMLContent, False)

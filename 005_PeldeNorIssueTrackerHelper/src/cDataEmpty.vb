@@ -375,7 +375,7 @@ Err_Handler:
 890:                    strExportPath = SaveFileDialog1.FileName
 900:                End If
 910:                If strExportPath <> "" Then
-920:                    strExportPath = IO.Path.Combine(fncGetFolderPath(strExportPath), GetFileNameWithoutExtension(strExportPath))
+920:                    strExportPath = GetFileNameWithoutExtension(strExportPath)
 930:                    Dim strTempHTMLFilePath As String = ""
 940:                    strTempHTMLFilePath = fncClearEndSlash(fncGetTempPath()) & "\" & GenerateRandomString(7) & ".htm"
 950:                    My.Computer.FileSystem.WriteAllText(strTempHTMLFilePath, GetTicketHTMLFile(True), False)

@@ -39,7 +39,7 @@ Public Module mFileHandling
     End Function
 
     Public Function GetFileNameWithoutExtension(ByVal strPath As String) As String
-        Return IO.Path.GetFileNameWithoutExtension(fncGetFileName(strPath))
+        Return Left(strPath, Len(strPath) - Len(IO.Path.GetExtension(fncGetFileName(strPath)))) ' the folder stays: callers add the new extension
     End Function
 
     ''' <summary>"report.XLSX" gives "XLSX"; no extension gives "".</summary>
