@@ -133,6 +133,7 @@ Public Class ReportJobs
     <Fact>
     Public Sub ReportPrintsTheHtmlReport()
         Dim strHtml As String = ""
+        Dim dtStart As Date = Now
         SearchOneEntry(Sub(f)
                            ClickByName(f, "cmdRefreshReport")
                            CType(f.Controls.Find("tabMain", True)(0), TabControl).SelectedIndex = 0
@@ -142,15 +143,15 @@ Public Class ReportJobs
                            strHtml = CType(f.Controls.Find("wwwReportEditor", True)(0), Object).HTML
                        End Sub)
         Assert.Contains("Design review", strHtml)
-        ' the editor's print document went to the printer; on a machine without one, Mono says so
-        ErrorReports.RemoveAll(Function(s) s.Contains("Search.Print_Click") AndAlso s.Contains("No printers are installed"))
         NoErrors()
+        Assert.Contains("Design review", PrintedPages.TextPrintedSince(dtStart, 60))
     End Sub
 
     ''' <summary>The list's Print button: the print template filled with the selected entry, then printed.</summary>
     <Fact>
     Public Sub SelectedEntryPrintsTheFilledTemplate()
         Dim strHtml As String = ""
+        Dim dtStart As Date = Now
         SearchOneEntry(Sub(f)
                            Dim tmr = AnswerDialogs("", DialogResult.Cancel)
                            ClickByName(f, "cmdPrint")
@@ -158,9 +159,8 @@ Public Class ReportJobs
                            strHtml = CType(f.Controls.Find("wwwReportEditor", True)(0), Object).HTML
                        End Sub)
         Assert.Contains("Design review", strHtml)
-        ' the print went to the printer; on a machine without one, Mono says so
-        ErrorReports.RemoveAll(Function(s) s.Contains("Search.subPrintSelectedItems") AndAlso s.Contains("No printers are installed"))
         NoErrors()
+        Assert.Contains("Design review", PrintedPages.TextPrintedSince(dtStart, 60))
     End Sub
 
     <Fact>
