@@ -100,7 +100,7 @@ Public Class SearchJobs
     End Sub
 
     ''' <summary>The search window with the list searched and the ticket strTicket (prefix-ID) selected.</summary>
-    Private Shared Function SearchAndSelect(cs As ClientSite, strTicket As String) As frmSearch
+    Friend Shared Function SearchAndSelect(cs As ClientSite, strTicket As String) As frmSearch
         Dim frm As frmSearch = cs.ShowSearch(enSearchMode.Search)
         Dim lv As ListView = ClientSite.Ctl(Of ListView)(frm, "lvResult")
         ClientSite.Ctl(Of Button)(frm, "cmdSearch").PerformClick()

@@ -24,10 +24,10 @@ Public Class ClientModes
         Return CType(objForm.Controls.Find(strName, True).First(), T)
     End Function
 
-    Private Shared ReadOnly strUser As String = TIT.mCommonCodes.EncodeValue("Ann Tech") & "|" & TIT.mCommonCodes.EncodeValue("ann@example.com") & "|"
+    Friend Shared ReadOnly strUser As String = TIT.mCommonCodes.EncodeValue("Ann Tech") & "|" & TIT.mCommonCodes.EncodeValue("ann@example.com") & "|"
 
     ''' <summary>The team's site as the admin (033) leaves it: settings list, KB list "Team KB" (subject, body, category, type, not-ready flag mapped).</summary>
-    Private Function NewTeamKBSite() As String
+    Friend Function NewTeamKBSite() As String
         Microsoft.SharePoint.Client.LocalStore.SiteStore.RootFolder = Path.Combine(strRoot, "sp")
         Environment.SetEnvironmentVariable("PELDENOR_SHAREPOINT_STORE", Path.Combine(strRoot, "sp"))
         Environment.SetEnvironmentVariable("MAILSTORE_ROOT", Path.Combine(strRoot, "mail"))
@@ -80,7 +80,7 @@ Public Class ClientModes
                End Function
     End Function
 
-    Private Sub CleanUp()
+    Friend Sub CleanUp()
         UiThread.DialogHandler = Nothing
         TIT.mCommonCodes.DeleteRootKey()
         Try : Directory.Delete(strRoot, True) : Catch : End Try
