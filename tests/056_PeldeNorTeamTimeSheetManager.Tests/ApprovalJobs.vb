@@ -152,6 +152,28 @@ Public Class ExportJobs
     End Sub
 
     <Fact>
+    Public Sub SpreadReportIsPrintedToAPdfFile()
+        ' the spread tab's PDF export prints the sheet through the spread's own PDF writer
+        Dim strFolder As String = OpenTeamDatabase()
+        Dim strSubject As String = "Sprint review " & Guid.NewGuid().ToString("N").Substring(0, 6)
+        ReportAppointment(strSubject, 90, "Website", "Carl Member")
+        Dim strFile As String = Path.Combine(strFolder, "sheet.pdf")
+        Dim tmrSave As Timer = AnswerSaveDialog(strFile)
+        ApprovalJobs.OnFoundEntry(eAdminSections.ManagerReportDefaults, Sub(f)
+                                                                            CType(f.Controls.Find("tabMain", True)(0), TabControl).SelectedIndex = 3
+                                                                            CType(f.Controls.Find("cmdRefreshReport", True)(0), Button).PerformClick()
+                                                                            ApprovalJobs.Item(f, "AdobePDFpdfToolStripMenuItem").PerformClick()
+                                                                        End Sub)
+        tmrSave.Dispose()
+
+        Assert.True(File.Exists(strFile), "no file written")
+        Using p As Process = Process.Start(New ProcessStartInfo("pdftotext", """" & strFile & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Assert.Contains(strSubject, p.StandardOutput.ReadToEnd())
+            p.WaitForExit()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SummaryReportIsExportedFromTheReportTab()
         ' the report tab's Export to File menu: the report's HTML (the editor's copy where the browser
         ' keeps none, as Mono's), laid out at the report's width

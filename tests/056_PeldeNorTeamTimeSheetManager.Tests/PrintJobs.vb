@@ -1,0 +1,66 @@
+Imports System.Reflection
+Imports PeldeNor.TeamTimeSheetManager
+
+''' <summary>
+''' The Manager's search window prints its report on the machine's default printer: the summary
+''' report from the report editor (tabs 0/1) and the spread sheet (tab 3, after the print dialog).
+''' </summary>
+<Collection("registry")>
+Public Class PrintJobs
+
+    ''' <summary>Answers the print dialog with OK, as a person clicking Print; records it.</summary>
+    Private Shared Function AnswerPrintDialog(ByVal lstSeen As List(Of String)) As Timer
+        Dim tmr As New Timer With {.Interval = 200}
+        AddHandler tmr.Tick, Sub()
+                                 For Each d As Form In Application.OpenForms.Cast(Of Form)().ToList()
+                                     Dim fld As FieldInfo = d.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance)
+                                     If d.Visible AndAlso d.Tag Is Nothing AndAlso fld IsNot Nothing AndAlso TypeOf fld.GetValue(d) Is PrintDialog Then
+                                         d.Tag = "answered"
+                                         lstSeen.Add(d.Text)
+                                         d.DialogResult = DialogResult.OK
+                                     End If
+                                 Next
+                             End Sub
+        tmr.Start()
+        Return tmr
+    End Function
+
+    ''' <summary>Finds the entry, refreshes the report on the given tab and clicks the report's Print.</summary>
+    Private Shared Function PrintReport(ByVal intTab As Integer, ByVal strSubject As String, ByVal lstSeen As List(Of String)) As String
+        OpenTeamDatabase()
+        ReportAppointment(strSubject, 90, "Website", "Carl Member")
+        Dim dtStart As Date = Now
+        Dim tmr As Timer = AnswerPrintDialog(lstSeen)
+        ApprovalJobs.OnFoundEntry(eAdminSections.ManagerReportDefaults,
+            Sub(f)
+                CType(f.Controls.Find("tabMain", True)(0), TabControl).SelectedIndex = intTab
+                CType(f.Controls.Find("cmdRefreshReport", True)(0), Button).PerformClick()
+                CType(f.Controls.Find("cmdPrintReport", True)(0), Button).PerformClick()
+            End Sub)
+        tmr.Dispose()
+        Assert.Empty(ErrorReports)
+        ' other programs print on the same queue: read again until this job's text is among them
+        Dim dtEnd As Date = Now.AddSeconds(90)
+        Do
+            Dim strText As String = PrintedPages.TextPrintedSince(dtStart, 60)
+            If strText.Contains(strSubject) OrElse Now > dtEnd Then Return strText
+            Threading.Thread.Sleep(1000)
+        Loop
+    End Function
+
+    <Fact>
+    Public Sub SummaryReportPrintsFromTheEditor()
+        Dim strSubject As String = "Roadmap sync " & Guid.NewGuid().ToString("N").Substring(0, 6)
+        Dim lstSeen As New List(Of String)
+        Assert.Contains(strSubject, PrintReport(1, strSubject, lstSeen))
+        Assert.Empty(lstSeen)
+    End Sub
+
+    <Fact>
+    Public Sub SpreadReportPrintsAfterThePrintDialog()
+        Dim strSubject As String = "Budget audit " & Guid.NewGuid().ToString("N").Substring(0, 6)
+        Dim lstSeen As New List(Of String)
+        Assert.Contains(strSubject, PrintReport(3, strSubject, lstSeen))
+        Assert.Single(lstSeen)
+    End Sub
+End Class
