@@ -40,6 +40,11 @@ Public Class MenuJobs
                                          lstSeen.Add("folder dialog")
                                          CType(owner, FolderBrowserDialog).SelectedPath = strFile
                                          f.BeginInvoke(New Action(Sub() CType(GetType(FolderBrowserDialog).GetField("okButton", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(owner), Button).PerformClick()))
+                                     ElseIf TypeOf owner Is PrintDialog Then
+                                         ' the default printer kept, then the dialog's Print
+                                         f.Tag = "answered"
+                                         lstSeen.Add("print dialog")
+                                         f.DialogResult = DialogResult.OK
                                      ElseIf f.GetType().Name = "frmMarkResolve" Then
                                          f.Tag = "answered"
                                          lstSeen.Add(f.GetType().Name)
@@ -332,19 +337,60 @@ Public Class MenuJobs
         End Using
     End Sub
 
-    ''' <summary>Print puts the selected ticket's page in the editor and prints it (Mono has no printer here: see the report).</summary>
+    ''' <summary>Print in the list menu puts the selected ticket's page in the editor and prints it on the default printer.</summary>
     <Fact>
-    Public Sub ListMenuPrintLaysOutTheSelectedTicket()
-        Using site As New TestSite
+    Public Sub ListMenuPrintPrintsTheSelectedTicket()
+        Dim strSubject As String = "Scanner down " & Guid.NewGuid.ToString("N").Substring(0, 6).ToUpperInvariant()
+        Using site As New TestSite(strSubject)
             Dim lstSeen As New List(Of String)
-            Dim frm As frmSearch = SearchAndSelect(enSearchMode.Search, "Printer jams on floor 2")
+            Dim frm As frmSearch = SearchAndSelect(enSearchMode.Search, strSubject)
+            Dim dtStart As Date = Now
             Using tmr As Timer = AnswerDialogs("", lstSeen)
                 Click(frm, "cmdPrintM")
             End Using
             Dim strHTML As String = Ctl(Of AMTWebEditNET.HTMLEditor)(frm, "wwwReportEditor").HTML
             frm.Close()
-            Console.WriteLine("[print] " & String.Join(" | ", lstSeen))
-            Assert.Contains("Printer jams on floor 2 Ticket #HD-" & site.TicketIDs(0), strHTML)
+            Assert.Contains(strSubject & " Ticket #HD-" & site.TicketIDs(2), strHTML)
+            Dim strPrinted As String = PrintedPages.TextPrintedSince(dtStart, 60)
+            Assert.Contains(strSubject, strPrinted)
+            Assert.Contains("HD-" & site.TicketIDs(2), strPrinted)
+            Assert.DoesNotContain("New laptop for Ann", strPrinted)
+        End Using
+    End Sub
+
+    ''' <summary>The report's Print on the report tab (tab 1) prints the editor's report of the found tickets.</summary>
+    <Fact>
+    Public Sub ReportTabPrintsTheFoundTickets()
+        Dim strSubject As String = "Monitor goes dark " & Guid.NewGuid.ToString("N").Substring(0, 6).ToUpperInvariant()
+        Using site As New TestSite(strSubject)
+            Dim lstSeen As New List(Of String)
+            Dim frm As frmSearch = SearchAndSelect(enSearchMode.SearchSummaryReports, "")
+            Ctl(Of TabControl)(frm, "tabMain").SelectedIndex = 1
+            Dim dtStart As Date = Now
+            Using tmr As Timer = AnswerDialogs("", lstSeen)
+                Click(frm, "cmdPrintReport")
+            End Using
+            frm.Close()
+            Assert.Empty(lstSeen)
+            Assert.Contains(strSubject, PrintedPages.TextPrintedSince(dtStart, 60))
+        End Using
+    End Sub
+
+    ''' <summary>The report's Print on the sheet tab (tab 3) asks for the printer, then prints the sheet's rows.</summary>
+    <Fact>
+    Public Sub ReportSheetPrintsAfterThePrintDialog()
+        Dim strSubject As String = "Docking station dead " & Guid.NewGuid.ToString("N").Substring(0, 6).ToUpperInvariant()
+        Using site As New TestSite(strSubject)
+            Dim lstSeen As New List(Of String)
+            Dim frm As frmSearch = SearchAndSelect(enSearchMode.SearchSummaryReports, "")
+            Ctl(Of TabControl)(frm, "tabMain").SelectedIndex = 3
+            Dim dtStart As Date = Now
+            Using tmr As Timer = AnswerDialogs("", lstSeen)
+                Click(frm, "cmdPrintReport")
+            End Using
+            frm.Close()
+            Assert.Equal({"print dialog"}, lstSeen.ToArray())
+            Assert.Contains(strSubject, PrintedPages.TextPrintedSince(dtStart, 60))
         End Using
     End Sub
 
@@ -407,7 +453,7 @@ Public Class MenuJobs
         End Using
     End Sub
 
-    ''' <summary>The report of the sheet tab printed to PDF (the export menu's Adobe PDF item).</summary>
+    ''' <summary>The report of the sheet tab printed to PDF (the export menu's Adobe PDF item): the file holds the found tickets.</summary>
     <Fact>
     Public Sub ReportSheetIsExportedToPdf()
         Using site As New TestSite
@@ -419,6 +465,11 @@ Public Class MenuJobs
             frm.Close()
             Assert.True(IO.File.Exists(strFile), String.Join(vbLf, lstSeen))
             Assert.Equal("%PDF", Text.Encoding.ASCII.GetString(IO.File.ReadAllBytes(strFile), 0, 4))
+            Using p As Process = Process.Start(New ProcessStartInfo("pdftotext", """" & strFile & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                Dim strText As String = p.StandardOutput.ReadToEnd()
+                Assert.Contains("Printer jams on floor 2", strText)
+                Assert.Contains("New laptop for Ann", strText)
+            End Using
         End Using
     End Sub
 

@@ -16,7 +16,8 @@ Public Class TestSite
     Public ReadOnly ListKey As String
     Public ReadOnly TicketIDs As New List(Of Integer)
 
-    Public Sub New()
+    ''' <summary>arrMore: further tickets of the list (a test's own subjects).</summary>
+    Public Sub New(ParamArray arrMore As String())
         SiteStore.RootFolder = StoreRoot
         mCommonCodes.DeleteRootKey()
         mCommonCodes.WriteSettingToRegistry("", "SharePointSettingsSiteURL", SiteUrl)
@@ -30,7 +31,7 @@ Public Class TestSite
         mVariables.objTeamSettings = New cTeamSettings
         Assert.True(mVariables.objTeamSettings.ReadSettingsData())
 
-        ListKey = AddList("Tickets", "HD", {"Printer jams on floor 2", "New laptop for Ann"}, TicketIDs)
+        ListKey = AddList("Tickets", "HD", {"Printer jams on floor 2", "New laptop for Ann"}.Concat(arrMore).ToArray(), TicketIDs)
     End Sub
 
     ''' <summary>A configured ticket list on the site, as the admin adds it, with its tickets.</summary>
