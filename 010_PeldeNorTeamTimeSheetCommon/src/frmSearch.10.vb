@@ -800,11 +800,19 @@ DeleteTimeSheets_Error:
 180:            strTemplate = objListItem.SubstituePlaceHolders(strTemplate)
 190:            Call ToHTML(strTemplate)
 
+195:            On Error Resume Next
 200:            If lTotal = 1 Then
 210:                webBrowser.ShowPrintDialog()
                 Else
 220:                webBrowser.Print()
                 End If
+                ' a browser that cannot print (Mono's: not implemented): the editor, which ToHTML fills alike, prints it (as 087)
+221:            If Err.Number <> 0 Then
+222:                Err.Clear()
+223:                On Error GoTo subPrintSelectedItems_Error
+224:                wwwReportEditor.PrintDocument()
+                End If
+225:            On Error GoTo subPrintSelectedItems_Error
             End If
         Next
 

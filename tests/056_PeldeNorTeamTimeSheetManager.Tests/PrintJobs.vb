@@ -39,6 +39,11 @@ Public Class PrintJobs
             End Sub)
         tmr.Dispose()
         Assert.Empty(ErrorReports)
+        Return PrintedText(dtStart, strSubject)
+    End Function
+
+    ''' <summary>What was printed since dtStart, once the job holding strSubject is among it.</summary>
+    Private Shared Function PrintedText(ByVal dtStart As Date, ByVal strSubject As String) As String
         ' other programs print on the same queue: read again until this job's text is among them
         Dim dtEnd As Date = Now.AddSeconds(90)
         Do
@@ -62,5 +67,20 @@ Public Class PrintJobs
         Dim lstSeen As New List(Of String)
         Assert.Contains(strSubject, PrintReport(3, strSubject, lstSeen))
         Assert.Single(lstSeen)
+    End Sub
+
+    ''' <summary>The list's Print: the print template filled with the selected entry, printed.</summary>
+    <Fact>
+    Public Sub SelectedEntryPrintsTheFilledTemplate()
+        Dim strSubject As String = "Vendor call " & Guid.NewGuid().ToString("N").Substring(0, 6).ToUpper()
+        OpenTeamDatabase()
+        ReportAppointment(strSubject, 90, "Website", "Carl Member")
+        Dim dtStart As Date = Now
+        Dim lstSeen As New List(Of String)
+        Dim tmr As Timer = AnswerPrintDialog(lstSeen)
+        ApprovalJobs.OnFoundEntry(eAdminSections.ManagerReportDefaults, Sub(f) ApprovalJobs.Item(f, "cmdPrint").PerformClick())
+        tmr.Dispose()
+        Assert.Empty(ErrorReports)
+        Assert.Contains(strSubject, PrintedText(dtStart, strSubject))
     End Sub
 End Class
