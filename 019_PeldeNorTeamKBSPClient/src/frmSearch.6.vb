@@ -570,7 +570,7 @@ Dim objKB As New cKB
 '140:
 If objKB.FromSharePointKB(intSearchedItemID, False) Then
 '150:
-objKB.PrintTicket()
+objKB.PrintKB(New AMTWebEditNET.HTMLEditor)
 '160:
 End If
 '170:

@@ -63,20 +63,6 @@ L0:
     End Function
 
     ''' <summary>
-    ''' Prints the same page that HTML export writes, through a report editor of its own.
-    ''' </summary>
-    Public Sub PrintTicket()
-10:     On Error GoTo L0
-20:     Dim wwwReportEditor As New AMTWebEditNET.HTMLEditor
-30:     wwwReportEditor.HTML = GetTicketHTMLFile(False)
-40:     wwwReportEditor.PrintDocument()
-50:     wwwReportEditor.Dispose()
-        Exit Sub
-L0:
-60:     Call subGlobalErrorHandler(Err, Erl, "cKB.PrintTicket", "")
-    End Sub
-
-    ''' <summary>
     ''' Saves this KB to a file the user names (or to strPath): as a web page (HTM/HTML), plain text
     ''' (TXT) or XML of its fields. Other formats of the search window are not written here.
     ''' </summary>
