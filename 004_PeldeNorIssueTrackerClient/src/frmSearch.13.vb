@@ -497,7 +497,15 @@ Err_Handler:
 30:             wwwReportEditor.PrintDocument()
 40:
             Case 2
+                ' a browser that cannot print (Mono's: not implemented): the editor, which holds the same report, prints it
+45:             On Error Resume Next
 50:             webBrowser.ShowPrintDialog()
+51:             If Err.Number <> 0 Then
+52:                 Err.Clear()
+53:                 On Error GoTo Err_Handler
+54:                 wwwReportEditor.PrintDocument()
+                End If
+55:             On Error GoTo Err_Handler
 60:
             ' The print dialog is switched on first so the user can choose a printer before sheet
             ' 0 is sent.

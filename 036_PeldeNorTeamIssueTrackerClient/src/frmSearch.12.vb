@@ -522,7 +522,15 @@ ErrHandler:
 30:             wwwReportEditor.PrintDocument()
 40:
             Case 2
+                ' a browser that cannot print (Mono's: not implemented): the editor, which holds the same report, prints it
+45:             On Error Resume Next
 50:             webBrowser.ShowPrintDialog()
+51:             If Err.Number <> 0 Then
+52:                 Err.Clear()
+53:                 On Error GoTo ErrHandler
+54:                 wwwReportEditor.PrintDocument()
+                End If
+55:             On Error GoTo ErrHandler
 60:
             ' The print dialog flag must be set before PrintSheet so the user can pick a printer.
             Case 3

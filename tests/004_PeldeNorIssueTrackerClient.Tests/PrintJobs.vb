@@ -11,11 +11,13 @@ Public Class PrintJobs
         Return frm
     End Function
 
-    ''' <summary>Report's Print on the HTML tab prints the report editor's page.</summary>
-    <Fact>
-    Public Sub ReportPrintOnTheHtmlTabPrintsTheReport()
+    ''' <summary>Report's Print on the HTML tab prints the report editor's page; on the editable tab the browser's print fails here (Mono) and the editor prints.</summary>
+    <Theory>
+    <InlineData(0)>
+    <InlineData(2)>
+    Public Sub ReportPrintOnTheHtmlTabPrintsTheReport(intTab As Integer)
         Using cs As New ClientSite
-            Dim frm As frmSearch = ShowReport(cs, 0)
+            Dim frm As frmSearch = ShowReport(cs, intTab)
             Dim dtStart As Date = Now
             ClientSite.Ctl(Of Button)(frm, "cmdPrintReport").PerformClick()
             frm.Close()

@@ -53,11 +53,14 @@ Public Class PrintJobs
         Loop
     End Function
 
-    <Fact>
-    Public Sub SummaryReportPrintsFromTheEditor()
-        Dim strSubject As String = "Roadmap sync " & Guid.NewGuid().ToString("N").Substring(0, 6)
+    ''' <summary>Tab 1 prints the editor; tab 2's browser cannot print here (Mono) and the editor prints.</summary>
+    <Theory>
+    <InlineData(1)>
+    <InlineData(2)>
+    Public Sub SummaryReportPrintsFromTheEditor(intTab As Integer)
+        Dim strSubject As String = "Roadmap sync " & Guid.NewGuid().ToString("N").Substring(0, 6).ToUpper()
         Dim lstSeen As New List(Of String)
-        Assert.Contains(strSubject, PrintReport(1, strSubject, lstSeen))
+        Assert.Contains(strSubject, PrintReport(intTab, strSubject, lstSeen))
         Assert.Empty(lstSeen)
     End Sub
 
