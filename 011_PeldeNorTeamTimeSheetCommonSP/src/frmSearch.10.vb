@@ -548,7 +548,15 @@ PROC_ERR:
             Case 0, 1
 30:             wwwReportEditor.PrintDocument()
 40:         Case 2
+               ' a browser that cannot print (Mono's: not implemented): the editor, which holds the same report, prints it
+45:             On Error Resume Next
 50:             webBrowser.ShowPrintDialog()
+51:             If Err.Number <> 0 Then
+52:                 Err.Clear()
+53:                 On Error GoTo PROC_ERR
+54:                 wwwReportEditor.PrintDocument()
+                End If
+55:             On Error GoTo PROC_ERR
 60:         Case 3
 70:             fps.ActiveSheet.PrintInfo.ShowPrintDialog = True
 80:             fps.PrintSheet(0)

@@ -196,6 +196,7 @@ GetSingleTimeSheetFromSharePoint_Error:
 
 300:            Call ToHTML(strTemplate)
 
+305:            On Error Resume Next
 310:            If lTotal = 1 Then
 
 320:              webBrowser.ShowPrintDialog()
@@ -205,6 +206,13 @@ GetSingleTimeSheetFromSharePoint_Error:
 340:              webBrowser.Print()
 
                 End If
+                ' a browser that cannot print (Mono's: not implemented): the editor, which ToHTML fills alike, prints it (as 087)
+341:            If Err.Number <> 0 Then
+342:              Err.Clear()
+343:              On Error GoTo subPrintSelectedItems_Error
+344:              wwwReportEditor.PrintDocument()
+                End If
+345:            On Error GoTo subPrintSelectedItems_Error
 
               End If
 
