@@ -3,7 +3,8 @@ Imports PeldeNor.PersonalTimeSheetCommonSP
 ''' <summary>
 ''' The ManagerSP program that the add-in (012) starts with "section||name||email" ("*" standing for
 ''' spaces): reads the personal settings (registry PTS) and opens the section's window — the
-''' projects, activities or members list (frmManagerList) or the reporting options (frmManagerSettings).
+''' projects, activities or members list (frmManagerList), the search of reported time sheets (frmSearch)
+''' or the reporting options (frmManagerSettings).
 ''' </summary>
 Public Module mMain
     Public Const TOOLBARNAME As String = "Personal TimeSheet Manager (SP)"
@@ -48,6 +49,9 @@ ErrorHandler:
             Case eAdminSections.AdminProjects, eAdminSections.AdminActivities, eAdminSections.AdminMembers
 30:             Dim frmList As New frmManagerList
 40:             frmList.ShowDialog()
+45:         Case eAdminSections.Search
+50:             Dim frmFind As New frmSearch
+55:             frmFind.ShowDialog()
 60:         Case Else
 70:             Dim frmSettings As New frmManagerSettings
 80:             frmSettings.ShowDialog()
