@@ -35,6 +35,11 @@ Public Class ReportTimeEntryJob
         ' Mono keeps registry writes in memory a while: write them out before the client reads them
         Using k = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\PeldeNor\PTS", True)
             k.Flush()
+            For Each strSub As String In k.GetSubKeyNames()
+                Using ks = k.OpenSubKey(strSub, True)
+                    ks.Flush()
+                End Using
+            Next
         End Using
     End Sub
 

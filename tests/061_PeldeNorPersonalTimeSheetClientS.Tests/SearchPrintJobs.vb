@@ -36,6 +36,11 @@ Public Class SearchPrintJobs
         objMySettings.SaveIndividualSettings(eAdminSections.MappingAppointment)
         Using k = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\PeldeNor\PTS", True)
             k.Flush()
+            For Each strSub As String In k.GetSubKeyNames()
+                Using ks = k.OpenSubKey(strSub, True)
+                    ks.Flush()
+                End Using
+            Next
         End Using
 
         Dim app As New Outlook.Application
