@@ -143,6 +143,8 @@ Public Class SearchPrintJobs
             SearchTheEntry(work)
         Finally
             Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree("Software\PeldeNor\PTS", False)
+            ' the next test's Outlook opens its own mail store (MAILSTORE_ROOT), not this one
+            LocalMailStore.StoreManager.Reset()
         End Try
     End Sub
 
