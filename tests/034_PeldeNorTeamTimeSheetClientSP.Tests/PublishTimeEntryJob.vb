@@ -9,13 +9,13 @@ Imports Outlook = Microsoft.Office.Interop.Outlook
 Public Class PublishTimeEntryJob
 
     Private ReadOnly strStore As String = IO.Path.Combine(IO.Path.GetTempPath(), "tts-store-" & Guid.NewGuid.ToString("N"))
-    Private Shared ReadOnly strMail As String = IO.Path.Combine(IO.Path.GetTempPath(), "tts-mail-" & Guid.NewGuid.ToString("N"))
+    Friend Shared ReadOnly strMail As String = IO.Path.Combine(IO.Path.GetTempPath(), "tts-mail-" & Guid.NewGuid.ToString("N"))
     Private ReadOnly strSite As String = "http://127.0.0.1/sites/team" & Guid.NewGuid.ToString("N").Substring(0, 6)
     Private Const LIST_NAME As String = "Team TimeSheets"
     Private Const MAPPING As String = "Subject;Title:StartDate;StartDate:ProjectValue;Project:ActivityValue;Activity:BillableHours;BillableHours:Approved;Approved"
 
     ''' <summary>What the manager leaves behind: the settings list item and the team's appointment list.</summary>
-    Private Sub ConfigureTeam(Optional strMapping As String = MAPPING)
+    Friend Sub ConfigureTeam(Optional strMapping As String = MAPPING)
         SiteStore.RootFolder = strStore
         objMySettings = New cMySettings
         objMySettings.SharePointSettingsSiteURL = strSite
@@ -50,20 +50,20 @@ Public Class PublishTimeEntryJob
     End Sub
 
     ''' <summary>A two-hour meeting tagged with project and activity, and the add-in's command line for it.</summary>
-    Private Function SelectedAppointmentArgs() As String
+    Friend Function SelectedAppointmentArgs(Optional strSubject As String = "Design review", Optional dtStart As Date = #12/7/2026 9:00:00 AM#) As String
         Dim app As New Outlook.Application
         Dim cal As Outlook.MAPIFolder = app.GetNamespace("MAPI").GetDefaultFolder(Outlook.OlDefaultFolders.olFolderCalendar)
         Dim appt As Outlook.AppointmentItem = cal.Items.Add(Outlook.OlItemType.olAppointmentItem)
-        appt.Subject = "Design review"
-        appt.Start = New Date(2026, 12, 7, 9, 0, 0)
-        appt.End = New Date(2026, 12, 7, 11, 0, 0)
+        appt.Subject = strSubject
+        appt.Start = dtStart
+        appt.End = dtStart.AddHours(2)
         appt.UserProperties.Add("ProjectValue", Outlook.OlUserPropertyType.olText).Value = "Apollo"
         appt.UserProperties.Add("ActivityValue", Outlook.OlUserPropertyType.olText).Value = "Design"
         appt.Save()
         Return Replace("0|" & cal.StoreID & "|" & appt.EntryID & ";|0||Jane Doe||jane@example.com", " ", "*")
     End Function
 
-    Private Function RunClient(strArgs As String) As Integer
+    Friend Function RunClient(strArgs As String) As Integer
         Dim psi As New ProcessStartInfo("mono", "PeldeNor.TeamTimeSheetClientSP.exe """ & strArgs & """")
         psi.WorkingDirectory = IO.Path.GetDirectoryName(GetType(PublishTimeEntryJob).Assembly.Location)
         psi.UseShellExecute = False
