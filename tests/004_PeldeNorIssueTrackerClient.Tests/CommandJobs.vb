@@ -45,15 +45,19 @@ Partial Public Class CommandJobs
     Private Shared Function RunAndListen(cs As ClientSite, strCommand As String) As List(Of String)
         Dim lstMessages As New List(Of String)
         Dim tClient = Task.Run(Function() cs.RunClient(strCommand))
-        Do Until tClient.IsCompleted
-            Using server As New NamedPipeServerStream("PeldeNor.TIT", PipeDirection.In, 1, PipeTransmissionMode.Byte, PipeOptions.Asynchronous)
-                Dim tConnect = server.WaitForConnectionAsync()
-                If Task.WaitAny(tConnect, tClient) = 1 Then Exit Do
-                Using sr As New IO.StreamReader(server)
-                    lstMessages.Add(sr.ReadLine())
-                End Using
+        ' The next listener is opened before the last is closed, and a message sent just before the
+        ' program ended is still taken: neither is lost.
+        Dim server As New NamedPipeServerStream("PeldeNor.TIT", PipeDirection.In, NamedPipeServerStream.MaxAllowedServerInstances, PipeTransmissionMode.Byte, PipeOptions.Asynchronous)
+        Do
+            Dim tConnect = server.WaitForConnectionAsync()
+            If Task.WaitAny(tConnect, tClient) = 1 AndAlso Not tConnect.Wait(2000) Then Exit Do
+            Dim serverNext As New NamedPipeServerStream("PeldeNor.TIT", PipeDirection.In, NamedPipeServerStream.MaxAllowedServerInstances, PipeTransmissionMode.Byte, PipeOptions.Asynchronous)
+            Using sr As New IO.StreamReader(server)
+                lstMessages.Add(sr.ReadLine())
             End Using
+            server = serverNext
         Loop
+        server.Dispose()
         Assert.Equal(0, tClient.Result)
         Return lstMessages
     End Function
