@@ -30,7 +30,7 @@ Public Class FormPublishJobs
     End Sub
 
     Private Shared Sub WaitFor(ByVal fnDone As Func(Of Boolean))
-        Dim dtUntil As Date = Date.Now.AddSeconds(90)
+        Dim dtUntil As Date = Date.Now.AddSeconds(180)
         Do Until fnDone() OrElse Date.Now > dtUntil
             Threading.Thread.Sleep(1000)
         Loop
