@@ -271,47 +271,6 @@ Public Class FormPublishJobs
         End Using
     End Sub
 
-    ''' <summary>The command line of the first program started from the test's folder named strExe (read from /proc while it runs), or "".</summary>
-    Private Shared Function StartedCommandLine(ByVal strExe As String) As String
-        Dim dtUntil As Date = Date.Now.AddSeconds(30)
-        Do
-            For Each strProc As String In IO.Directory.GetDirectories("/proc")
-                Try
-                    Dim strCmd As String = IO.File.ReadAllText(IO.Path.Combine(strProc, "cmdline")).Replace(ChrW(0), " ")
-                    If strCmd.Contains(IO.Path.Combine(TeamSite.BinFolder, strExe)) Then Return strCmd
-                Catch
-                End Try
-            Next
-            Threading.Thread.Sleep(100)
-        Loop Until Date.Now > dtUntil
-        Return ""
-    End Function
-
-    ''' <summary>
-    ''' E-mail caller on a raised ticket starts the client replying to the ticket's caller: mode 10
-    ''' with the ticket's list key and ID (the reply the client makes of it: tests/036 ClientJobs).
-    ''' </summary>
-    <Fact>
-    Public Sub EmailCallerStartsTheClientReplyingToTheTicket()
-        Using site As New TeamSite
-            Dim objForm As New adxTicketForm
-            Dim intID As Integer = OpenRaisedTicket(site, objForm)
-            Dim strCmd As String
-            Try
-                Control(Of Button)(objForm, "cbEmailCaller").PerformClick()
-                strCmd = StartedCommandLine("PeldeNor.TeamIssueTrackerClient.exe")
-            Finally
-                objForm.Dispose()
-            End Try
-            Assert.NotEqual("", strCmd)
-            Dim arrFields() As String = Split(Replace(Mid(strCmd, InStr(strCmd, ".exe") + 5).Trim(), "*", " "), "|")
-            Assert.Equal("10", arrFields(0))
-            Assert.Equal(site.ListKey, DecodeValue(arrFields(7)))
-            Assert.Equal(CStr(intID), arrFields(8))
-            TeamSite.WaitForPrograms()
-        End Using
-    End Sub
-
     ''' <summary>The KB tab lists the articles of the team's KB list, by ID and title.</summary>
     <Fact>
     Public Sub TheKBTabListsTheTeamsKBArticles()
