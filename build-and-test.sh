@@ -8,13 +8,17 @@ if [ -z "${DISPLAY:-}" ]; then exec xvfb-run -a -n $((200 + RANDOM % 500)) -s "-
 export MONO_IOMAP=all
 dotnet build PeldeNor.sln -nologo -v q -clp:ErrorsOnly || { echo "0 passed, 1 failed"; exit 1; }
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe 2>/dev/null | head -1)
+# the tests get a HOME and TMPDIR of their own: what earlier runs left in the user's Mono registry
+# (~/.mono, a trial marker tied to an older build folder, say) would end the trial under them
+export HOME=$(mktemp -d) TMPDIR=$(mktemp -d)
+mkdir -p "$HOME/Desktop"
 passed=0; failed=0; skipped=0
 for proj in $(grep -o '"tests\\[^"]*\.vbproj"' PeldeNor.sln | tr -d '"' | tr '\\' /); do
   name=$(basename "$proj" .vbproj)
   dll=$(dirname "$proj")/bin/Debug/$name.dll
   # the runner's output goes to a file: a program a test starts may keep running until the X server ends
   log=$(mktemp)
-  (cd "$(dirname "$dll")" && timeout 900 mono "$runner" "$name.dll" -noappdomain -parallel none > "$log" 2>&1)
+  (cd "$(dirname "$dll")" && timeout 600 mono "$runner" "$name.dll" -noappdomain -parallel none > "$log" 2>&1)
   out=$(cat "$log"); rm -f "$log"
   echo "$out" | grep -E '\[FAIL\]|^\s+(Assert|Expected|Actual|at )|Total:' | head -60
   line=$(echo "$out" | grep -E '=== TEST EXECUTION SUMMARY ===' -A 5 | grep -E 'Total: ' | tail -1)
