@@ -11,7 +11,7 @@ runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.cons
 # the tests get a HOME and TMPDIR of their own: what earlier runs left in the user's Mono registry
 # (~/.mono, a trial marker tied to an older build folder, say) would end the trial under them
 export HOME=$(mktemp -d) TMPDIR=$(mktemp -d)
-mkdir -p "$HOME/Desktop"
+mkdir -p "$HOME/Desktop" && chmod 755 "$HOME" && chmod 1777 "$TMPDIR"
 passed=0; failed=0; skipped=0
 for proj in $(grep -o '"tests\\[^"]*\.vbproj"' PeldeNor.sln | tr -d '"' | tr '\\' /); do
   name=$(basename "$proj" .vbproj)

@@ -5,7 +5,7 @@
 Public Module mOutlookKBSP
 
     ''' <summary>The folder of that entry ID in that store, through the RDO session; Nothing when absent.</summary>
-    Public Function GetOutlookFolderFromStoreIDEntryID_RDO(ByVal StoreID As String, ByVal EntryID As String) As Object
+    Public Function GetOutlookFolderFromStoreIDEntryID_RDO(ByVal EntryID As String, ByVal StoreID As String) As Object
         On Error GoTo L0
         Dim objSession As Object = PeldeNor.PersonalKBHelper.mRedemption.objRdoSession
 10:     If objSession Is Nothing Then

@@ -21,10 +21,15 @@ Public Module modMain
         CustomFields = 11
         ReplyTemplates = 12
     End Enum
-    ''' <summary>
-    ''' An empty argument skips every branch and goes straight to subEnd, so nothing opens.
-    ''' </summary>
     Public Sub Main()
+        RunCommand(Command())
+    End Sub
+
+    ''' <summary>
+    ''' Runs one command line of the add-in (the program's own, or one handed over in the same
+    ''' process). An empty argument skips every branch and goes straight to subEnd, so nothing opens.
+    ''' </summary>
+    Public Sub RunCommand(ByVal strCommandLine As String)
 10:     On Error GoTo Err_Handler
 
 20:     Dim strCommand As String = ""
@@ -34,7 +39,7 @@ Public Module modMain
 50:     blnAddinMode = False
 60:     Application.EnableVisualStyles()
 
-70:     strCommand = Command()
+70:     strCommand = strCommandLine
 
 80:     If strCommand <> "" Then
             ' Set before any settings are read or any SharePoint connection is made. It is only

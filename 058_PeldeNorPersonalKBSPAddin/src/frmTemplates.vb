@@ -169,7 +169,7 @@ L0:
 
 
 130:    tmpMessageTemplates = New cMessageTemplates
-140:    tmpMessageTemplates.FromString(objTeamSettings.strNotificationTemplate1)
+140:    tmpMessageTemplates.FromString(objTeamSettings.MessageTemplates.ToStringValues)
 
 150:    Call subLoadDefaultTemplates(tmpMessageTemplates)
 

@@ -10,6 +10,11 @@ Public Module mMain
 
     <STAThread>
     Public Sub Main()
+        RunCommand(Command())
+    End Sub
+
+    ''' <summary>Runs one command line of the add-in (the program's own, or one handed over in the same process).</summary>
+    Public Sub RunCommand(ByVal strCommandLine As String)
 
         On Error GoTo ErrHandler
 
@@ -33,7 +38,7 @@ Public Module mMain
 
         Dim strCommand As String
 
-        strCommand = Command()
+        strCommand = strCommandLine
 
         ' An empty command line means the process was not started with arguments, so it stops
         ' before any setting is read or any dialog is shown.
@@ -61,6 +66,10 @@ Public Module mMain
         PeldeNor.TeamKBSPHelper.mVariables.objTeamSettings = New PeldeNor.TeamIssueTrackerHelper.cTeamSettings
         PeldeNor.TeamKBSPHelper.mVariables.objTeamSettings.objCustomFields.FromString(objTeamSettings.objCustomFields.ToText)
         PeldeNor.TeamKBSPHelper.mVariables.objTeamSettings.objCustomLists.FromString(objTeamSettings.objCustomLists.ToText)
+        ' Its KB picker and list chooser list this client's configured KB lists.
+        For Each kvList In objTeamSettings.objConfiguredListsMail.DicList
+            PeldeNor.TeamKBSPHelper.mVariables.objTeamSettings.objConfiguredListsMail.DicList.Add(kvList.Key, kvList.Value)
+        Next
 
         'Ensure TLS v1.2 (3072) is Enabled on your machine
         System.Net.ServicePointManager.SecurityProtocol = Net.SecurityProtocolType.Tls11 Or
@@ -124,6 +133,8 @@ Public Module mMain
         ' by store and entry ID.
         funcStartRedemption()
         StartRdoSession()
+        ' 022's cKB (the KB draft folder) opens Outlook folders through the team tracker's session (049).
+        PeldeNor.TeamIssueTrackerHelper.mRedemption.objRdoSession = objRdoSession
 
         Select Case eSection
             Case eAdminSections.eCommonListMapping

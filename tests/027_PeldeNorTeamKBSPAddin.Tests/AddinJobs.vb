@@ -11,7 +11,7 @@ Imports TIT = PeldeNor.TeamIssueTrackerHelper
 Public Class AddinJobs
 
     Private Shared ReadOnly strBin As String = Path.GetDirectoryName(GetType(AddinJobs).Assembly.Location)
-    Private ReadOnly strRoot As String = Path.Combine(Path.GetTempPath(), "tkbsp-addin-" & Guid.NewGuid.ToString("N"))
+    Friend ReadOnly strRoot As String = Path.Combine(Path.GetTempPath(), "tkbsp-addin-" & Guid.NewGuid.ToString("N"))
 
     ''' <summary>The team KB programs started by this test's Outlook (found by their mail store), by process ID and command line.</summary>
     Private Function OurPrograms() As Dictionary(Of Integer, String)
@@ -76,7 +76,7 @@ Public Class AddinJobs
         Return dicSeen
     End Function
 
-    Private Sub CleanUp()
+    Friend Sub CleanUp()
         TIT.mCommonCodes.DeleteRootKey()
         Try : Directory.Delete(strRoot, True) : Catch : End Try
     End Sub
@@ -159,7 +159,7 @@ Public Class AddinJobs
     ''' The team's settings list and one KB list "Team KB" (Subject -> Title, HTMLBody -> KBBody) in
     ''' the SharePoint stand-in, as the admin (033) leaves them; the list's key.
     ''' </summary>
-    Private Function NewTeamKBSite() As String
+    Friend Function NewTeamKBSite() As String
         Microsoft.SharePoint.Client.LocalStore.SiteStore.RootFolder = Path.Combine(strRoot, "sp")
         ' Mono writes a dropped registry key's values back when it is finalized: let the keys of
         ' earlier tests do so now (into a key that exists), before this test's settings are written
@@ -209,7 +209,7 @@ Public Class AddinJobs
     End Sub
 
     ''' <summary>The titles of the items of the KB list in the SharePoint stand-in.</summary>
-    Private Function KBTitles() As List(Of String)
+    Friend Function KBTitles() As List(Of String)
         Dim ctx As New Microsoft.SharePoint.Client.ClientContext(TIT.mVariables.objMySettings.SharePointSettingsSiteURL)
         Dim colItems = ctx.Web.Lists.GetByTitle("Team KB").GetItems(Microsoft.SharePoint.Client.CamlQuery.CreateAllItemsQuery())
         ctx.Load(colItems)

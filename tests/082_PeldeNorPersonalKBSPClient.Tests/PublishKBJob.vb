@@ -10,7 +10,7 @@ Imports PKS = PeldeNor.PersonalKBSPHelper
 ''' The client's jobs as the add-in (058) starts them: a selected mail becomes a KB article in the
 ''' configured SharePoint KB list (command 2), and a KB is removed from the list (command 6).
 ''' </summary>
-Public Class PublishKBJob
+Partial Public Class PublishKBJob
 
     Private Const PKS_KEY As String = "Software\PeldeNor\PKS"
     Private ReadOnly strStore As String = IO.Path.Combine(IO.Path.GetTempPath(), "pks-store-" & Guid.NewGuid.ToString("N"))
