@@ -45,6 +45,8 @@ Public Module modMain
             ' Set before any settings are read or any SharePoint connection is made. It is only
             ' set when an argument is given.
             Net.ServicePointManager.SecurityProtocol = Net.SecurityProtocolType.Tls Or Net.SecurityProtocolType.Tls11 Or Net.SecurityProtocolType.Tls12
+            ' The dialogs joined from the team tracker (049, 093) take their captions from its phrase table.
+            PeldeNor.TeamIssueTrackerHelper.mGenericLang.InitializeLanguagePhrases()
             intOutlookVersion = ReadSettingFromRegistry("", "intOutlookVersion", 0)
 
 90:         Bit64App = IsOutlook64Bit()
@@ -137,6 +139,9 @@ Public Module modMain
                                 Continue Do
                             End If
                             ShareSettingsWithTeamHelper()
+                            ' The mapping dialog checks the prefix against, and saves, the team's
+                            ' configured lists held in its own helper's module.
+                            PeldeNor.TeamIssueTrackerHelper.mVariables.CommonConfiguredLists = getSelectedCommonMapping()
 690:                        fCommonMappingDialog = New fCommonMappings
 700:                        fCommonMappingDialog.ConfigureListSetting = objConfigureList
 710:                        fCommonMappingDialog.LoadForm(blnNew)
@@ -181,7 +186,7 @@ Public Module modMain
                             Exit Sub
                         End If
 930:                    objSelectedConfigureList = objConfigureList
-940:                    CommonConfiguredLists = getSelectedCommonMapping()
+940:                    PeldeNor.TeamIssueTrackerHelper.mVariables.CommonConfiguredLists = getSelectedCommonMapping()
 950:                    fCommonMappingDialog = New fCommonMappings
 960:                    fCommonMappingDialog.ConfigureListSetting = objConfigureList
 970:                    fCommonMappingDialog.FieldNameRequested = strFieldName

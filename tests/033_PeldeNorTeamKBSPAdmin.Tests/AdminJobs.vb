@@ -38,25 +38,20 @@ Public Class AdminJobs
         Try
             Assert.True(ReadTeamSettings())
 
-            ' The dialog is modal: a timer ticks its option and presses OK, as the admin would.
-            Dim tmr As New Timer With {.Interval = 200}
-            AddHandler tmr.Tick, Sub()
-                                     For Each frm As Form In Application.OpenForms
-                                         If TypeOf frm Is PeldeNor.TeamIssueTrackerAdmin.frmSettings Then
-                                             tmr.Stop()
-                                             Ctl(Of CheckBox)(frm, "chkNotifyCallerNewTicket").Checked = True
-                                             Ctl(Of Button)(frm, "cmdOK").PerformClick()
-                                             Exit For
-                                         End If
-                                     Next
-                                 End Sub
-            tmr.Start()
-            PeldeNor.TeamKBSPAdmin.modMain.subLoadSection(PeldeNor.TeamKBSPAdmin.modMain.eAdminSections.AdvancedOptions)
-            tmr.Dispose()
+            ' The dialog is modal: on the WinForms thread that answers the dialogs (whose watch
+            ' closes every modal window it is not told to answer), the admin ticks the option and presses OK.
+            UiThread.DialogHandler = Function(frm)
+                                         If TypeOf frm IsNot PeldeNor.TeamIssueTrackerAdmin.frmSettings Then Return False
+                                         Ctl(Of CheckBox)(frm, "chkNotifyCallerNewTicket").Checked = True
+                                         Ctl(Of Button)(frm, "cmdOK").PerformClick()
+                                         Return True
+                                     End Function
+            UiThread.Run(Sub() PeldeNor.TeamKBSPAdmin.modMain.subLoadSection(PeldeNor.TeamKBSPAdmin.modMain.eAdminSections.AdvancedOptions))
 
             Assert.True(ReadTeamSettings())
             Assert.NotEqual(0, CInt(TKB.mVariables.objTeamSettings.intNotifyCallerNewTicket))
         Finally
+            UiThread.DialogHandler = Nothing
             TIT.mCommonCodes.DeleteRootKey()
             Try
                 IO.Directory.Delete(strStore, True)
