@@ -66,6 +66,8 @@ Public Module mMain
         PeldeNor.TeamKBSPHelper.mVariables.objTeamSettings = New PeldeNor.TeamIssueTrackerHelper.cTeamSettings
         PeldeNor.TeamKBSPHelper.mVariables.objTeamSettings.objCustomFields.FromString(objTeamSettings.objCustomFields.ToText)
         PeldeNor.TeamKBSPHelper.mVariables.objTeamSettings.objCustomLists.FromString(objTeamSettings.objCustomLists.ToText)
+        ' The team tracker's dialogs (049: list chooser, field mappings) read their captions from its phrases.
+        PeldeNor.TeamIssueTrackerHelper.mGenericLang.InitializeLanguagePhrases()
         ' Its KB picker and list chooser list this client's configured KB lists.
         For Each kvList In objTeamSettings.objConfiguredListsMail.DicList
             PeldeNor.TeamKBSPHelper.mVariables.objTeamSettings.objConfiguredListsMail.DicList.Add(kvList.Key, kvList.Value)
@@ -187,6 +189,8 @@ Public Module mMain
                         ' above is closed at the start of the next pass.
                         If objConfiguredList Is Nothing Then Continue Do
 
+                        ' The mapping dialog (049's) saves through the team tracker's settings object.
+                        PeldeNor.TeamIssueTrackerHelper.mVariables.objTeamSettings = PeldeNor.TeamKBSPHelper.mVariables.objTeamSettings
                         fCommonMappingDialog = New fCommonMappings
 
                         fCommonMappingDialog.
@@ -208,6 +212,8 @@ Public Module mMain
                         Else
                             fCommonMappingDialog.ShowDialog()
                         End If
+
+                        StoreMappedList(objConfiguredList)
                     End If
 
                     fCommonList = Nothing
@@ -248,6 +254,8 @@ Public Module mMain
                         CommonConfiguredLists = getSelectedCommonMapping()
                     End If
 
+                    ' The mapping dialog (049's) saves through the team tracker's settings object.
+                    PeldeNor.TeamIssueTrackerHelper.mVariables.objTeamSettings = PeldeNor.TeamKBSPHelper.mVariables.objTeamSettings
                     fCommonMappingDialog = New fCommonMappings
 
                     fCommonMappingDialog.
@@ -263,6 +271,8 @@ Public Module mMain
 
                     fCommonMappingDialog.ShowDialog()
                     fCommonMappingDialog = Nothing
+
+                    StoreMappedList(objConfiguredList)
                 End If
 
             Case eAdminSections.eStartReplyEMailWithCreateTicket
@@ -517,6 +527,29 @@ Main_Close:
         Exit Sub
 ErrHandler:
         subGlobalErrorHandler(Err, Erl, "Client.Main", "")
+    End Sub
+
+    ''' <summary>
+    ''' Keeps the list the mapping dialog worked on (a new one once it has a site and name) in this
+    ''' client's settings, where the add-in reads them again on message 555.
+    ''' </summary>
+    Private Sub StoreMappedList(objConfiguredList As cConfiguredList)
+
+        On Error GoTo ErrHandler
+
+        If objConfiguredList Is Nothing OrElse objConfiguredList.ListName = "" Then Exit Sub
+
+        Dim strKey As String = GetKeyFromConfiguredListObject(objConfiguredList)
+
+        If Not objTeamSettings.objConfiguredListsMail.DicList.ContainsKey(strKey) Then
+            objTeamSettings.objConfiguredListsMail.DicList.Add(strKey, objConfiguredList)
+        End If
+
+        objTeamSettings.SaveSettingsToRegistry(eAdminSections.ConfiguredFolders)
+
+        Exit Sub
+ErrHandler:
+        subGlobalErrorHandler(Err, Erl, "Client.StoreMappedList", "")
     End Sub
 
     Public Sub subEditTicket(intTicketId As Integer)

@@ -21,7 +21,7 @@ Partial Public Class PublishKBJob
     ''' The KB list on the site (Title and an HTML body column) and the list as the add-in's
     ''' settings keep it: site, name, prefix code and the Outlook-to-SharePoint field mappings.
     ''' </summary>
-    Private Function ConfigureKBList(Optional strBodyField As String = "Body") As String
+    Private Function ConfigureKBList(Optional strBodyField As String = "Body", Optional blnKBFormFields As Boolean = False) As String
         SiteStore.RootFolder = strStore
         Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(PKS_KEY, False)
         Dim con As New TIT.cSharePointConnection With {.ServerPath = strSite}
@@ -29,12 +29,19 @@ Partial Public Class PublishKBJob
         Assert.True(con.CreateNewList("Personal KB", "KB articles", ListTemplateType.GenericList, strGUID))
         con.ListName = "Personal KB"
         Assert.True(con.AddNewFields(New Collection From {TIT.mSharePoint.NewFieldSP(False, "KBBody", FieldType.Note, False, TIT.mSharePoint.SPNoteFieldType.RichTextFullHtml)}))
+        If blnKBFormFields Then Assert.True(con.AddNewFields(New Collection From {TIT.mSharePoint.NewFieldSP(False, "KBCategory", FieldType.Text), TIT.mSharePoint.NewFieldSP(False, "KBType", FieldType.Text), TIT.mSharePoint.NewFieldSP(False, "KBNotReady", FieldType.Boolean)}))
 
         PKS.mVariables.objTeamSettings = New PKS.cTeamSettings
         PKS.mVariables.objTeamSettings.ReadSettingsFromRegistry()
         Dim objList As New PKS.cConfiguredList With {.ListSiteURL = strSite, .ListName = "Personal KB", .ListGUID = strGUID, .PrefixCode = "KB", .Mappings = New TIT.cMappings}
         objList.Mappings.dicList.Add("Subject", New TIT.cMapping With {.OutlookField = "Subject", .SharePointField = "Title"})
         objList.Mappings.dicList.Add(strBodyField, New TIT.cMapping With {.OutlookField = strBodyField, .SharePointField = "KBBody"})
+        ' the KB form's category, type and "not ready for use" flag, which the KB picker reads
+        If blnKBFormFields Then
+            objList.Mappings.dicList.Add("ProblemCategory", New TIT.cMapping With {.OutlookField = "ProblemCategory", .SharePointField = "KBCategory"})
+            objList.Mappings.dicList.Add("ProblemType", New TIT.cMapping With {.OutlookField = "ProblemType", .SharePointField = "KBType"})
+            objList.Mappings.dicList.Add("NotReadyForUse", New TIT.cMapping With {.OutlookField = "NotReadyForUse", .SharePointField = "KBNotReady"})
+        End If
         Dim strKey As String = PKS.mCommonCodes.GetKeyFromConfiguredListObject(objList)
         PKS.mVariables.objTeamSettings.objConfiguredListsMail.DicList.Add(strKey, objList)
         PKS.mVariables.objTeamSettings.SaveSettingsToRegistry(PKS.mVariables.eAdminSections.ConfiguredFolders)
