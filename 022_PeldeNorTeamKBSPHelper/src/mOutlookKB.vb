@@ -6,8 +6,9 @@ Public Module mOutlookKB
 
     ''' <summary>Commands the client sends back to the add-in through its pipe ("code|entry id|").</summary>
     Public Enum enCommands
-        ''' <summary>Reopen the KB draft of that entry ID (it was moved and saved again).</summary>
-        RefreshKB = 2
+        ''' <summary>Reopen the KB draft of that entry ID (it was moved and saved again): the add-ins'
+        ''' "display KB" message (enPostProcessing.DisplayKB).</summary>
+        RefreshKB = 3
     End Enum
 
     ''' <summary>

@@ -32,6 +32,20 @@ Public Class fSilent
         End Try
     End Sub
 
+    ''' <summary>Starts the listener on the pipe the client (019) answers on; its messages run on this form's thread.</summary>
+    Private Sub fSilent_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        Dim objThread As System.Threading.Thread
+10:     On Error GoTo L0
+20:     PipeServer.pipeName = "PeldeNor.TIT"
+30:     PipeServer.owner = Me
+40:     objThread = New System.Threading.Thread(AddressOf PipeServer.createPipeServer)
+50:     objThread.IsBackground = True
+60:     objThread.Start()
+        Exit Sub
+L0:
+70:     subGlobalErrorHandler(Err, Erl(), "fSilent.fSilent_Load", "")
+    End Sub
+
     Private Sub timerStartup_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles timerStartup.Tick
         ' Disabled first so the tick runs once and a slow run is not re-entered.
         timerStartup.Enabled = False

@@ -113,6 +113,8 @@ Public Module mMain
 
         funcStartRedemption()
         StartRdoSession()
+        ' The library (022) keeps its KB drafts through the team tracker's Redemption session: the same one.
+        PeldeNor.TeamIssueTrackerHelper.mRedemption.objRdoSession = PeldeNor.PersonalKBHelper.mRedemption.objRdoSession
         GetOutlookCurrentUser()
 
         ' The draft folder path is cached here for later comparisons.
