@@ -64,7 +64,8 @@ L0:
 
     ''' <summary>
     ''' Saves this KB to a file the user names (or to strPath): as a web page (HTM/HTML), plain text
-    ''' (TXT) or XML of its fields. Other formats of the search window are not written here.
+    ''' (TXT), XML of its fields, or an Excel sheet (XLS/XLSX) of its fields filled into the
+    ''' window's grid (fps). Other formats of the search window are not written here.
     ''' </summary>
     Public Sub ExportToFile(ByVal Ext As String, ByVal fps As Object, ByVal SaveFileDialog1 As SaveFileDialog, Optional ByVal strPath As String = "")
 10:     On Error GoTo L0
@@ -74,6 +75,8 @@ L0:
             Case "HTM", "HTML" : strFilter = "Web page (*.htm)|*.htm"
             Case "TXT" : strFilter = "Plain text (*.txt)|*.txt"
             Case "XML" : strFilter = "XML (*.xml)|*.xml"
+            Case "XLS" : strFilter = "Excel SpreadSheets 93-2007 (*.xls)|*.xls"
+            Case "XLSX" : strFilter = "Excel SpreadSheets 2007-2013 (*.xlsx)|*.xlsx"
             Case Else : Exit Sub
         End Select
 30:     If strFileName = "" Then
@@ -91,6 +94,23 @@ L0:
             Case "XML"
 130:            Dim xKB As New XElement("KB", New XAttribute("ID", Me.ID), New XElement("Subject", Me.Subject & ""), New XElement("ProblemCategory", Me.ProblemCategory & ""), New XElement("ProblemType", Me.ProblemType & ""), New XElement("HTMLBody", Me.HTMLBody & ""))
 140:            xKB.Save(strFileName)
+            Case "XLS", "XLSX"
+                ' one row a field of the KB: its name and its value
+141:            With fps.ActiveSheet
+142:                .ColumnCount = 2
+143:                .RowCount = Me.dicList.Count
+144:                Dim intRow As Integer = 0
+145:                For Each strKey As String In Me.dicList.Keys
+146:                    .SetText(intRow, 0, strKey)
+147:                    .SetText(intRow, 1, CStr(Me.dicList(strKey) & ""))
+148:                    intRow += 1
+149:                Next
+            End With
+            If UCase(Ext) = "XLS" Then
+                fps.SaveExcel(strFileName, FarPoint.Excel.ExcelSaveFlags.DataOnly)
+            Else
+                fps.SaveExcel(strFileName, FarPoint.Excel.ExcelSaveFlags.UseOOXMLFormat Or FarPoint.Excel.ExcelSaveFlags.DataOnly)
+            End If
         End Select
         Exit Sub
 L0:

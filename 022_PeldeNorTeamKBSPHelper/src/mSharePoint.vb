@@ -134,17 +134,18 @@ subError:
     End Function
 
     ''' <summary>
-    ''' Marks the KB of that ID in the list in use ready for use (or not): the column mapped to
-    ''' NotReadyForUse is cleared or set.
+    ''' Marks the KB of that ID in the list in use not ready for use (blnNotReady True, as the
+    ''' search window's Not Ready passes it) or ready (False): the column mapped to NotReadyForUse
+    ''' is set to blnNotReady.
     ''' </summary>
-    Public Function MarkKBAsReady(ByVal intItemID As Integer, ByVal blnReady As Boolean) As Boolean
+    Public Function MarkKBAsReady(ByVal intItemID As Integer, ByVal blnNotReady As Boolean) As Boolean
 10:     On Error GoTo subError
         Dim dicFields As New Dictionary(Of String, PeldeNor.TeamIssueTrackerHelper.cNameValuePair)
         Dim strField As String
 20:     If ConnectToSharePointListCommonCode() Is Nothing Then Return False
 30:     strField = GetSharePointFieldName("NotReadyForUse")
 40:     If strField = "" Then Return False
-50:     dicFields(strField) = New PeldeNor.TeamIssueTrackerHelper.cNameValuePair With {.FieldName = strField, .FieldValue = Not blnReady}
+50:     dicFields(strField) = New PeldeNor.TeamIssueTrackerHelper.cNameValuePair With {.FieldName = strField, .FieldValue = blnNotReady}
 60:     Return objSharePoint.UpdateListItem(intItemID, dicFields)
 subError:
 70:     subGlobalErrorHandler(Err, Erl, "mSharePoint.MarkKBAsReady", CStr(intItemID))

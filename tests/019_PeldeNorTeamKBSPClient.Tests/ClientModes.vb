@@ -63,7 +63,7 @@ Public Class ClientModes
     End Function
 
     ''' <summary>The add-in's end of the pipe (its PipeServer): the first line the client sends, waited for up to 10 s.</summary>
-    Private Shared Function ListenAsTheAddin() As Func(Of String)
+    Friend Shared Function ListenAsTheAddin() As Func(Of String)
         Dim strLine As String = ""
         Dim thServer As New Threading.Thread(Sub()
                                                  Using pipe As New NamedPipeServerStream("PeldeNor.TIT", PipeDirection.In)
