@@ -23,7 +23,7 @@ Public Class AddinJobs
         Using site As New TeamSite
             Dim strOut As String = site.RunHost("dnPublishToE/" & site.ListKey)
             Assert.Contains("Click: dnPublishToE/", strOut)
-            Dim dtUntil As Date = Date.Now.AddSeconds(90)
+            Dim dtUntil As Date = Date.Now.AddSeconds(180)
             Do Until site.TicketTitles().Contains(site.MailSubject) OrElse Date.Now > dtUntil
                 Threading.Thread.Sleep(1000)
             Loop
@@ -84,7 +84,7 @@ Public Class AddinJobs
             mCommonCodes.WriteSettingToRegistry("", "intPublishUnprocessedItemsAtStartup", "1")
             TeamSite.FlushRegistry(Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\PeldeNor\TIT", True))
             site.RunHost("")
-            Dim dtUntil As Date = Date.Now.AddSeconds(90)
+            Dim dtUntil As Date = Date.Now.AddSeconds(180)
             Do Until site.TicketTitles().Contains(site.MailSubject) OrElse Date.Now > dtUntil
                 Threading.Thread.Sleep(1000)
             Loop

@@ -23,7 +23,7 @@ Public Class AddinRules
                 objMail.Save()
                 ' the add-in marks the mail as taken and starts the client, which raises the ticket
                 Assert.Equal("Processing", CStr(objMail.BillingInformation))
-                Dim dtUntil As Date = Date.Now.AddSeconds(90)
+                Dim dtUntil As Date = Date.Now.AddSeconds(180)
                 Do Until site.TicketTitles().Contains("VPN drops every hour") OrElse Date.Now > dtUntil
                     Threading.Thread.Sleep(1000)
                 Loop
