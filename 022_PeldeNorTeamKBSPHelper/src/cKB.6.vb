@@ -24,18 +24,32 @@ Partial Public Class cKB
 
 80:     If iOperationMode = mSharePoint.SharePointActionMode.UpdateListItem And Me.ID > 0 Then
 90:         If mSharePoint.ItemIDExistsInSharePointList(Me.ID) Then
-100:            If objSharePoint.UpdateListItem(Me.ID, dicFields) Then Return Me.ID
+100:            If objSharePoint.UpdateListItem(Me.ID, dicFields) Then WriteKBIDToMail(objMailItem) : Return Me.ID
 110:            Return 0
 120:        End If
 130:    End If
 
 140:    intNewID = objSharePoint.AddNewListItem(dicFields, blnAuthenticated)
-150:    If intNewID > 0 Then Me.ID = intNewID
+150:    If intNewID > 0 Then Me.ID = intNewID : WriteKBIDToMail(objMailItem)
 160:    Return intNewID
 L0:
 170:    Call subGlobalErrorHandler(Err, Erl, "cKB.ToSharePoint", CStr(Me.ID))
         Return 0
     End Function
+
+    ''' <summary>
+    ''' Links the published mail to this KB: its user property KB.ID (which FromItem and
+    ''' FromMailItem read) holds the KB's ID, so that the mail's next publication updates the KB.
+    ''' </summary>
+    Private Sub WriteKBIDToMail(ByVal objMailItem As Object)
+10:     On Error GoTo L0
+20:     If objMailItem Is Nothing Then Exit Sub
+30:     subSetUserDefinedFieldValueRDO(objMailItem, "KB.ID", Me.ID, VariantType.String, False, False)
+40:     objMailItem.Save()
+        Exit Sub
+L0:
+50:     Call subGlobalErrorHandler(Err, Erl, "cKB.WriteKBIDToMail", CStr(Me.ID))
+    End Sub
 
     ''' <summary>
     ''' The KB as one HTML page: its title with the KB number, the list it lives in, category and
@@ -64,8 +78,8 @@ L0:
 
     ''' <summary>
     ''' Saves this KB to a file the user names (or to strPath): as a web page (HTM/HTML), plain text
-    ''' (TXT), XML of its fields, or an Excel sheet (XLS/XLSX) of its fields filled into the
-    ''' window's grid (fps). Other formats of the search window are not written here.
+    ''' (TXT), XML of its fields, an Excel sheet (XLS/XLSX) of its fields filled into the window's
+    ''' grid (fps), or its web page converted by Word (PDF, XPS, MHT, DOC, DOCX, RTF, ODT).
     ''' </summary>
     Public Sub ExportToFile(ByVal Ext As String, ByVal fps As Object, ByVal SaveFileDialog1 As SaveFileDialog, Optional ByVal strPath As String = "")
 10:     On Error GoTo L0
@@ -77,6 +91,7 @@ L0:
             Case "XML" : strFilter = "XML (*.xml)|*.xml"
             Case "XLS" : strFilter = "Excel SpreadSheets 93-2007 (*.xls)|*.xls"
             Case "XLSX" : strFilter = "Excel SpreadSheets 2007-2013 (*.xlsx)|*.xlsx"
+            Case "PDF", "XPS", "MHT", "DOC", "DOCX", "RTF", "ODT" : strFilter = UCase(Ext) & " files (*." & LCase(Ext) & ")|*." & LCase(Ext)
             Case Else : Exit Sub
         End Select
 30:     If strFileName = "" Then
@@ -111,6 +126,20 @@ L0:
             Else
                 fps.SaveExcel(strFileName, FarPoint.Excel.ExcelSaveFlags.UseOOXMLFormat Or FarPoint.Excel.ExcelSaveFlags.DataOnly)
             End If
+            Case "PDF", "XPS", "MHT", "DOC", "DOCX", "RTF", "ODT"
+                ' the KB's page saved by Word in the chosen format, as the tickets' export does (Word adds the extension)
+151:            Dim intFormat As typExportToFile = typExportToFile.wdFormatPDF
+152:            Select Case UCase(Ext)
+                    Case "XPS" : intFormat = typExportToFile.wdFormatXPS
+                    Case "MHT" : intFormat = typExportToFile.wdFormatMHT
+                    Case "DOC" : intFormat = typExportToFile.wdFormatDocument
+                    Case "DOCX" : intFormat = typExportToFile.wdFormatDocumentDefault
+                    Case "RTF" : intFormat = typExportToFile.wdFormatRTF
+                    Case "ODT" : intFormat = typExportToFile.wdFormatOpenDocumentText
+                End Select
+153:            Dim strTempHTML As String = fncClearEndSlash(fncGetTempPath()) & "\" & GenerateGUID() & ".htm"
+154:            IO.File.WriteAllText(strTempHTML, GetTicketHTMLFile(True))
+155:            fncConvertRTF2WordDocuments(strTempHTML, GetFileNameWithoutExtension(strFileName), intFormat, False, 0.0F)
         End Select
         Exit Sub
 L0:

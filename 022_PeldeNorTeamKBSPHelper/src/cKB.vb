@@ -438,7 +438,8 @@ L0:
         Dim ovVarValue As Object
 70:     Dim isExisting As Boolean = False
 
-80:     '
+        ' The KB this item was published as (ToSharePoint writes it back onto the mail); 0 when none.
+80:     Me.ID = mCommonCodes.fncNZ(mRedemption.GetFieldValueFromItemRDO(ouiItem, "KB.ID", Microsoft.VisualBasic.VariantType.String, False), Microsoft.VisualBasic.VariantType.Integer)
 90:     If mVariables.objSelectedConfigureList.Mappings.dicList.Count > 0 Then
 130:        For Each itmMapping In mVariables.objSelectedConfigureList.Mappings.dicList.Values
 

@@ -203,18 +203,22 @@ Public Class SearchJobs
         End Try
     End Sub
 
-    ''' <summary>Export of the selected KB as a web page (HTML) and as an Excel sheet (XLS): each file named in the save dialog holds the KB.</summary>
+    ''' <summary>
+    ''' Export of the selected KB as a web page (HTML), an Excel sheet (XLS) and, through Word, a PDF
+    ''' (the context menu) and a Word document (DOCX): each file named in the save dialog holds the KB.
+    ''' </summary>
     <Fact>
-    Public Sub ExportWritesTheSelectedKBAsAWebPageAndASheet()
+    Public Sub ExportWritesTheSelectedKBInTheChosenFormats()
         Try
             Dim intID As Integer = AddKB("Projector " & strMark, "<p>Press input twice " & strMark & ".</p>")
             Dim strRoot As String = Path.Combine(Path.GetTempPath(), strMark)
+            Dim dicMenus As New Dictionary(Of String, String) From {{"htm", "ExportAsWebPageHTMLToolStripMenuItem"}, {"xls", "ExportAsExcelSheetXLSToolStripMenuItem"},
+                {"pdf", "AsAdobePDFToolStripMenuItem"}, {"docx", "ExportAsWordDocument20072010DOCXToolStripMenuItem"}}
             ' one window a format (Mono shows the window's one save dialog only once)
-            For Each strFormat As String In {"htm", "xls"}
-                Dim strMenu As String = If(strFormat = "htm", "ExportAsWebPageHTMLToolStripMenuItem", "ExportAsExcelSheetXLSToolStripMenuItem")
+            For Each strFormat As String In dicMenus.Keys
                 Dim strFailed = InSearchWindow(Sub(frm, lv)
                                                    SelectKB(lv, intID)
-                                                   Ctl(Of ToolStripMenuItem)(frm, strMenu).PerformClick()
+                                                   Ctl(Of ToolStripMenuItem)(frm, dicMenus(strFormat)).PerformClick()
                                                End Sub, fncOther:=Function(f) AnswerSaveDialog(f, strRoot & "." & strFormat))
                 Assert.True(strFailed = "", strFailed)
             Next
@@ -228,10 +232,26 @@ Public Class SearchJobs
                     If objSheet.GetRow(r) IsNot Nothing Then lstCells.AddRange(objSheet.GetRow(r).Cells.Select(Function(c) c.ToString()))
                 Next
             End Using
-            File.Delete(strRoot & ".htm")
-            File.Delete(strRoot & ".xls")
+            Dim strPdf As String
+            Using p As Process = Process.Start(New ProcessStartInfo("pdftotext", """" & strRoot & ".pdf"" -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+                strPdf = p.StandardOutput.ReadToEnd()
+                p.WaitForExit()
+            End Using
+            Dim strDocx As String
+            Using zip = IO.Compression.ZipFile.OpenRead(strRoot & ".docx")
+                Using sr As New StreamReader(zip.GetEntry("word/document.xml").Open())
+                    strDocx = Text.RegularExpressions.Regex.Replace(sr.ReadToEnd(), "<[^>]+>", "")
+                End Using
+            End Using
+            For Each strFormat As String In dicMenus.Keys
+                File.Delete(strRoot & "." & strFormat)
+            Next
             Assert.Contains("Projector " & strMark, lstCells)
             Assert.Contains(lstCells, Function(c) c.Contains("Press input twice " & strMark))
+            For Each strText As String In {strPdf, strDocx}
+                Assert.Contains("Projector " & strMark, strText)
+                Assert.Contains("Press input twice " & strMark, strText)
+            Next
         Finally
             UiThread.DialogHandler = Nothing
         End Try

@@ -61,6 +61,38 @@ Partial Public Class PublishKBJob
         End Try
     End Sub
 
+    ''' <summary>Command 2 (message sync) of a mail already published: the mail's KB is updated, none is added.</summary>
+    <Fact>
+    Public Sub MailSyncedTwiceUpdatesItsKB()
+        Environment.SetEnvironmentVariable("MAILSTORE_ROOT", strMail)
+        Try
+            Dim strKey As String = ConfigureKBList()
+            Dim app As New Outlook.Application
+            Dim inbox As Outlook.MAPIFolder = app.GetNamespace("MAPI").GetDefaultFolder(Outlook.OlDefaultFolders.olFolderInbox)
+            Dim mail As Outlook.MailItem = inbox.Items.Add(Outlook.OlItemType.olMailItem)
+            mail.Subject = "VPN drops every hour"
+            mail.Body = "Restart the router."
+            mail.Save()
+            Dim strArgs As String = String.Join("|", {"2", "Jane Doe", TIT.mCommonCodes.EncodeValue("jane@example.com"), "Inbox", inbox.StoreID, inbox.EntryID, TIT.mCommonCodes.EncodeValue(mail.EntryID), TIT.mCommonCodes.EncodeValue(strKey)})
+            Assert.Equal(0, RunClient(strArgs))
+            Dim intID As Integer = CInt(Assert.Single(KBItems())("ID"))
+
+            ' the mail as the client left it, with a new answer, synced again
+            LocalMailStore.StoreManager.Reset()
+            app = New Outlook.Application
+            mail = app.GetNamespace("MAPI").GetItemFromID(mail.EntryID, inbox.StoreID)
+            mail.Body = "Renew the DHCP lease: ipconfig /renew"
+            mail.Save()
+            Assert.Equal(0, RunClient(strArgs))
+
+            Dim item As ListItem = Assert.Single(KBItems())
+            Assert.Equal(intID, CInt(item("ID")))
+            Assert.Contains("ipconfig /renew", CStr(item("KBBody")))
+        Finally
+            Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(PKS_KEY, False)
+        End Try
+    End Sub
+
     ''' <summary>
     ''' Command 4 (058 frmOpenTicketID, open a KB by number) puts the article into a KB draft; the
     ''' person changes it and publishes (command 3): the list item itself changes, none is added.
