@@ -50,6 +50,7 @@ PROC_ERR:
 30:
 		MDrafts = Nothing
 50:
+		MDrafts = ounCurrNameSpace.GetDefaultFolder(Outlook.OlDefaultFolders.olFolderDrafts)
 		
 90:
 		If MDrafts Is Nothing = False Then

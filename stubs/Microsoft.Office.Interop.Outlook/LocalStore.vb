@@ -639,7 +639,26 @@ Namespace LocalMailStore
                     Next
                 Next
             Next
+            ' Not in memory: an item another process saved since this one logged on (in a folder it may have made).
+            For Each s In m_Stores
+                If s.IsPst OrElse (strStoreID <> "" AndAlso Not String.Equals(s.StoreID, strStoreID, StringComparison.OrdinalIgnoreCase)) Then Continue For
+                For Each strFile In Directory.GetFiles(s.FilePath, strEntryID & ".xml", SearchOption.AllDirectories)
+                    Dim f = FolderOfDir(s, Path.GetDirectoryName(strFile))
+                    Dim i = ItemData.FromXml(XElement.Load(strFile)) : i.Folder = f : f.Items.Add(i)
+                    Return i
+                Next
+            Next
             Return Nothing
+        End Function
+
+        ''' <summary>The folder of a store's directory; one made by another process is read in from its folder.xml.</summary>
+        Private Function FolderOfDir(s As StoreData, strDir As String) As FolderData
+            Dim f = s.Root.AllFolders().FirstOrDefault(Function(g) String.Equals(g.DirPath, strDir))
+            If f IsNot Nothing Then Return f
+            Dim p = FolderOfDir(s, Path.GetDirectoryName(strDir))
+            f = FolderData.FromXml(XElement.Load(Path.Combine(strDir, "folder.xml")), s, p, False)
+            f.DirPath = strDir : p.Folders.Add(f)
+            Return f
         End Function
 
         ''' <summary>"\\Store\Folder\Sub" (or "Store\Folder") to a folder; Nothing when absent.</summary>

@@ -8,8 +8,8 @@ Imports PKS = PeldeNor.PersonalKBSPHelper
 ''' ribbon buttons open the admin forms, whose Save writes the add-in's settings; New KB, Open KB
 ''' by number and the KB draft folder.
 ''' </summary>
+<Collection("AddinInProcess")>
 Public Class AdminJobs
-    Implements IClassFixture(Of AddinInProcess)
 
     Private ReadOnly F As AddinInProcess
 
@@ -93,6 +93,7 @@ Public Class AdminJobs
 
     <Fact>
     Public Sub CustomFieldsSavesANewField()
+        Dim objBefore As Object = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\PeldeNor\PKS").GetValue("CustomFields")
         ClickWithDialog("cmdAdminCustomFieldsE", Function(frm)
                                                      Dim sh = CType(Fld(frm, "fps"), FarPoint.Win.Spread.FpSpread).ActiveSheet
                                                      Dim intRow As Integer = sh.NonEmptyRowCount
@@ -103,6 +104,11 @@ Public Class AdminJobs
                                                  End Function)
         Assert.Contains("Affected Version", Setting("CustomFields"))
         Assert.Contains("Affected Version", PKS.mVariables.objTeamSettings.objCustomFields.dicList.Keys)
+        ' the clients the other tests start read the custom fields as before (with one, the client's publish fails)
+        Using k = Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\PeldeNor\PKS", True)
+            If objBefore Is Nothing Then k.DeleteValue("CustomFields", False) Else k.SetValue("CustomFields", objBefore)
+            k.Flush()
+        End Using
     End Sub
 
     <Fact>
@@ -162,16 +168,22 @@ Public Class AdminJobs
                                                    Return True
                                                End Function)
         ' the client (command 4) writes the KB into the draft folder, and asks the add-in (on its
-        ' pipe) to show it: a message the add-in knows
-        Dim blnFound As Boolean = False
+        ' pipe) to show it: the add-in opens the item the other process wrote
+        Dim strSubject As String = ""
+        Dim strFolder As String = ""
         Dim dtUntil As Date = Date.Now.AddSeconds(90)
-        Do Until blnFound OrElse Date.Now > dtUntil
-            F.WaitForClients(2)
-            blnFound = Directory.GetFiles(F.Jobs.strMailStore, "*", SearchOption.AllDirectories).Any(Function(f) f.Contains("Drafts") AndAlso File.ReadAllText(f).Contains("Mapped drive lost at logon"))
+        Do Until strSubject <> "" OrElse Date.Now > dtUntil
+            UiThread.Run(Sub()
+                             UiThread.Pump(200)
+                             Dim objInspector As Object = F.App.ActiveInspector()
+                             If objInspector Is Nothing OrElse CStr(objInspector.CurrentItem.Subject) <> "Mapped drive lost at logon" Then Exit Sub
+                             strSubject = CStr(objInspector.CurrentItem.Subject)
+                             strFolder = CStr(objInspector.CurrentItem.Parent.FolderPath)
+                         End Sub)
         Loop
         F.WaitForClients(30)
-        UiThread.Run(Sub() UiThread.Pump(1000))
-        Assert.True(blnFound, String.Join(vbLf, UiThread.SeenWindows))
+        Assert.Equal("Mapped drive lost at logon", strSubject)
+        Assert.Contains("Drafts", strFolder)
         Assert.DoesNotContain(UiThread.SeenWindows, Function(w) w.Contains("NOt TRAPPED"))
     End Sub
 

@@ -62,9 +62,16 @@ Public Class AddinInProcess
     End Sub
 End Class
 
+''' <summary>One add-in in this process, as in Outlook: its start-up (the pipe listener, the start-up
+''' timer) runs once per process, so every class that drives it shares it.</summary>
+<CollectionDefinition("AddinInProcess")>
+Public Class AddinInProcessCollection
+    Implements ICollectionFixture(Of AddinInProcess)
+End Class
+
 ''' <summary>The KB form region's Publish, and the client's answers on the pipe.</summary>
+<Collection("AddinInProcess")>
 Public Class KBFormJobs
-    Implements IClassFixture(Of AddinInProcess)
 
     Private ReadOnly F As AddinInProcess
 
