@@ -12,7 +12,7 @@ Partial Public Class frmSearch
         Dim objItem As ListViewItem
         Dim objSubItem As ListViewItem.ListViewSubItem
         Dim dtDate As DateTime = Nothing
-        Dim objCField As TeamKBSPHelper.cCustomField = Nothing
+        Dim objCField As PeldeNor.TeamIssueTrackerHelper.cCustomField = Nothing
 
         Dim blnValue As Boolean
         Dim strImageKey As String

@@ -46,7 +46,7 @@ Partial Public Class cKB
 360:            If blnFound = False Then
                     'Try custom fields
 370:                If objTeamSettings.objCustomFields.dicList.Count > 0 Then
-380:                    Dim objCustomField As cCustomField
+380:                    Dim objCustomField As PeldeNor.TeamIssueTrackerHelper.cCustomField
 390:                    Dim strCustomField As String
 400:                    For Each objCustomField In objTeamSettings.objCustomFields.dicList.Values
 410:                        blnFound = False
@@ -151,7 +151,7 @@ Err_Handler:
 220:    strNewContent = Replace(strNewContent, "KB_AUTHOR", Me.strLocalAuthor)
 
 240:    If objTeamSettings.objCustomFields.dicList.Count > 0 Then
-250:        Dim objCustomField As cCustomField
+250:        Dim objCustomField As PeldeNor.TeamIssueTrackerHelper.cCustomField
 260:        For Each objCustomField In objTeamSettings.objCustomFields.dicList.Values
 270:            strNewContent = Replace(strNewContent, mCommonCodes.GetCustomField_PlaceHolderName(objCustomField.Name), Me.GetValidValue("CF_" & objCustomField.Name))
 280:        Next
@@ -312,7 +312,7 @@ Err_Handler:
                 'Add custom fields
 600:            Dim dtmTempDate As Date = Nothing
 
-620:            For Each objCustomField As cCustomField In objTeamSettings.objCustomFields.dicList.Values
+620:            For Each objCustomField As PeldeNor.TeamIssueTrackerHelper.cCustomField In objTeamSettings.objCustomFields.dicList.Values
 630:                blnIsLookupField = True
 
 640:                If objSelectedConfigureList.Mappings.dicList.ContainsKey("CF_" & objCustomField.Name) = False Then

@@ -388,7 +388,7 @@ err_Renamed:
 480:    If objTeamSettings.objCustomFields.dicList.Count > 0 Then
             ' A placeholder is replaced only when this KB has a value under the field's name;
             ' otherwise it stays in the text.
-            Dim CustomField As cCustomField
+            Dim CustomField As PeldeNor.TeamIssueTrackerHelper.cCustomField
 
 500:        For Each CustomField In objTeamSettings.objCustomFields.dicList.Values
 510:            If Me.dicCustomFields.ContainsKey(CustomField.Name) Then

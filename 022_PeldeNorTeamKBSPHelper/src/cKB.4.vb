@@ -102,7 +102,7 @@ Error_Handler:
 180:                If strOutlookFieldnameBasic <> OutlookFieldname Then
                         'Check to see if this is a datetime field.
 190:                    If mVariables.objTeamSettings.objCustomFields.dicList.ContainsKey(strOutlookFieldnameBasic) Then
-200:                        Dim objCustomField As cCustomField
+200:                        Dim objCustomField As PeldeNor.TeamIssueTrackerHelper.cCustomField
 210:                        objCustomField = mVariables.objTeamSettings.objCustomFields.dicList(strOutlookFieldnameBasic)
 220:                        If objCustomField.Type = "Date/Time" Then
 230:                            blnAddField = False

@@ -240,7 +240,7 @@ L0:
         ' Every custom field is read, mapped or not. A Date/Time value goes through StringToDate
         ' only when non-empty, and blank values after Trim are dropped. Only the first value per
         ' trimmed name is kept.
-        Dim objField As cCustomField
+        Dim objField As PeldeNor.TeamIssueTrackerHelper.cCustomField
 
 280:    For Each objField In mVariables.objTeamSettings.objCustomFields.dicList.Values
 290:        strFieldName = objField.Name

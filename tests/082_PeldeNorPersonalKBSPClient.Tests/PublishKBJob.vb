@@ -121,6 +121,38 @@ Partial Public Class PublishKBJob
     End Sub
 
     <Fact>
+    Public Sub KBDraftWithACustomFieldIsPublishedWithItsTitleAndTheFieldValue()
+        Environment.SetEnvironmentVariable("MAILSTORE_ROOT", strMail)
+        Try
+            Dim strKey As String = ConfigureKBList("HTMLBody")
+            Dim con As New TIT.cSharePointConnection With {.ServerPath = strSite, .ListName = "Personal KB"}
+            Assert.True(con.AddNewFields(New Collection From {TIT.mSharePoint.NewFieldSP(False, "KBVersion", FieldType.Text)}))
+            ' the field as 058's Custom Fields dialog saves it, mapped to a list column
+            PKS.mVariables.objTeamSettings.objCustomFields.FromString("Affected Version;Text")
+            PKS.mVariables.objTeamSettings.SaveSettingsToRegistry(PKS.mVariables.eAdminSections.CustomFields)
+            PKS.mVariables.objTeamSettings.objConfiguredListsMail.DicList(strKey).Mappings.dicList.Add("CF_Affected Version", New TIT.cMapping With {.OutlookField = "CF_Affected Version", .SharePointField = "KBVersion"})
+            PKS.mVariables.objTeamSettings.SaveSettingsToRegistry(PKS.mVariables.eAdminSections.ConfiguredFolders)
+            Using k = Microsoft.Win32.Registry.CurrentUser.OpenSubKey(PKS_KEY, True)
+                k.Flush()
+            End Using
+            Dim drafts As Outlook.MAPIFolder = New Outlook.Application().GetNamespace("MAPI").GetDefaultFolder(Outlook.OlDefaultFolders.olFolderDrafts)
+            Dim post As Outlook.PostItem = drafts.Items.Add(Outlook.OlItemType.olPostItem)
+            post.Subject = "VPN drops every hour"
+            post.Body = "Renew the DHCP lease"
+            post.UserProperties.Add("Ticket.AffectedVersion", Outlook.OlUserPropertyType.olText).Value = "4.2 RC7"
+            post.Save()
+
+            Assert.Equal(0, RunClient(String.Join("|", {"3", "Jane Doe", "jane@example.com", drafts.StoreID, post.EntryID, "", "", TIT.mCommonCodes.EncodeValue(strKey), ""})))
+
+            Dim blnAuth As Boolean
+            Dim item As ListItem = Assert.Single(con.GetListItems(New List(Of String) From {"ID", "Title", "KBVersion"}, "<Query><Where><Eq><FieldRef Name='Title'/><Value Type='Text'>VPN drops every hour</Value></Eq></Where></Query>", blnAuth))
+            Assert.Equal("4.2 RC7", CStr(item("KBVersion")))
+        Finally
+            Microsoft.Win32.Registry.CurrentUser.DeleteSubKeyTree(PKS_KEY, False)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub KBIsRemovedFromTheSharePointList()
         Try
             Dim strKey As String = ConfigureKBList()
