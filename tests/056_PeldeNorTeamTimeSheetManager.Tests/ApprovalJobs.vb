@@ -155,7 +155,7 @@ Public Class ExportJobs
     Public Sub SpreadReportIsPrintedToAPdfFile()
         ' the spread tab's PDF export prints the sheet through the spread's own PDF writer
         Dim strFolder As String = OpenTeamDatabase()
-        Dim strSubject As String = "Sprint review " & Guid.NewGuid().ToString("N").Substring(0, 6)
+        Dim strSubject As String = "Sprint review " & Guid.NewGuid().ToString("N").Substring(0, 6).ToUpper()
         ReportAppointment(strSubject, 90, "Website", "Carl Member")
         Dim strFile As String = Path.Combine(strFolder, "sheet.pdf")
         Dim tmrSave As Timer = AnswerSaveDialog(strFile)

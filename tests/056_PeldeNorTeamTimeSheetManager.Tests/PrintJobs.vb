@@ -66,7 +66,7 @@ Public Class PrintJobs
 
     <Fact>
     Public Sub SpreadReportPrintsAfterThePrintDialog()
-        Dim strSubject As String = "Budget audit " & Guid.NewGuid().ToString("N").Substring(0, 6)
+        Dim strSubject As String = "Budget audit " & Guid.NewGuid().ToString("N").Substring(0, 6).ToUpper()
         Dim lstSeen As New List(Of String)
         Assert.Contains(strSubject, PrintReport(3, strSubject, lstSeen))
         Assert.Single(lstSeen)
