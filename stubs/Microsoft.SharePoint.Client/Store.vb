@@ -701,16 +701,22 @@ Namespace Microsoft.SharePoint.Client.LocalStore
             Return Path.Combine(RootFolder, sb.ToString)
         End Function
 
-        ''' <summary>Holds the site's lock file open until disposed, so that two programs never write at once.</summary>
+        ''' <summary>Makes the site's lock file, removed when disposed, so that two programs never write at once
+        ''' (made only if absent: Mono does not keep a file's sharing mode across processes).</summary>
         Public Shared Function Lock(strUrl As String) As IDisposable
             Dim d As String = SiteFolder(strUrl)
             Directory.CreateDirectory(d)
+            Dim f As String = Path.Combine(d, "site.lock")
             Dim sw = Stopwatch.StartNew
             Do
                 Try
-                    Return New FileStream(Path.Combine(d, "site.lock"), FileMode.OpenOrCreate, FileAccess.ReadWrite, FileShare.None)
+                    Return New FileStream(f, FileMode.CreateNew, FileAccess.ReadWrite, FileShare.None, 4096, FileOptions.DeleteOnClose)
                 Catch ex As IOException
-                    If sw.ElapsedMilliseconds > 20000 Then Throw New ServerException("The site is locked by another program.", "Microsoft.SharePoint.SPException", -2147467259)
+                    If sw.ElapsedMilliseconds > 20000 Then
+                        ' a lock older than the wait was left by a program ended while it held it
+                        If IO.File.GetLastWriteTimeUtc(f) >= Date.UtcNow.AddMilliseconds(-20000) Then Throw New ServerException("The site is locked by another program.", "Microsoft.SharePoint.SPException", -2147467259)
+                        IO.File.Delete(f)
+                    End If
                     Threading.Thread.Sleep(50)
                 End Try
             Loop
@@ -790,8 +796,8 @@ Namespace Microsoft.SharePoint.Client.LocalStore
             Dim strTmp As String = Path.Combine(site.Folder, "site.xml.tmp")
             x.Save(strTmp)
             Dim strFile As String = Path.Combine(site.Folder, "site.xml")
-            If IO.File.Exists(strFile) Then IO.File.Delete(strFile)
-            IO.File.Move(strTmp, strFile)
+            ' replaced in one step: a program reading the site meanwhile never finds it missing
+            If IO.File.Exists(strFile) Then IO.File.Replace(strTmp, strFile, Nothing) Else IO.File.Move(strTmp, strFile)
             site.IsNew = False
         End Sub
 
